@@ -1,0 +1,50 @@
+Partial Class fMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsStatusStrip As System.Windows.Forms.StatusStrip
+    Friend WithEvents tlpMainGraph As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tssModule As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tssFW As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents miFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miScan As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miFileOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFileSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miPrint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miConfigure As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miAboutBox As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents bkgWorker As System.ComponentModel.BackgroundWorker
+    Friend WithEvents tssFileOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tssSaveAs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tssPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tssExchangeData As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tFreeSpace1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents tssMakeExcel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tssZoomRestore As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tssZoomPrevious As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tssZoomNext As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tFreeSpace2 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents tssAskHelp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents chart800 As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents chart900 As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents chart1800 As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents chart2100 As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents chart2600 As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents tlpGZomm As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tCheckTelit As System.Windows.Forms.Timer
+    Friend WithEvents ofDialog As System.Windows.Forms.OpenFileDialog
+End Class
