@@ -445,3 +445,15 @@ Module declarations
     End Structure
 
 End Module
+
+''' <summary>
+''' The bits of Config.SoftwareStatus: 1 header set, 2 module connected, 4 has data, 8 scan
+''' running, 16 data from a scan (not from a file).
+''' </summary>
+Public Enum BitMode As Integer
+    Bit1 = 1
+    Bit2 = 2
+    Bit3 = 4
+    Bit4 = 8
+    Bit5 = 16
+End Enum

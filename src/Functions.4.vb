@@ -1,6 +1,6 @@
 Imports System.Windows.Forms.DataVisualization.Charting
 
-Partial Module functions
+Partial Public Class functions
 
 
 
@@ -9,7 +9,7 @@ Partial Module functions
     ''' the frequency in column 10, applies the radio and service filters, draws a bar only for
     ''' bands that kept rows, and then restores markers and axis labels.
     ''' </summary>
-    Public Sub MakeGraphicsFiltered()
+    Public Shared Sub MakeGraphicsFiltered()
         Dim bInsertedBar As Boolean = False
         ' This is reset to -120 on every rebuild, before any band is drawn.
         Config.MoreStrongerSignal = -120
@@ -407,7 +407,7 @@ Partial Module functions
     ''' and the X caption at the bottom right. Both take a colour chosen to contrast with the chart
     ''' background.
     ''' </summary>
-    Public Sub AddLabels2600()
+    Public Shared Sub AddLabels2600()
         'Add Labels of Bar Chart
 
         DefineTextBar(Config.BarVertical)
@@ -435,4 +435,4 @@ Partial Module functions
     End Sub
 
 
-End Module
+End Class

@@ -678,3 +678,20 @@ Public Class fConfig
         currencyManager1.ResumeBinding()
     End Sub
 End Class
+
+''' <summary>
+''' A language of cmbLanguage: its name as shown and the culture it stands for.
+''' </summary>
+Public Class ctryItem
+    Public ReadOnly Property text As String
+    Public ReadOnly Property abbreviation As String
+
+    Public Sub New(ByVal text As String, ByVal abbreviation As String)
+        Me.text = text
+        Me.abbreviation = abbreviation
+    End Sub
+
+    Public Overrides Function ToString() As String
+        Return text
+    End Function
+End Class

@@ -229,7 +229,7 @@ Partial Public Class fMain
         If (m.Msg = WM_DEVICECHANGE) Then
 
             Select Case (m.WParam.ToInt32())
-                Case DBT_DEVICEREMOVECOMPLETE
+                Case WM_DEVICECHANGE_WPPARAMS.DBT_DEVICEREMOVECOMPLETE
                     ' LParam is checked for zero before PtrToStructure reads the header from it.
                     If (m.LParam <> IntPtr.Zero) Then
                         Dim hdr As DEV_BROADCAST_HDR = DirectCast(Marshal.PtrToStructure(m.LParam, GetType(DEV_BROADCAST_HDR)), DEV_BROADCAST_HDR)
@@ -242,7 +242,7 @@ Partial Public Class fMain
                     End If
 
 
-                Case DBT_DEVICEARRIVAL
+                Case WM_DEVICECHANGE_WPPARAMS.DBT_DEVICEARRIVAL
                     If (m.LParam <> IntPtr.Zero) Then
                         Dim hdr As DEV_BROADCAST_HDR = DirectCast(Marshal.PtrToStructure(m.LParam, GetType(DEV_BROADCAST_HDR)), DEV_BROADCAST_HDR)
                         If (hdr.dbch_devicetype = DBT_DEVTYP_PORT) Then

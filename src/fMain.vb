@@ -144,6 +144,8 @@ Partial Class fMain
         ' Questa chiamata è richiesta da Progettazione Windows Form.
         Me.SetStyle(ControlStyles.DoubleBuffer Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint, True)
         InitializeComponent()
+        AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf MYExnHandler
+        AddHandler Application.ThreadException, AddressOf MYThreadHandler
 
         ' Aggiungere le eventuali istruzioni di inizializzazione dopo la chiamata a InitializeComponent().
 

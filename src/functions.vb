@@ -120,6 +120,52 @@ Partial Public Class functions
         Return DialogResult
 
     End Function
+    ''' <summary>
+    ''' Whole seconds since 1970-01-01 UTC.
+    ''' </summary>
+    Public Shared Function EpochNow() As Long
+        Return CLng(Math.Floor((DateTime.UtcNow - New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)).TotalSeconds))
+    End Function
+
+    ''' <summary>
+    ''' A lighter shade of the colour: each channel moves the given percent of the way to 255.
+    ''' </summary>
+    Public Shared Function Lighten(ByVal inColor As Color, ByVal percent As Integer) As Color
+        Dim f As Double = Math.Max(0, Math.Min(100, percent)) / 100
+        Return Color.FromArgb(inColor.A, CInt(inColor.R + (255 - inColor.R) * f), CInt(inColor.G + (255 - inColor.G) * f), CInt(inColor.B + (255 - inColor.B) * f))
+    End Function
+
+    ''' <summary>
+    ''' Opens spModule on Config.srPort with the module's settings when it is not open yet. Callers
+    ''' check spModule.IsOpen afterwards.
+    ''' </summary>
+    Public Shared Sub SafetyModemAccess()
+        If spModule.IsOpen OrElse String.IsNullOrEmpty(Config.srPort) OrElse Config.srPort = "none" Then Exit Sub
+        Try
+            fMain.SettingVirtualComPort(Config.srPort)
+            spModule.Open()
+        Catch ex As Exception
+            WriteLog(5, ex.Message & vbNewLine)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The operators found in a band (1 to 6, the rows 0 to 5 of the graph table), one row each, in
+    ''' the layout of DataGraphic.
+    ''' </summary>
+    Public Shared Function ScanBandForOperator(ByVal band As Integer) As DataTable
+        Dim dt As DataTable = dsProject.Tables(cDataGraphic).Clone()
+        Dim range As DataRow = dsSoftwareParams.Tables("graph").Rows(band - 1)
+        Dim found As New List(Of String)
+        For Each dr As DataRow In dsProject.Tables(cDataGraphic).Rows
+            If dr(10) >= range(0) AndAlso dr(10) <= range(1) AndAlso Not found.Contains(CStr(dr(2))) Then
+                found.Add(CStr(dr(2)))
+                dt.ImportRow(dr)
+            End If
+        Next
+        Return dt
+    End Function
+
     Public Shared Sub WriteLog(port As Integer, row As String)
 
     End Sub

@@ -968,4 +968,43 @@ Partial Module pdfExport
         Return RetYPos
     End Function
 
+    ''' <summary>
+    ''' Prints the chart of one band (1 = 700 MHz ... 6 = 2600 MHz) in a 1-pixel frame with its legend
+    ''' beside it: the operators of the band and the enabled markers. Mode 0 uses the whole margin area,
+    ''' mode 1 its top third, above the band's table.
+    ''' </summary>
+    Public Sub PrintGraphicAndLegend(ByVal e As PrintPageEventArgs, ByVal mode As Integer, ByVal band As Integer)
+        Dim charts() As DataVisualization.Charting.Chart = {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
+        Dim area As Rectangle = e.MarginBounds
+        If mode = 1 Then area.Height = e.MarginBounds.Height \ 3 + 40
+        Dim legendWidth As Integer = 130
+        Dim chartRect As New Rectangle(area.X, area.Y, area.Width - legendWidth - 10, area.Height)
+        Dim legendRect As New Rectangle(chartRect.Right + 10, area.Y, legendWidth, area.Height)
+        Dim framePen As New Pen(Color.Black, 1)
+
+        e.Graphics.DrawRectangle(framePen, chartRect)
+        e.Graphics.DrawRectangle(framePen, legendRect)
+        chartRect.Inflate(-3, -3)
+        charts(band - 1).Printing.PrintPaint(e.Graphics, chartRect)
+
+        Dim sfLegend As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+        Dim entry As New Rectangle(legendRect.X + 1, legendRect.Y, legendRect.Width - 2, 25)
+        e.Graphics.DrawString(rsstrings.GetString("pLegend"), New Font("Arial", 8, FontStyle.Bold), Brushes.Black, entry, sfLegend)
+
+        Dim entries As New List(Of KeyValuePair(Of String, Color))
+        For Each row As DataRow In functions.ScanBandForOperator(band).Rows
+            entries.Add(New KeyValuePair(Of String, Color)(row(8), Color.FromArgb(row(5))))
+        Next
+        If Config.Mrk1Value.enabled Then entries.Add(New KeyValuePair(Of String, Color)(String.Format("Marker 1: {0} dBm", Config.Mrk1Value.value - 120), Config.Marker1_colour))
+        If Config.Mrk2Value.enabled Then entries.Add(New KeyValuePair(Of String, Color)(String.Format("Marker 2: {0} dBm", Config.Mrk2Value.value - 120), Config.Marker2_colour))
+
+        entry.Height = 18
+        For Each item In entries
+            entry.Y += 25
+            If entry.Bottom > legendRect.Bottom Then Exit For
+            e.Graphics.FillRectangle(New SolidBrush(item.Value), entry)
+            e.Graphics.DrawString(item.Key, New Font("Arial", 8), New SolidBrush(HightContrastColor(item.Value)), entry, sfLegend)
+        Next
+    End Sub
+
 End Module
