@@ -172,9 +172,9 @@ Partial Public Class functions
     '''                           </remarks>
     Public Shared Sub SaveCustomServices(ByVal Name As String, ByVal mmc As String, ByVal color As System.Drawing.Color)
         Dim local As New DataSet
-        ' A DataTable can belong to only one DataSet, so dtServices must not already be in another
-        ' one here or Tables.Add throws. The new row is added to dtServices itself, so the
-        ' in-memory table changes as well.
+        ' A DataTable can belong to only one DataSet, so dtServices is taken out of local again
+        ' once written, or the next call's Tables.Add throws. The new row is added to dtServices
+        ' itself, so the in-memory table changes as well.
         local.Tables.Add(dtServices)
         Dim row As DataRow
         row = local.Tables(0).NewRow()
@@ -190,6 +190,7 @@ Partial Public Class functions
         ' WriteXml with True rewrites the file with every row now in dtServices, so earlier custom
         ' services are kept alongside the new one.
         local.Tables(0).WriteXml(Config.LocalDataPath & "\local.xml", True)
+        local.Tables.Remove(dtServices)
     End Sub
 
     ''' <summary>
