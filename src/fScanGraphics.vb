@@ -5,17 +5,22 @@
 Public Class fScanGraphics
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents ChartScan As DataVisualization.Charting.Chart
+    ' One chart for every instance: Init_Scan_Band and clear_Scan_Band reach it through the form's
+    ' name, the band charts' click handlers show it in a New fScanGraphics.
+    Friend Shared WithEvents ChartScan As DataVisualization.Charting.Chart
     Public row As DataRow
     Public type As Integer
 
-    Public Sub New()
+    Shared Sub New()
         ChartScan = New DataVisualization.Charting.Chart
         CType(ChartScan, ComponentModel.ISupportInitialize).BeginInit()
         ChartScan.ChartAreas.Add(New DataVisualization.Charting.ChartArea With {.Name = "ChartArea1"})
         ChartScan.Dock = DockStyle.Fill
         ChartScan.Name = "ChartScan"
         CType(ChartScan, ComponentModel.ISupportInitialize).EndInit()
+    End Sub
+
+    Public Sub New()
         Me.Controls.Add(ChartScan)
         Me.StartPosition = FormStartPosition.CenterParent
         Me.ClientSize = New Size(700, 400)
@@ -26,13 +31,6 @@ Public Class fScanGraphics
     ''' it (34) and draws one bar per cell it answers, as the band charts do.
     ''' </summary>
     Private Sub fScanGraphics_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        ' Init_Scan_Band and clear_Scan_Band work on the default instance's chart, so a New
-        ' fScanGraphics shows that chart in place of its own.
-        If Me IsNot My.Forms.fScanGraphics Then
-            Controls.Remove(ChartScan)
-            ChartScan = My.Forms.fScanGraphics.ChartScan
-            Controls.Add(ChartScan)
-        End If
         clear_Scan_Band()
         Init_Scan_Band()
 
@@ -89,6 +87,15 @@ Public Class fScanGraphics
             p.Tag = cell
         Next
         ChartScan.ChartAreas(0).AxisY.Minimum = 0
+    End Sub
+
+    ''' <summary>
+    ''' The bars stand 120 above their level, as on the band charts: the labels show the level.
+    ''' </summary>
+    Private Shared Sub ChartScan_Customize(sender As Object, e As EventArgs) Handles ChartScan.Customize
+        For Each cl In ChartScan.ChartAreas(0).AxisY.CustomLabels
+            cl.Text = (Double.Parse(cl.Text) - 120).ToString
+        Next
     End Sub
 
 End Class
