@@ -17,7 +17,7 @@ Public Class SurroundingClass
         Get
             Dim ports As New List(Of PortInfo)
             Try
-                Using searcher As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_PnPEntity WHERE ClassGuid=""{4d36e978-e325-11ce-bfc1-08002be10318}""")
+                Using searcher As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_SerialPort")
                     For Each queryObj As ManagementObject In searcher.Get()
                         ports.Add(New PortInfo With {.Name = CStr(If(queryObj("Name"), "")), .Description = CStr(If(queryObj("Description"), ""))})
                     Next
