@@ -9,12 +9,12 @@
 set -u
 here=$(cd "$(dirname "$0")" && pwd)
 port=${TELIT_LINK:-/dev/ttyACM0}
-cmd=start args=(--cells "$here/TelitModule/cells.txt")
+cmd=start cells=$here/TelitModule/cells.txt args=()
 while [ $# -gt 0 ]; do
     case "$1" in
         stop) cmd=stop ;;
         --port) port=$2; shift ;;
-        --cells) args+=(--cells "$(realpath "$2")"); shift ;;
+        --cells) cells=$(realpath "$2"); shift ;;
         --fw|--imei|--model) args+=("$1" "$2"); shift ;;
         *) echo "unknown option $1" >&2; exit 2 ;;
     esac
@@ -24,7 +24,8 @@ run=/tmp/telit-module-$(basename "$port")
 
 stop() {
     for p in "$run/module.pid" "$run/socat.pid"; do
-        [ -f "$p" ] && kill "$(cat "$p")" 2>/dev/null
+        # Only the processes this script started for this link (a stale pid may be another's now).
+        [ -f "$p" ] && grep -qa "$run/module" "/proc/$(cat "$p")/cmdline" 2>/dev/null && kill "$(cat "$p")"
         rm -f "$p"
     done
     [ -L "$port" ] && rm -f "$port"
@@ -35,14 +36,14 @@ stop
 mkdir -p "$run"
 [ "$here/ptyshim.so" -nt "$here/ptyshim.c" ] || gcc -shared -fPIC -O2 -o "$here/ptyshim.so" "$here/ptyshim.c" -ldl || exit 1
 exe=$here/TelitModule/bin/Debug/net48/TelitModule.exe
-[ -f "$exe" ] || dotnet build "$here/TelitModule/TelitModule.vbproj" -nologo -v q >"$run/build.log" || { cat "$run/build.log"; exit 1; }
+[ "$exe" -nt "$here/TelitModule/TelitModule.vb" ] || dotnet build "$here/TelitModule/TelitModule.vbproj" -nologo -v q >"$run/build.log" || { cat "$run/build.log"; exit 1; }
 
 socat pty,raw,echo=0,link="$port" pty,raw,echo=0,link="$run/module" >"$run/socat.log" 2>&1 &
 echo $! >"$run/socat.pid"
 for i in $(seq 50); do [ -e "$port" ] && [ -e "$run/module" ] && break; sleep 0.1; done
 [ -e "$port" ] || { echo "socat made no pty at $port" >&2; cat "$run/socat.log"; exit 1; }
 
-LD_PRELOAD=$here/ptyshim.so nohup mono "$exe" --port "$run/module" "${args[@]}" >"$run/module.log" 2>&1 &
+LD_PRELOAD=$here/ptyshim.so nohup mono "$exe" --port "$run/module" --cells "$cells" "${args[@]}" >"$run/module.log" 2>&1 &
 echo $! >"$run/module.pid"
 sleep 1
 kill -0 "$(cat "$run/module.pid")" 2>/dev/null || { cat "$run/module.log"; exit 1; }

@@ -1,0 +1,40 @@
+Imports System.Windows.Forms
+
+' The module found and read through the program's own code, against the Telit module stand-in
+' that .ci/run starts with its defaults (stubs/start-module.sh; the runner has stubs/ptyshim.so
+' preloaded so SerialPort opens the pty).
+Public Class ModuleTests
+
+    <Fact>
+    Public Sub ConnectTelitModuleAction_ReadsImeiModelAndFirmwareFromTheModule()
+        Dim f As fMain = Ui.Run(Function() MireLin.My.MyProject.Forms.fMain)
+        Config.imei = 0
+        Config.telitModule = ""
+        Config.telitFw = ""
+
+        ' TelitScanner then SetTelitModule, off the UI thread as fWaiting runs them.
+        f.ConnectTelitModuleAction()
+
+        Assert.StartsWith("/dev/tty", Config.srPort)
+        Assert.Equal(356938035643809L, Config.imei)
+        Assert.Equal("LE910C1-EU", Config.telitModule)
+        Assert.Equal("25.30.226-P0F.225000", Config.telitFw)
+    End Sub
+
+    <Fact>
+    Public Sub CheckFirmwareUpdate_OffersOnlyAPackageNewerThanTheModule()
+        Ui.Run(Function() MireLin.My.MyProject.Forms.fMain)
+        Dim before = Ui.Dialogs.Count
+        Ui.OnDialog = Function(d) DialogResult.No
+        Try
+            ' src/firmware holds 25.30.226: the module's own version is no offer, an older one is.
+            Ui.Run(Sub() Call New BriribexAutoUpdate().CheckFirmwareUpdate("25.30.226-P0F.225000"))
+            Assert.Equal(before, Ui.Dialogs.Count)
+            Ui.Run(Sub() Call New BriribexAutoUpdate().CheckFirmwareUpdate("25.30.225-P0F.225000"))
+            Assert.Equal(before + 1, Ui.Dialogs.Count)
+        Finally
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+        End Try
+    End Sub
+
+End Class
