@@ -23,7 +23,7 @@ Public Class ModuleTests
 
     <Fact>
     Public Sub CheckFirmwareUpdate_OffersOnlyAPackageNewerThanTheModule()
-        Ui.Run(Function() MireLin.My.MyProject.Forms.fMain)
+        fCheckAndSetRESXCulture()
         Dim before = Ui.Dialogs.Count
         Ui.OnDialog = Function(d) DialogResult.No
         Try
