@@ -5,7 +5,7 @@
 # stand-in when missing.
 #   stubs/start-module.sh [--cells FILE] [--fw VERSION] [--imei N] [--model M] [--port /dev/ttyACMn]
 #   stubs/start-module.sh stop [--port /dev/ttyACMn]
-# The program then runs with LD_PRELOAD=$(pwd)/stubs/ptyshim.so.
+# TELIT_LINK sets the default --port. The program then runs with LD_PRELOAD=$(pwd)/stubs/ptyshim.so.
 set -u
 here=$(cd "$(dirname "$0")" && pwd)
 port=${TELIT_LINK:-/dev/ttyACM0}

@@ -6,6 +6,8 @@
 ' cells of the cells file (one cell a line, in the module's survey format).
 ' Usage: TelitModule.exe --port PATH --cells FILE [--imei N] [--model M] [--fw VERSION]
 ' (or the environment TELIT_PORT, TELIT_CELLS, TELIT_IMEI, TELIT_MODEL, TELIT_FW).
+' A band search (AT#CSURV=start,stop) answers the cells of one radio type, the one AT+WS46 last
+' chose alone (LTE while it names several, as the program's AT+WS46=25 does).
 Imports System.IO.Ports
 
 Module TelitModule
@@ -16,8 +18,7 @@ Module TelitModule
     Private firmware As String = Setting("fw", "25.30.226-P0F.225000")
     Private cellsFile As String = Setting("cells", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "cells.txt"))
     Private testMode As Integer = 0
-    ' The radio a band search (AT#CSURV=start,stop) looks at, as set by AT+WS46: 12 GSM, 22 UMTS,
-    ' 28 LTE; the modes with several radios keep the last single one (LTE at start).
+    ' AT+WS46: 12 GSM, 22 UMTS, 28 LTE; the modes with several radios keep the last single one.
     Private bandRadio As String = "EARFCN"
 
     Private Function Setting(name As String, dflt As String) As String
