@@ -83,8 +83,14 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim text = If(args.Text, "")
             If text <> tipText Then
                 tipText = text
-                tip.SetToolTip(Me, text)
+                If text = "" Then tip.Hide(Me) Else tip.Show(text, Me, e.X + 12, e.Y + 18)
             End If
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(e As EventArgs)
+            MyBase.OnMouseLeave(e)
+            tipText = ""
+            tip.Hide(Me)
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -229,12 +235,12 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim ca = Area, ax = ca.AxisX, ay = ca.AxisY
             Fill(g, BackColor, b)
             Fill(g, ca.BackColor, f.Plot)
-            Using sf As New StringFormat With {.LineAlignment = StringAlignment.Center}
+            Using sf As New StringFormat(StringFormatFlags.NoClip) With {.LineAlignment = StringAlignment.Center}
                 For Each t In f.Titles
                     Fill(g, t.Key.BackColor, t.Value)
                     sf.Alignment = Align(t.Key.Alignment)
                     Using br As New SolidBrush(t.Key.ForeColor)
-                        g.DrawString(t.Key.Text, t.Key.Font, br, t.Value, sf)
+                        g.DrawString(t.Key.Text, t.Key.Font, br, RectangleF.Inflate(t.Value, -3, 0), sf)
                     End Using
                 Next
             End Using
@@ -251,10 +257,17 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End If
 
             For Each bar In f.Bars
-                Dim pt = bar.Series.Points(bar.Index)
-                Using br As New SolidBrush(If(pt.Color.IsEmpty, Color.SteelBlue, pt.Color))
-                    g.FillRectangle(br, bar.Rect)
-                End Using
+                Dim pt = bar.Series.Points(bar.Index), r = bar.Rect
+                Dim c = If(pt.Color.IsEmpty, Color.SteelBlue, pt.Color)
+                If pt.BackGradientStyle = GradientStyle.None OrElse pt.BackSecondaryColor.IsEmpty OrElse r.Width < 1 OrElse r.Height < 1 Then
+                    Using br As New SolidBrush(c)
+                        g.FillRectangle(br, r)
+                    End Using
+                Else
+                    Using br As New LinearGradientBrush(r, c, pt.BackSecondaryColor, If(pt.BackGradientStyle = GradientStyle.LeftRight, 0.0F, 90.0F))
+                        g.FillRectangle(br, r)
+                    End Using
+                End If
             Next
 
             Using pen As New Pen(ay.LineColor)
