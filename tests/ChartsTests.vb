@@ -49,9 +49,9 @@ Public Class ChartsTests
                    Next
                    Assert.Contains(hits, Function(h) h.ChartElementType = ChartElementType.Title)
                    Assert.Contains(hits, Function(h) h.ChartElementType = ChartElementType.Nothing AndAlso h.PointIndex = -1)
-                   For i = 0 To 1
-                       Dim hit = hits.First(Function(h) h.ChartElementType = ChartElementType.DataPoint AndAlso h.PointIndex = i)
-                       Assert.Same(p800(i), hit.Object)
+                   For Each i In {0, 1}
+                       Dim k = i
+                       Assert.Same(p800(k), hits.First(Function(h) h.ChartElementType = ChartElementType.DataPoint AndAlso h.PointIndex = k).Object)
                    Next
                    Assert.Equal(ChartElementType.Title, f.chart800.HitTest(f.chart800.Width \ 2, 2).ChartElementType)
 

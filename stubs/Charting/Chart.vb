@@ -25,7 +25,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
         Private ReadOnly tip As New ToolTip
         Private tipText As String = ""
-        Private arranging As Boolean
+        Private quiet As Boolean
 
         Public Sub New()
             SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
@@ -50,9 +50,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         End Sub
 
         ''' <summary>Asks for a repaint after a collection change or a lookup by name (how the program
-        ''' reaches an element to change it); not while the chart raises Customize.</summary>
+        ''' reaches an element to change it); not while the chart raises its own events.</summary>
         Friend Sub Changed()
-            If Not arranging Then Invalidate()
+            If Not quiet Then Invalidate()
         End Sub
 
         Public Function HitTest(x As Integer, y As Integer) As HitTestResult
@@ -79,7 +79,12 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
             MyBase.OnMouseMove(e)
             Dim args As New ToolTipEventArgs(e.X, e.Y, "", HitTest(e.X, e.Y))
-            RaiseEvent GetToolTipText(Me, args)
+            quiet = True
+            Try
+                RaiseEvent GetToolTipText(Me, args)
+            Finally
+                quiet = False
+            End Try
             Dim text = If(args.Text, "")
             If text <> tipText Then
                 tipText = text
@@ -145,12 +150,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     top += h
                 End If
             Next
-            f.Area = b
-            If Not ca.Position.Auto Then
-                Dim p = ca.Position
-                f.Area = RectangleF.FromLTRB(b.Left + b.Width * Pct(p.X), b.Top + b.Height * Pct(p.Y),
-                                             b.Left + b.Width * Pct(p.X + p.Width), b.Top + b.Height * Pct(p.Y + p.Height))
-            End If
+            Dim p = ca.Position
+            f.Area = RectangleF.FromLTRB(b.Left + b.Width * Pct(p.X), b.Top + b.Height * Pct(p.Y),
+                                         b.Left + b.Width * Pct(p.X + p.Width), b.Top + b.Height * Pct(p.Y + p.Height))
             f.Area = RectangleF.FromLTRB(f.Area.Left, Math.Max(f.Area.Top, top), f.Area.Right, Math.Max(Math.Max(f.Area.Top, top), Math.Min(f.Area.Bottom, bottom)))
 
             ' Value scale and its labels, made afresh and handed to Customize before they are measured.
@@ -169,11 +171,11 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Dim v = Math.Round(f.Min + i * f.Step, 6)
                 ay.CustomLabels.Add(New CustomLabel With {.Text = v.ToString(), .Value = v})
             Next
-            arranging = True
+            quiet = True
             Try
                 RaiseEvent Customize(Me, EventArgs.Empty)
             Finally
-                arranging = False
+                quiet = False
             End Try
 
             ' Margins for the value labels and the points' axis labels.

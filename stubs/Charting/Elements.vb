@@ -120,42 +120,12 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property Position As New ElementPosition
     End Class
 
-    ''' <summary>Place of a chart area in percent of the chart; Auto until a value is set.</summary>
+    ''' <summary>Place of a chart area in percent of the chart (the whole chart until set).</summary>
     Public Class ElementPosition
-        Private ReadOnly v() As Single = {0, 0, 100, 100}
-        Public Property Auto As Boolean = True
         Public Property X As Single
-            Get
-                Return v(0)
-            End Get
-            Set(value As Single)
-                v(0) = value : Auto = False
-            End Set
-        End Property
         Public Property Y As Single
-            Get
-                Return v(1)
-            End Get
-            Set(value As Single)
-                v(1) = value : Auto = False
-            End Set
-        End Property
-        Public Property Width As Single
-            Get
-                Return v(2)
-            End Get
-            Set(value As Single)
-                v(2) = value : Auto = False
-            End Set
-        End Property
-        Public Property Height As Single
-            Get
-                Return v(3)
-            End Get
-            Set(value As Single)
-                v(3) = value : Auto = False
-            End Set
-        End Property
+        Public Property Width As Single = 100
+        Public Property Height As Single = 100
     End Class
 
     ''' <summary>Minimum, Maximum and intervals are NaN until set (automatic).</summary>
