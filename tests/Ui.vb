@@ -80,6 +80,15 @@ Public Module Ui
         uiThread.IsBackground = True
         uiThread.Start()
         ready.WaitOne()
+        ' The forms are disposed on their own thread before the runner exits: left to the
+        ' finalizers, Mono's toolstrip text boxes fail in GDI+ at shutdown.
+        AddHandler AppDomain.CurrentDomain.ProcessExit,
+            Sub() pump.Invoke(New Action(Sub()
+                                             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                 f.Dispose()
+                                             Next
+                                             Application.ExitThread()
+                                         End Sub))
     End Sub
 
     Private Sub AnswerDialogs(sender As Object, e As EventArgs)
