@@ -538,8 +538,8 @@ Partial Public Class fMain
         tssMakePDF.ToolTipText = rsstrings.GetString("cTssWPDF")
         tssChangeHeader.ToolTipText = rsstrings.GetString("cTssChangeHeader")
 
-        InitializeAllGraph()
         ClearAllGraphs()
+        InitializeAllGraph()
 
 
         'Check AutoUpdate
