@@ -388,18 +388,18 @@ Partial Public Class functions
             tempDataSet.ReadXml(reader, XmlReadMode.ReadSchema)
             reader.Close()
 
-            dsProject.Clear()
-            dsProject = tempDataSet.Copy()
-
             ' The file must hold at least one DataUser row; without it this throws and the catch
             ' reports a corrupted file.
-            InfosDataCfg.ScanDate = dsProject.Tables("DataUser").Rows(0)("ScanDate")
-            InfosDataCfg.ModuleFirmware = dsProject.Tables("DataUser").Rows(0)("ModuleFirmware")
-            InfosDataCfg.ModuleType = dsProject.Tables("DataUser").Rows(0)("ModuleType")
-            InfosDataCfg.ModuleIMEI = dsProject.Tables("DataUser").Rows(0)("ModuleIMEI")
+            InfosDataCfg.ScanDate = tempDataSet.Tables("DataUser").Rows(0)("ScanDate")
+            InfosDataCfg.ModuleFirmware = tempDataSet.Tables("DataUser").Rows(0)("ModuleFirmware")
+            InfosDataCfg.ModuleType = tempDataSet.Tables("DataUser").Rows(0)("ModuleType")
+            InfosDataCfg.ModuleIMEI = tempDataSet.Tables("DataUser").Rows(0)("ModuleIMEI")
 
-            InfosDataCfg.ExtraInfosUFromFile = dsProject.Tables("DataUser").Rows(0)("ExtraInfosU")
-            InfosDataCfg.ExtraInfosFCFromFile = dsProject.Tables("DataUser").Rows(0)("ExtraInfosFC")
+            InfosDataCfg.ExtraInfosUFromFile = tempDataSet.Tables("DataUser").Rows(0)("ExtraInfosU")
+            InfosDataCfg.ExtraInfosFCFromFile = tempDataSet.Tables("DataUser").Rows(0)("ExtraInfosFC")
+
+            dsProject.Clear()
+            dsProject = tempDataSet.Copy()
 
             Config.OpenedFileName = value
 
