@@ -628,8 +628,8 @@ Partial Public Class fMain
         Dim MyDialog As New fAskSaveScan
         Dim DialogResult As DialogResult = DialogResult.Cancel
 
-        ' Without Bit2 the app may exit at once with no save prompt.
-        If (Config.SoftwareStatus And BitMode.Bit2) = BitMode.Bit2 Then
+        ' Without Bit3 (has data) the app may exit at once with no save prompt.
+        If (Config.SoftwareStatus And BitMode.Bit3) = BitMode.Bit3 Then
 
             MyDialog.IsExit = True
             DialogResult = MyDialog.ShowDialog()
