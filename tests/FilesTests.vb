@@ -24,9 +24,11 @@ Public Class FilesTests
         Ui.Run(Sub() Config.ShowFileInfo = False)
     End Sub
 
-    ' What GoScan's worker hands over when a survey ends: the program completes the scan from it.
+    ' What GoScan clears before a scan and its worker hands over when the survey ends: the program
+    ' completes the scan from it.
     Private Sub Scan()
         Ui.Run(Sub()
+                   ClearAllGraphs()
                    fObj = New ListCom With {.lList = Cells.ToList(), .cmStatus = False}
                    GetType(fMain).GetMethod("bkgWorker_RunWorkerCompleted", BindingFlags.NonPublic Or BindingFlags.Instance) _
                        .Invoke(main, {main.bkgWorker, New RunWorkerCompletedEventArgs(Nothing, Nothing, False)})
@@ -70,5 +72,154 @@ Public Class FilesTests
         Return Ui.Run(Function() dsProject.Tables("DataGraphic").Rows.Cast(Of DataRow) _
                           .Select(Function(r) String.Join("|", r.ItemArray)).ToList())
     End Function
+
+    Private Shared Sub AssertBarsInTheirBands(f As fMain)
+        Dim charts = {f.chart700, f.chart800, f.chart900, f.chart1800, f.chart2100, f.chart2600}
+        Assert.Equal({"773.00", "806.00", "944.60", "1842.8", "2140.0", "2655.0"},
+                     charts.Select(Function(c) c.Series("data").Points.Single().AxisLabel))
+    End Sub
+
+    <Fact>
+    Public Sub OpenScan_FromMenuAndToolbar_FillsBandChartsTreeAndTitle()
+        Dim file = SavedScan()
+        For Each item In {Function() main.miFileOpen, Function() CType(main.tssFileOpen, ToolStripItem)}
+            Ui.Run(Sub()
+                       InitProjectData()
+                       ClearAllGraphs()
+                   End Sub)
+            Click(item, FileDialogAnswer(file))
+            Ui.Run(Sub()
+                       AssertBarsInTheirBands(main)
+                       Dim services = main.tvListOfOptions.Nodes(0).Nodes("services").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text)
+                       Assert.Equal({"TIM", "Vodafone", "WINDTRE"}, services.Skip(1).OrderBy(Function(t) t))
+                       Assert.EndsWith("scan.xml", main.Text)
+                       ' Data from a file: export and print, no save.
+                       Assert.True(main.miExportData.Enabled)
+                       Assert.False(main.miFileSave.Enabled)
+                   End Sub)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub OpenScan_AsFirstArgument_ShowsFileInfo()
+        Ui.Run(Sub()
+                   ' Customer (header editor order) and installer (Options order), as the program stores them.
+                   clRegKey.UpdateKey("cKeyF", Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Via Roma 1|Roma|Rossi Srl|m@r.it|more|Mario|06123||00100")))
+                   clRegKey.UpdateKey("cKeyU", Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Via Po 2|Torino|Acme|l@a.it|Luca|011|Bianchi|10100|www|")))
+               End Sub)
+        Dim file = SavedScan()
+        Dim shown As String() = Nothing
+        Ui.OnDialog = Function(f)
+                          Dim info = TryCast(f, fShowInfosFromLoaded)
+                          If info IsNot Nothing Then shown = {info.lFileNameDetail.Text, info.lFileNameSizeDetail.Text, info.lFileNameCreatedDetail.Text, info.lFinalCustomerDetail.Text, info.lOperatorFullNameDetail.Text}
+                          Return DialogResult.Cancel
+                      End Function
+        Try
+            Ui.Run(Sub()
+                       InitProjectData()
+                       ClearAllGraphs()
+                       Config.ShowFileInfo = True
+                       ' What fMain_Load does with the first command-line argument.
+                       main.OpenFileData(file)
+                       Config.ShowFileInfo = False
+                       AssertBarsInTheirBands(main)
+                   End Sub)
+        Finally
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+        End Try
+        Dim fi As New FileInfo(file)
+        Assert.EndsWith("scan.xml", shown(0))
+        Assert.Equal({fi.Length & " Bytes", fi.CreationTime.ToString(), "Mario", "Luca,Bianchi,Acme"}, shown.Skip(1))
+    End Sub
+
+    <Fact>
+    Public Sub SaveScan_FromToolbar_OpensAgainWithSameRows()
+        Scan()
+        Dim scanned = Rows()
+        Dim file = Path.Combine(dir, "saved.xml")
+        Click(Function() main.tssSaveAs, FileDialogAnswer(file))
+        Ui.Run(Sub()
+                   InitProjectData()
+                   ClearAllGraphs()
+                   main.OpenFileData(file)
+               End Sub)
+        Assert.Equal(6, scanned.Count)
+        Assert.Equal(scanned, Rows())
+    End Sub
+
+    <Fact>
+    Public Sub ExportCsv_FromMenuAndToolbar_WritesEveryRowUnderItsBand()
+        Scan()
+        Dim csv = Path.Combine(dir, "scan.csv"), csv2 = Path.Combine(dir, "scan2.csv")
+        Click(Function() main.miExportData, FileDialogAnswer(csv))
+        Click(Function() main.tssMakeExcel, FileDialogAnswer(csv2))
+        ' A title line per band, the column header, then the band's rows (frequency first).
+        Dim sections = File.ReadAllText(csv).Split({vbCrLf & vbCrLf}, StringSplitOptions.None).Skip(1) _
+            .Select(Function(s) s.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)).ToList()
+        Dim titles = Ui.Run(Function() {"c700MHZ", "c800MHZ", "c900MHZ", "c1800MHZ", "c2100MHZ", "c2600MHZ"}.Select(Function(k) rsstrings.GetString(k)).ToList())
+        Assert.Equal(titles, sections.Select(Function(s) s(0)))
+        Assert.Equal({"773", "806", "944.6", "1842.8", "2140", "2655"}, sections.Select(Function(s) s.Skip(2).Single().Split(";"c)(0).Replace(",", ".")))
+        Assert.Equal("944,6;48;TIM;GSM;-52;33281;3648".Replace(",", Config.DecimalSeparator), String.Join(";", sections(2)(2).Split(";"c).Take(7)))
+        Assert.Equal(File.ReadAllText(csv), File.ReadAllText(csv2))
+    End Sub
+
+    <Fact>
+    Public Sub Exit_WithScannedData_AsksAndDoesWhatTheAnswerSays()
+        Scan()
+        ' The module unplugged after the scan: the scan is still unsaved.
+        Ui.Run(Sub() Config.SoftwareStatus = SetBitOff(Config.SoftwareStatus, BitMode.Bit2))
+        Dim asked = Function() Ui.Dialogs.Where(Function(d) d.StartsWith(Ui.Run(Function() rsstrings.GetString("fAskSaveScan")) & ":")).Count()
+        Dim count = asked()
+        ' Cancel, from the menu and from the window's close box: the program stays, with its scan.
+        Click(Function() main.miExit)
+        Ui.Run(Sub() main.Close())
+        Assert.Equal(count + 2, asked())
+        Assert.True(Ui.Run(Function() main.Visible))
+        Assert.Equal(6, Rows().Count)
+
+        Dim file = Path.Combine(dir, "atexit.xml")
+        Ui.OnDialog = FileDialogAnswer(file, DialogResult.Yes)
+        Try
+            Assert.True(Ui.Run(Function() main.MakeTerminate()))
+            Assert.True(IO.File.Exists(file))
+            Scan()
+            IO.File.Delete(file)
+            Ui.OnDialog = FileDialogAnswer(file, DialogResult.No)
+            Assert.True(Ui.Run(Function() main.MakeTerminate()))
+            Assert.False(IO.File.Exists(file))
+            Assert.Equal(0, Ui.Run(Function() main.chart800.Series.Count))
+        Finally
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+        End Try
+        Assert.Equal(count + 4, asked())
+    End Sub
+
+    <Fact>
+    Public Sub OpenFile_NotAScan_ShowsDamagedMessageAndChangesNothing()
+        Scan()
+        Dim scanned = Rows()
+        Dim title = Ui.Run(Function() main.Text)
+        Dim text = Path.Combine(dir, "notes.xml")
+        File.WriteAllText(text, "not a scan")
+        ' Well-formed XML that is not a scan: the program's own band table.
+        ' Mono's message box keeps its text in a field (it draws it, no label holds it).
+        Dim messages As New List(Of String)
+        Ui.OnDialog = Function(f)
+                          messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f)))
+                          Return DialogResult.OK
+                      End Function
+        Try
+            For Each notScan In {text, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "graphics.xml")}
+                messages.Clear()
+                Ui.Run(Sub() main.OpenFileData(notScan))
+                Assert.Equal({Ui.Run(Function() rsstrings.GetString("cCorruptedFile"))}, messages)
+                Assert.Equal(scanned, Rows())
+                Assert.Equal(title, Ui.Run(Function() main.Text))
+                Ui.Run(Sub() AssertBarsInTheirBands(main))
+            Next
+        Finally
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+        End Try
+    End Sub
 
 End Class
