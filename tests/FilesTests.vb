@@ -93,6 +93,10 @@ Public Class FilesTests
                        Dim services = main.tvListOfOptions.Nodes(0).Nodes("services").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text)
                        Assert.Equal({"TIM", "Vodafone", "WINDTRE"}, services.Skip(1).OrderBy(Function(t) t))
                        Assert.EndsWith("scan.xml", main.Text)
+                       ' The tree draws (its group nodes go through user32's SendMessage).
+                       Using bmp As New Drawing.Bitmap(main.tvListOfOptions.Width, main.tvListOfOptions.Height)
+                           main.tvListOfOptions.DrawToBitmap(bmp, New Drawing.Rectangle(Drawing.Point.Empty, bmp.Size))
+                       End Using
                        ' Data from a file: export and print, no save.
                        Assert.True(main.miExportData.Enabled)
                        Assert.False(main.miFileSave.Enabled)
