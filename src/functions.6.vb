@@ -217,6 +217,8 @@ Partial Public Class functions
             cellid = 0
             cellstatus = ""
             tac = 0
+            rsrp = "none"
+            rsrq = "none"
             Dim list As String() = item.Split(" ")
             service = UCase(list.ElementAt(i))
             ' An empty second token, as with two spaces in a row, gives channel 0.
