@@ -163,7 +163,8 @@ Public Class FilesTests
         Dim titles = Ui.Run(Function() {"c700MHZ", "c800MHZ", "c900MHZ", "c1800MHZ", "c2100MHZ", "c2600MHZ"}.Select(Function(k) rsstrings.GetString(k)).ToList())
         Assert.Equal(titles, sections.Select(Function(s) s(0)))
         Assert.Equal({"773", "806", "944.6", "1842.8", "2140", "2655"}, sections.Select(Function(s) s.Skip(2).Single().Split(";"c)(0).Replace(",", ".")))
-        Assert.Equal("944,6;48;TIM;GSM;-52;33281;3648".Replace(",", Config.DecimalSeparator), String.Join(";", sections(2)(2).Split(";"c).Take(7)))
+        ' A GSM cell has no RSRP/RSRQ: it does not take the LTE cell's before it.
+        Assert.Equal("944,6;48;TIM;GSM;-52;33281;3648;none;none".Replace(",", Config.DecimalSeparator), sections(2)(2))
         Assert.Equal(File.ReadAllText(csv), File.ReadAllText(csv2))
     End Sub
 
