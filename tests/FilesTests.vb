@@ -206,7 +206,6 @@ Public Class FilesTests
         Dim title = Ui.Run(Function() main.Text)
         Dim text = Path.Combine(dir, "notes.xml")
         File.WriteAllText(text, "not a scan")
-        ' Well-formed XML that is not a scan: the program's own band table.
         ' Mono's message box keeps its text in a field (it draws it, no label holds it).
         Dim messages As New List(Of String)
         Ui.OnDialog = Function(f)
@@ -214,6 +213,7 @@ Public Class FilesTests
                           Return DialogResult.OK
                       End Function
         Try
+            ' A text file, and well-formed XML that is not a scan (the program's own band table).
             For Each notScan In {text, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "graphics.xml")}
                 messages.Clear()
                 Ui.Run(Sub() main.OpenFileData(notScan))
