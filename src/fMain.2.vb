@@ -780,7 +780,7 @@ Partial Public Class fMain
 
         End If
 
-        ' Bit2 follows modem presence; MakeTerminate offers to save only while Bit2 is set.
+        ' Bit2 follows modem presence (MakeTerminate's save prompt follows Bit3, has data).
         If Config.IsModemConnected Then
             Config.SoftwareStatus = SetBitOn(Config.SoftwareStatus, BitMode.Bit2)
         Else
