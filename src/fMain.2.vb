@@ -628,8 +628,8 @@ Partial Public Class fMain
         Dim MyDialog As New fAskSaveScan
         Dim DialogResult As DialogResult = DialogResult.Cancel
 
-        ' Without Bit3 (has data) the app may exit at once with no save prompt.
-        If (Config.SoftwareStatus And BitMode.Bit3) = BitMode.Bit3 Then
+        ' Without Bit2 the app may exit at once with no save prompt.
+        If (Config.SoftwareStatus And BitMode.Bit2) = BitMode.Bit2 Then
 
             MyDialog.IsExit = True
             DialogResult = MyDialog.ShowDialog()
@@ -780,7 +780,7 @@ Partial Public Class fMain
 
         End If
 
-        ' Bit2 follows modem presence (MakeTerminate's save prompt follows Bit3, has data).
+        ' Bit2 follows modem presence; MakeTerminate offers to save only while Bit2 is set.
         If Config.IsModemConnected Then
             Config.SoftwareStatus = SetBitOn(Config.SoftwareStatus, BitMode.Bit2)
         Else

@@ -170,9 +170,11 @@ Public Class FilesTests
 
     <Fact>
     Public Sub Exit_WithScannedData_AsksAndDoesWhatTheAnswerSays()
+        ' The start's module check is over: it sets the module bit from what it found.
+        Assert.True(Ui.WaitFor(Function() Not main.tCheckTelit.Enabled))
         Scan()
-        ' The module unplugged after the scan: the scan is still unsaved.
-        Ui.Run(Sub() Config.SoftwareStatus = SetBitOff(Config.SoftwareStatus, BitMode.Bit2))
+        ' The module that made the scan is connected: MakeTerminate offers to save only then.
+        Ui.Run(Sub() Config.SoftwareStatus = SetBitOn(Config.SoftwareStatus, BitMode.Bit2))
         Dim asked = Function() Ui.Dialogs.Where(Function(d) d.StartsWith(Ui.Run(Function() rsstrings.GetString("fAskSaveScan")) & ":")).Count()
         Dim count = asked()
         ' Cancel, from the menu and from the window's close box: the program stays, with its scan.
