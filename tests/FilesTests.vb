@@ -170,8 +170,6 @@ Public Class FilesTests
 
     <Fact>
     Public Sub Exit_WithScannedData_AsksAndDoesWhatTheAnswerSays()
-        ' The start's module check is over: it sets the module bit from what it found.
-        Assert.True(Ui.WaitFor(Function() Not main.tCheckTelit.Enabled))
         Scan()
         ' The module that made the scan is connected: MakeTerminate offers to save only then.
         Ui.Run(Sub() Config.SoftwareStatus = SetBitOn(Config.SoftwareStatus, BitMode.Bit2))

@@ -54,13 +54,17 @@ Public Module Ui
 
     ''' <summary>The program's main window, shown once (Load, HandleCreated and Shown run).</summary>
     Public Function ShowMain() As fMain
-        Return Run(Function()
-                       ' Not a first start: the first-start Options dialog would open otherwise.
-                       clRegKey.UpdateKey("First installation", False)
-                       Dim f As fMain = MireLin.My.MyProject.Forms.fMain
-                       If Not f.Visible Then f.Show()
-                       Return f
-                   End Function)
+        Dim main = Run(Function()
+                           ' Not a first start: the first-start Options dialog would open otherwise.
+                           clRegKey.UpdateKey("First installation", False)
+                           Dim f As fMain = MireLin.My.MyProject.Forms.fMain
+                           If Not f.Visible Then f.Show()
+                           Return f
+                       End Function)
+        ' The start's module check (first timer tick, fWaiting while it connects) is over: while
+        ' fWaiting is up the window takes no clicks.
+        WaitFor(Function() Not main.tCheckTelit.Enabled AndAlso Not Application.OpenForms.OfType(Of fWaiting).Any())
+        Return main
     End Function
 
     Private Sub Start()
