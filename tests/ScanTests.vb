@@ -11,9 +11,6 @@ Public Class ScanTests
     ' stubs/TelitModule/cells.txt: its cells of 700 … 2600 MHz, all of them and the LTE ones.
     Private Shared ReadOnly CellsPerBand As Integer() = {2, 3, 6, 4, 4, 2}
     Private Shared ReadOnly LteCellsPerBand As Integer() = {2, 3, 2, 3, 2, 2}
-    ' Band by band the module answers as in one radio mode (LTE): earfcn 100 lies in the rows
-    ' 1-124 and 0-599 of bands.xml, so it is reported for both.
-    Private Shared ReadOnly BandModeBarsPerBand As Integer() = {2, 3, 2, 3, 3, 2}
     ' services/italy.xml
     Private Shared ReadOnly OperatorColour As New Dictionary(Of Integer, Integer) From {
         {22201, -16759136}, {22210, -1703936}, {22250, -8388480}, {22288, -34816}}
@@ -73,7 +70,8 @@ Public Class ScanTests
             Config.FullScanMode = mode
         End Try
 
-        Dim expected = If(fullScanMode, CellsPerBand, BandModeBarsPerBand)
+        ' Band by band the stand-in answers as a module in one radio mode: its LTE cells.
+        Dim expected = If(fullScanMode, CellsPerBand, LteCellsPerBand)
         Ui.Run(Sub()
                    Assert.True(CheckBitStatus(Config.SoftwareStatus, BitMode.Bit3) AndAlso CheckBitStatus(Config.SoftwareStatus, BitMode.Bit5))
                    For band = 0 To 5
