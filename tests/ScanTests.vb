@@ -19,22 +19,22 @@ Public Class ScanTests
         Return {f.chart700, f.chart800, f.chart900, f.chart1800, f.chart2100, f.chart2600}
     End Function
 
-    ''' <summary>fMain shown with the module connected (as the program connects it at start).</summary>
+    ''' <summary>fMain shown with the module connected: at start, or (other tests clear the status)
+    ''' by the module check a device arrival starts.</summary>
     Private Shared Function MainConnected() As fMain
         Dim f = Ui.ShowMain()
+        Ui.Run(Sub() If Not CheckBitStatus(Config.SoftwareStatus, BitMode.Bit2) Then f.tCheckTelit.Enabled = True)
         Assert.True(Ui.WaitFor(Function() Not f.tCheckTelit.Enabled AndAlso CheckBitStatus(Config.SoftwareStatus, BitMode.Bit2)))
         Return f
     End Function
 
     ''' <summary>What GoScan starts once the licence check has passed and "No" was answered to saving
-    ''' the buffer; then waits for the worker to end.</summary>
+    ''' the buffer (other tests leave bars without the "has data" bit); then waits for the worker.</summary>
     Private Shared Sub Scan(f As fMain, Optional stopAtOnce As Boolean = False)
         Ui.Run(Sub()
-                   If (Config.SoftwareStatus And 4) = 4 Then
-                       If Config.GraphZoomed <> 0 Then f.RestoreFullGraphics()
-                       ClearAllGraphs()
-                       Config.MoreStrongerSignal = -120
-                   End If
+                   If Config.GraphZoomed <> 0 Then f.RestoreFullGraphics()
+                   ClearAllGraphs()
+                   Config.MoreStrongerSignal = -120
                    MakeModuleSettingForSearch()
                    f.tsProgressBar.Text = "Start"
                    ProgressSearch = 1
@@ -184,6 +184,38 @@ Public Class ScanTests
                    f.chkMK1.Checked = False
                    Assert.All(Charts(f), Sub(c) Assert.False(c.Annotations("marker-1").Visible))
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BarClick_WholeBand_ShowsTheModulesAnswerForThatBand()
+        Dim f = MainConnected()
+        Scan(f)
+        Dim drawn As New List(Of Integer)
+        Ui.OnDialog = Function(d)
+                          Dim choice = TryCast(d, fScan)
+                          If choice IsNot Nothing Then
+                              choice.btnMakeScanBand.PerformClick()
+                              Return DialogResult.None
+                          End If
+                          If Not TypeOf d Is fScanGraphics Then Return DialogResult.Cancel
+                          ' Open while its survey runs (fWaiting); then it shows what came back.
+                          If Application.OpenForms.OfType(Of fWaiting).Any() OrElse fScanGraphics.ChartScan.Series.Count = 0 Then Return DialogResult.None
+                          drawn.AddRange(fScanGraphics.ChartScan.Series("scan").Points.Select(Function(p) CInt(p.Tag(3))))
+                          Return DialogResult.Cancel
+                      End Function
+        Try
+            Ui.Run(Sub()
+                       Dim c = f.chart800
+                       Dim bar = (From y In Enumerable.Range(0, c.Height) From x In Enumerable.Range(0, c.Width)
+                                  Where c.HitTest(x, y).ChartElementType = ChartElementType.DataPoint Select New Point(x, y)).First()
+                       GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                           Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, bar.X, bar.Y, 0)})
+                   End Sub)
+        Finally
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+        End Try
+        ' The 800 MHz cells of the stand-in: earfcn 6300, 6200 and 6400 in the row 6150-6449.
+        Assert.Equal({1234567, 2210102, 2225001}, drawn.OrderBy(Function(id) id))
     End Sub
 
 End Class
