@@ -165,6 +165,9 @@ Partial Public Class functions
             Dim ret As String
             Dim Response As New List(Of String)
             spModule.ReadTimeout = 5000
+            ' The rest of a stopped survey may still arrive after the worker's discard: dropped
+            ' here, or the reads below would end on its OK.
+            spModule.DiscardInBuffer()
             spModule.WriteLine("AT#TESTMODE?" & vbCr)
             WriteLog(5, "AT#TESTMODE?" & vbNewLine)
             ' Only a line that is exactly "OK" ends the loop. Any other final reply keeps reading

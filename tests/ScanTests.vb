@@ -101,7 +101,8 @@ Public Class ScanTests
                    Assert.False(f.tssStopScan.Enabled)
                    Assert.All(Charts(f), Sub(c) Assert.Empty(c.Series))
                End Sub)
-        ' The module answers the next scan as before.
+        ' The module answers the next scan, started a moment later, as before.
+        Threading.Thread.Sleep(1000)
         Scan(f)
         Ui.Run(Sub() Assert.Equal(CellsPerBand.Sum(), Charts(f).Sum(Function(c) c.Series("data").Points.Count)))
     End Sub
