@@ -177,7 +177,7 @@ Module declarations
         "en-US",
         "fr-FR",
         "it-IT",
-        "de_DE"
+        "de-DE"
     }
     Public Enum GraphPageMode
         full
