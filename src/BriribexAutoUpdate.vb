@@ -188,6 +188,7 @@ Public Class BriribexAutoUpdate
                         End Select
                     End If
                 End While
+                response.Close()
 
 
                 If ConvertVersionToLong(LocalParameter.Version) < ConvertVersionToLong(Serverparameter.Version) Then
