@@ -44,14 +44,14 @@ Public Class SettingsTests
     Public Sub UpdateCheck_OffersANewerServerVersionSaysLatestWhenEqualAndNothingWhenAhead()
         ' The stand-in server says 1.0.0. Yes on the offer ends in the check's own Catch here: Mono's
         ' download dialog throws, and the package holds no setup.exe to run.
+        Assert.Empty(CheckWithLocalVersion("1.0.0", 0, DialogResult.OK))
+        Assert.Empty(CheckWithLocalVersion("1.1.0", 1, DialogResult.OK))
         Dim older = CheckWithLocalVersion("0.9.0", 1, DialogResult.Yes)
         Assert.Equal(1, older.Count)
         Assert.Contains("1.0.0", older(0))
         Assert.Contains("0.9.0", older(0))
-
+        ' The fourth check of the session still gets its answer.
         Assert.Equal({rsstrings.GetString("cSwLastVersion")}, CheckWithLocalVersion("1.0.0", 1, DialogResult.OK))
-        Assert.Empty(CheckWithLocalVersion("1.0.0", 0, DialogResult.OK))
-        Assert.Empty(CheckWithLocalVersion("1.1.0", 1, DialogResult.OK))
     End Sub
 
     <Fact>
