@@ -275,7 +275,10 @@ Public Class fConfig
         ' not in the list gives -1, which leaves nothing selected.
         Me.cmbLanguage.SelectedIndex = Array.IndexOf(culturesAvailable, localcfg.language)
 
-        dgOperators.DataSource = ""
+        dgOperators.DataSource = Nothing
+        ' Mono's grid rebuilds its columns when its window is made (the tab first shown): made here,
+        ' before binding, the column settings below stay.
+        Dim hGrid As IntPtr = dgOperators.Handle
         ' Assign Data
         dtLocal = dtServices.Copy
         ' The primary key on "id" rejects duplicate ids. A rejected commit raises DataError, which
