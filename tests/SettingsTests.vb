@@ -1,9 +1,13 @@
+Imports System.Drawing
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 
 ' The settings jobs as the menus run them: Options, first start, report header, factory
 ' settings, update check, About. The update check asks the stand-in server that .ci/run starts.
 Public Class SettingsTests
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
     Public Sub New()
         clRegKey.CheckSubKey()
@@ -12,12 +16,239 @@ Public Class SettingsTests
 
     ''' <summary>The text of a message box (Mono draws it, no control holds it); else the form's title.</summary>
     Private Shared Function Message(f As Form) As String
-        Dim fi = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Dim fi = f.GetType().GetField("msgbox_text", Flags)
         Return If(fi Is Nothing, f.Text, CStr(fi.GetValue(f)))
     End Function
 
+    ''' <summary>The ColorDialog behind Mono's colour dialog window, or Nothing.</summary>
+    Private Shared Function ColorDialogOf(f As Form) As ColorDialog
+        Dim fi = f.GetType().GetField("owner", Flags)
+        Return If(fi Is Nothing, Nothing, TryCast(fi.GetValue(f), ColorDialog))
+    End Function
+
+    ''' <summary>
+    ''' Runs a job that ends in Application.Restart and tells whether it asked for the restart. Mono's
+    ''' Restart first asks the open windows to close (ApplicationExitCall), which they refuse here,
+    ''' then starts its mono binary with this process's command line: that binary is /bin/true here,
+    ''' so neither the test process ends nor a second test run starts.
+    ''' </summary>
+    Private Shared Function RunRestarting(job As Action) As Boolean
+        Dim asked = False
+        Dim refuse As FormClosingEventHandler = Sub(s, e)
+                                                    If e.CloseReason = CloseReason.ApplicationExitCall Then e.Cancel = True : asked = True
+                                                End Sub
+        Dim locator = GetType(Form).Assembly.GetType("System.MonoToolsLocator").GetField("Mono")
+        Dim mono = locator.GetValue(Nothing)
+        Dim open = Ui.Run(Function() Application.OpenForms.Cast(Of Form).ToList())
+        Ui.Run(Sub() open.ForEach(Sub(f) AddHandler f.FormClosing, refuse))
+        locator.SetValue(Nothing, "/bin/true")
+        Try
+            Ui.Run(job)
+        Finally
+            locator.SetValue(Nothing, mono)
+            Ui.Run(Sub() open.ForEach(Sub(f) RemoveHandler f.FormClosing, refuse))
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+        End Try
+        Return asked
+    End Function
+
+    ''' <summary>The settings a started program holds: a new fMain reads them from the registry.</summary>
+    Private Shared Function SettingsAtStart() As cfg
+        Return Ui.Run(Function()
+                          Dim running = Config
+                          Config = New cfg
+                          Using f As New fMain
+                          End Using
+                          Dim read = Config
+                          Config = running
+                          Return read
+                      End Function)
+    End Function
+
+    <Fact>
+    Public Sub Options_OkStoresEveryTabAndTheRestartedProgramReadsThem()
+        Dim main = Ui.ShowMain()
+        Dim before = Config
+        Dim local = Path.Combine(Config.LocalDataPath, "local.xml")
+        Dim busy = False
+        Ui.OnDialog = Function(f)
+                          Dim cd = ColorDialogOf(f)
+                          If cd IsNot Nothing Then
+                              cd.Color = Color.FromArgb(255, 0, 200, 0)
+                              Return DialogResult.OK
+                          End If
+                          If Not TypeOf f Is fConfig Then Return DialogResult.OK
+                          If busy Then Return DialogResult.None
+                          busy = True
+                          ' Worked from the dialog's own loop, where the colour dialogs it opens get answered.
+                          Dim c = DirectCast(f, fConfig)
+                          c.BeginInvoke(New Action(Sub()
+                          With c
+                              .tabContainer.SelectedTab = .tabGeneral
+                              .cmbLanguage.Focus()
+                              .cmbLanguage.SelectedIndex = Array.IndexOf(culturesAvailable, "de-DE")
+                              .txtLicense.Focus()
+                              .txtLicense.Text = "271828"
+                              .chkContextHelp.Focus()
+                              .chkContextHelp.Checked = False
+                              .tabContainer.SelectedTab = .tabAestetical
+                              .btnBkColor.PerformClick()
+                              .rbVertical.PerformClick()
+                              .rbFromDown.PerformClick()
+                              .tabContainer.SelectedTab = .TabToolTipServiceOpt
+                              .chkBoxTTOpInfos.SetItemChecked(8, True)
+                              .rbtChannelsScan.PerformClick()
+                              .tabContainer.SelectedTab = .tabOperators
+                              ' Double-click on the first operator's colour.
+                              .dgOperators.CurrentCell = .dgOperators(2, 0)
+                              .dgOperators.GetType().GetMethod("OnCellDoubleClick", Flags).Invoke(.dgOperators, {New DataGridViewCellEventArgs(2, 0)})
+                              .tabContainer.SelectedTab = .tabCustomerData
+                              .txName.Text = "Ada"
+                              .btnOk.PerformClick()
+                          End With
+                                                   End Sub))
+                          Return DialogResult.None
+                      End Function
+        Dim recoloured = CStr(dtServices.Rows(0)("id"))
+        Try
+            Assert.True(RunRestarting(Sub() main.miOptions.PerformClick()))
+
+            Dim s = SettingsAtStart()
+            Assert.Equal("de-DE", s.language)
+            Assert.Equal("271828", s.cKeyRegistrationValue)
+            Assert.False(s.ContextHelp)
+            Assert.Equal(Color.FromArgb(255, 0, 200, 0).ToArgb, s.BkgGraphicsColour.ToArgb)
+            Assert.True(s.BarVertical)
+            Assert.True(s.filter_FromDown)
+            Assert.True(s.chkbx_RSRP)
+            Assert.False(s.FullScanMode)
+            Assert.Contains("|Ada|", System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(clRegKey.ReadKey("cKeyU", ""))))
+            ' The recoloured operator comes back from local.xml.
+            Assert.Equal(CStr(Color.FromArgb(255, 0, 200, 0).ToArgb), CStr(dtServices.Select("id='" & recoloured & "'")(0)("color")))
+        Finally
+            Ui.Run(Sub()
+                       Config = before
+                       UpdateRegisty()
+                       clRegKey.UpdateKey("cKeyU", "fHx8fHx8fHx8fA==")
+                       File.Delete(local)
+                       LoadServicesDS()
+                       fCheckAndSetRESXCulture()
+                   End Sub)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Options_RefusesADuplicateOperatorId()
+        Dim main = Ui.ShowMain()
+        Dim refused As String = Nothing
+        Dim busy = False
+        Ui.OnDialog = Function(f)
+                          If Not TypeOf f Is fConfig Then
+                              If refused Is Nothing Then refused = Message(f)
+                              Return DialogResult.OK
+                          End If
+                          If busy Then Return DialogResult.None
+                          busy = True
+                          Dim c = DirectCast(f, fConfig)
+                          c.BeginInvoke(New Action(Sub()
+                                                       c.tabContainer.SelectedTab = c.tabOperators
+                                                       Dim g = c.dgOperators
+                                                       ' The second operator's id typed as the first's, then the row left.
+                                                       g.CurrentCell = g(3, 1)
+                                                       g.BeginEdit(True)
+                                                       g.EditingControl.Text = CStr(g(3, 0).Value)
+                                                       g.EndEdit()
+                                                       g.CurrentCell = g(3, 0)
+                                                       ' Escape, then Cancel.
+                                                       g.CancelEdit()
+                                                       CType(c.BindingContext(g.DataSource), CurrencyManager).CancelCurrentEdit()
+                                                       c.DialogResult = DialogResult.Cancel
+                                                   End Sub))
+                          Return DialogResult.None
+                      End Function
+        Try
+            Ui.Run(Sub() main.miOptions.PerformClick())
+        Finally
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+        End Try
+        Assert.Equal(rsstrings.GetString("cMCCMNCUnique"), refused)
+    End Sub
+
+    <Fact>
+    Public Sub FirstStart_OpensOptionsStoresThemAndTheNextStartGoesStraightToTheWindow()
+        Dim main = Ui.ShowMain()
+        Dim shown = main.GetType().GetMethod("fMain_Shown", Flags)
+        Dim pages As New List(Of String)
+        Dim restartMessage As String = Nothing
+        Ui.OnDialog = Function(f)
+                          Dim c = TryCast(f, fConfig)
+                          If c Is Nothing Then
+                              restartMessage = Message(f)
+                              Return DialogResult.OK
+                          End If
+                          pages.Add(String.Join(",", c.tabContainer.TabPages.Cast(Of TabPage).Select(Function(p) p.Name)) & ">" & c.tabContainer.SelectedTab.Name)
+                          ' Next, then OK on the user's data.
+                          If pages.Count = 1 Then c.txtLicense.Focus() : c.txtLicense.Text = "161803" : c.btnOk.Focus()
+                          If pages.Count = 2 Then c.txName.Text = "Grace"
+                          If pages.Count <= 2 Then c.btnOk.PerformClick()
+                          Return DialogResult.None
+                      End Function
+        Try
+            Microsoft.Win32.Registry.CurrentUser.OpenSubKey(cMasterKey & Application.ProductName, True).DeleteValue("First installation")
+            Assert.True(RunRestarting(Sub() shown.Invoke(main, {main, EventArgs.Empty})))
+            Assert.Equal({"tabGeneral,tabCustomerData>tabGeneral", "tabGeneral,tabCustomerData>tabCustomerData"}, pages)
+            Assert.Equal(rsstrings.GetString("cRestartApplication"), restartMessage)
+            Assert.Equal("161803", SettingsAtStart().cKeyRegistrationValue)
+            Assert.Contains("|Grace|", System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(clRegKey.ReadKey("cKeyU", ""))))
+
+            ' The next start: no dialog.
+            pages.Clear()
+            Ui.Run(Sub() shown.Invoke(main, {main, EventArgs.Empty}))
+            Assert.Empty(pages)
+        Finally
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+            Ui.Run(Sub()
+                       UpdateRegisty()
+                       clRegKey.UpdateKey("cKeyU", "fHx8fHx8fHx8fA==")
+                   End Sub)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FactorySettings_KeepOnlyTheLicenceKeyDropLocalXmlAndRestart()
+        Dim main = Ui.ShowMain()
+        Dim local = Path.Combine(Config.LocalDataPath, "local.xml")
+        Dim before = Config
+        Ui.Run(Sub()
+                   clRegKey.UpdateKey("Key", "141421")
+                   clRegKey.UpdateKey("Vertical mode", True)
+               End Sub)
+        File.WriteAllText(local, "<DocumentElement />")
+        Dim asked As New List(Of String)
+        Ui.OnDialog = Function(f)
+                          asked.Add(Message(f))
+                          Return If(asked.Count = 1, DialogResult.Yes, DialogResult.OK)
+                      End Function
+        Try
+            Assert.True(RunRestarting(Sub() main.miFactorySetup.PerformClick()))
+            Assert.Equal({rsstrings.GetString("cMakeFactorySetup"), rsstrings.GetString("cRestartApplication")}, asked)
+            Assert.False(File.Exists(local))
+            Dim s = SettingsAtStart()
+            Assert.Equal("141421", s.cKeyRegistrationValue)
+            Assert.False(s.BarVertical)
+            Assert.Equal("auto", s.language)
+        Finally
+            Ui.Run(Sub()
+                       Config = before
+                       UpdateRegisty()
+                       clRegKey.UpdateKey("First installation", False)
+                   End Sub)
+        End Try
+    End Sub
+
     ''' <summary>Runs the update check with update.xml beside the program saying this version.</summary>
     Private Shared Function CheckWithLocalVersion(version As String, mode As Integer, answer As DialogResult) As List(Of String)
+        Dim main = Ui.ShowMain()
         Dim local = Path.Combine(Application.StartupPath, "update.xml")
         Dim shipped = File.ReadAllText(local)
         Dim seen As New List(Of String)
@@ -26,13 +257,13 @@ Public Class SettingsTests
                           Return answer
                       End Function
         Try
+            ' The check leaves its reader of update.xml open: let it go before writing the file.
             GC.Collect()
             GC.WaitForPendingFinalizers()
             File.WriteAllText(local, shipped.Replace("<Version>1.0.0</Version>", "<Version>" & version & "</Version>"))
-            Ui.Run(Sub() Call New BriribexAutoUpdate().CheckSoftwareUpdate(mode))
+            Ui.Run(Sub() main.CheckUpdates(mode))
         Finally
             Ui.OnDialog = AddressOf Ui.DefaultAnswer
-            ' The check leaves its reader of update.xml open: let it go before writing the file back.
             GC.Collect()
             GC.WaitForPendingFinalizers()
             File.WriteAllText(local, shipped)
@@ -52,28 +283,31 @@ Public Class SettingsTests
         Assert.Contains("0.9.0", older(0))
         ' The fourth check of the session still gets its answer.
         Assert.Equal({rsstrings.GetString("cSwLastVersion")}, CheckWithLocalVersion("1.0.0", 1, DialogResult.OK))
+        ' The next check by itself at start falls 15 days later.
+        Assert.InRange(CLng(clRegKey.ReadKey("schedule check update", 0)) - EpochNow(), 1296000L - 60, 1296000L)
     End Sub
 
     <Fact>
     Public Sub ReportHeader_StoresTheCustomerFieldsAndReopensWithThem()
+        Dim main = Ui.ShowMain()
         Ui.OnDialog = Function(f)
                           Dim p = DirectCast(f, fProjectData)
                           p.txName.Text = "Ada Rossi"
-                          p.txCity.Text = "Torino"
-                          p.txZIP.Text = "10121"
+                          p.txAddress.Text = "Via Po 1"
+                          p.txMore.Text = "Roof"
                           p.btnOk.PerformClick()
                           Return DialogResult.None
                       End Function
         Try
-            Assert.Equal(DialogResult.OK, Ui.Run(Function() AddProjectData()))
+            Ui.Run(Sub() main.miChangeHeader.PerformClick())
             Dim reopened As String = Nothing
             Ui.OnDialog = Function(f)
                               Dim p = DirectCast(f, fProjectData)
-                              reopened = p.txName.Text & "|" & p.txCity.Text & "|" & p.txZIP.Text
+                              reopened = p.txName.Text & "|" & p.txAddress.Text & "|" & p.txMore.Text
                               Return DialogResult.Cancel
                           End Function
-            Assert.Equal(DialogResult.Cancel, Ui.Run(Function() AddProjectData()))
-            Assert.Equal("Ada Rossi|Torino|10121", reopened)
+            Ui.Run(Sub() main.tssChangeHeader.PerformClick())
+            Assert.Equal("Ada Rossi|Via Po 1|Roof", reopened)
         Finally
             Ui.OnDialog = AddressOf Ui.DefaultAnswer
         End Try
@@ -81,19 +315,22 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub About_ShowsNameVersionAndCopyright()
+        Dim main = Ui.ShowMain()
         Dim shown As String = Nothing
         Ui.OnDialog = Function(f)
                           shown = String.Join(vbLf, f.Controls.Cast(Of Control).Select(Function(c) c.Text))
                           Return DialogResult.OK
                       End Function
         Try
-            Ui.Run(Sub() MireLin.My.MyProject.Forms.fAboutBox.ShowDialog())
+            Ui.Run(Sub() main.miAboutBox.PerformClick())
         Finally
             Ui.OnDialog = AddressOf Ui.DefaultAnswer
         End Try
-        Assert.Contains("MireLin", shown)
-        Assert.Contains("1.0.0", shown)
-        Assert.Contains("Copyright © Lorvirix", shown)
+        ' The program's name, version and copyright: under the runner the program is the runner.
+        Dim program = Assembly.GetEntryAssembly()
+        Assert.Contains(Application.ProductName, shown)
+        Assert.Contains(program.GetName().Version.ToString(), shown)
+        Assert.Contains(program.GetCustomAttribute(Of AssemblyCopyrightAttribute)().Copyright, shown)
     End Sub
 
 End Class
