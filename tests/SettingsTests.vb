@@ -70,7 +70,7 @@ Public Class SettingsTests
         Dim main = Ui.ShowMain()
         Dim before = Config
         Dim local = Path.Combine(Config.LocalDataPath, "local.xml")
-        Dim busy = False
+        Dim busy = False, stuck = 0
         Ui.OnDialog = Function(f)
                           Dim cd = ColorDialogOf(f)
                           If cd IsNot Nothing Then
@@ -78,11 +78,14 @@ Public Class SettingsTests
                               Return DialogResult.OK
                           End If
                           If Not TypeOf f Is fConfig Then Return DialogResult.OK
+                          ' A dialog that can't close (its Load broke) is thrown away after 30 s.
+                          If busy Then stuck += 1 : If stuck = 200 Then f.Dispose()
                           If busy Then Return DialogResult.None
                           busy = True
                           ' Worked from the dialog's own loop, where the colour dialogs it opens get answered.
                           Dim c = DirectCast(f, fConfig)
                           c.BeginInvoke(New Action(Sub()
+                          Try
                           With c
                               .tabContainer.SelectedTab = .tabGeneral
                               .cmbLanguage.Focus()
@@ -106,6 +109,9 @@ Public Class SettingsTests
                               .txName.Text = "Ada"
                               .btnOk.PerformClick()
                           End With
+                          Finally
+                              If c.DialogResult = DialogResult.None Then c.DialogResult = DialogResult.Cancel
+                          End Try
                                                    End Sub))
                           Return DialogResult.None
                       End Function
@@ -141,16 +147,19 @@ Public Class SettingsTests
     Public Sub Options_RefusesADuplicateOperatorId()
         Dim main = Ui.ShowMain()
         Dim refused As String = Nothing
-        Dim busy = False
+        Dim busy = False, stuck = 0
         Ui.OnDialog = Function(f)
                           If Not TypeOf f Is fConfig Then
                               If refused Is Nothing Then refused = Message(f)
                               Return DialogResult.OK
                           End If
+                          ' A dialog that can't close (its Load broke) is thrown away after 30 s.
+                          If busy Then stuck += 1 : If stuck = 200 Then f.Dispose()
                           If busy Then Return DialogResult.None
                           busy = True
                           Dim c = DirectCast(f, fConfig)
                           c.BeginInvoke(New Action(Sub()
+                                                       Try
                                                        c.tabContainer.SelectedTab = c.tabOperators
                                                        Dim g = c.dgOperators
                                                        ' The second operator's id typed as the first's, then the row left.
@@ -162,7 +171,9 @@ Public Class SettingsTests
                                                        ' Escape, then Cancel.
                                                        g.CancelEdit()
                                                        CType(c.BindingContext(g.DataSource), CurrencyManager).CancelCurrentEdit()
-                                                       c.DialogResult = DialogResult.Cancel
+                                                       Finally
+                                                           c.DialogResult = DialogResult.Cancel
+                                                       End Try
                                                    End Sub))
                           Return DialogResult.None
                       End Function
