@@ -11,11 +11,6 @@ Public Class pdfPrintDocument
     Inherits PrintDocument
 
     ''' <summary>
-    ''' Pixels per inch of the page images; drawing units stay hundredths of an inch as on a printer.
-    ''' </summary>
-    Private Const PageDpi As Integer = 150
-
-    ''' <summary>
     ''' Runs BeginPrint, then QueryPageSettings and PrintPage for each page while HasMorePages is
     ''' set, then EndPrint, as a print controller would. Each page is drawn on an A4 image (827 x
     ''' 1169 hundredths of an inch, MarginBounds 25, 25, 777, 1119) that becomes a PDF page.
@@ -34,12 +29,12 @@ Public Class pdfPrintDocument
             Dim morePages As Boolean = True
             While morePages
                 OnQueryPageSettings(New QueryPageSettingsEventArgs(settings))
-                Using page As New Bitmap(827 * PageDpi \ 100, 1169 * PageDpi \ 100)
-                    page.SetResolution(PageDpi, PageDpi)
+                ' One pixel per hundredth of an inch, the unit of the page code (and of a printer's
+                ' Graphics), so the page image has a fixed resolution of 100 dpi.
+                Using page As New Bitmap(827, 1169)
+                    page.SetResolution(100, 100)
                     Using g As Graphics = Graphics.FromImage(page)
                         g.Clear(Color.White)
-                        g.PageUnit = GraphicsUnit.Inch
-                        g.PageScale = 0.01F
                         Dim e As New PrintPageEventArgs(g, New Rectangle(25, 25, 777, 1119), New Rectangle(0, 0, 827, 1169), settings)
                         OnPrintPage(e)
                         morePages = e.HasMorePages AndAlso Not e.Cancel
