@@ -53,7 +53,6 @@ Partial Public Class functions
         Dim vDataGrid As New DataGridView
 
         vDataGrid.DefaultCellStyle.Font = New Font("Arial", 8)
-        vDataGrid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         vDataGrid.AutoSize = True
 
         vDataGrid.Columns.Add("lvFrequency", rsstrings.GetString("lvFrequency"))
@@ -65,6 +64,9 @@ Partial Public Class functions
         vDataGrid.Columns.Add("lvCellID", rsstrings.GetString("lvCellID"))
         vDataGrid.Columns.Add("lvRSRP", rsstrings.GetString("lvRSRP"))
         vDataGrid.Columns.Add("lvRSRQ", rsstrings.GetString("lvRSRQ"))
+        ' Set once the columns are there: Mono sizes every column of the new row on each Add, before
+        ' the row has a cell for the column being added.
+        vDataGrid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
 
         vDataGrid.Columns(0).Width = 10
 

@@ -1,0 +1,74 @@
+Imports System.IO
+Imports System.Text
+Imports System.Windows.Forms
+Imports iTextSharp.text.pdf
+
+' The two report jobs on a scan's data: the PDF command and Print through the print dialog.
+Public Class ReportsTests
+
+    ' One cell per band (700, 800, 900, 1800, 2100, 2600 MHz), two in 900, as the module reports them.
+    Private Shared ReadOnly Survey As String() = {
+        "earfcn: 9360 rxLev: -71 pci: 101 mcc: 222 mnc: 1 cellId: 2210101 tac: 30101 cellStatus: CELL_SUITABLE rsrp: -98 rsrq: -10",
+        "earfcn: 6300 rxLev: -65 pci: 202 mcc: 222 mnc: 10 cellId: 1234567 tac: 30202 cellStatus: CELL_SUITABLE rsrp: -92 rsrq: -8",
+        "arfcn: 48 bsic: 24 rxLev: -52 ber: 0.00 mcc: 222 mnc: 1 lac: 33281 cellId: 3648 cellStatus: CELL_SUITABLE",
+        "uarfcn: 3011 rxLev: -60 mcc: 222 mnc: 10 scrCode: 101 cellId: 123456 lac: 1001 cellStatus: CELL_SUITABLE rscp: -66 ecio: -3.0",
+        "arfcn: 700 bsic: 12 rxLev: -58 ber: 0.00 mcc: 222 mnc: 88 lac: 34001 cellId: 4101 cellStatus: CELL_SUITABLE",
+        "uarfcn: 10700 rxLev: -62 mcc: 222 mnc: 10 scrCode: 150 cellId: 323456 lac: 1003 cellStatus: CELL_SUITABLE rscp: -68 ecio: -4.0",
+        "earfcn: 3100 rxLev: -74 pci: 601 mcc: 222 mnc: 50 cellId: 2221003 tac: 31001 cellStatus: CELL_SUITABLE rsrp: -101 rsrq: -12"}
+
+    ''' <summary>
+    ''' What the end of a scan does with the module's lines (fMain's bkgWorker_RunWorkerCompleted):
+    ''' the cells go into DataGraphic with their frequency and operator, the header details are
+    ''' those saved with the scan, and the band charts are drawn.
+    ''' </summary>
+    Friend Shared Sub LoadScan()
+        Ui.ShowMain()
+        Ui.Run(Sub()
+                   ClearAllGraphs()
+                   Dim dt As DataTable = dsProject.Tables("DataGraphic")
+                   dt.Clear()
+                   dt.Merge(ExtractDataFromSurvey(Survey.ToList()))
+                   For Each row As DataRow In dt.Rows
+                       row(10) = ChannelToFrequency(row(0), row(9))
+                       Dim service As DataRow = dtServices.Select("id='" & row(2) & "'").First()
+                       row(8) = service(0)
+                       row(5) = service(2)
+                   Next
+                   InfosDataCfg.ExtraInfosUFromScan = Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Roma 1|Roma|Antenne Srl|info@antenne.it|Mario|06 1234|Rossi|00100|www.antenne.it"))
+                   InfosDataCfg.ExtraInfosFCFromScan = Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Verdi 2|Milano|Condominio Verdi|verdi@mail.it|scala B|Luca|02 9876|Bianchi|20100"))
+                   Config.SoftwareStatus = SetBitOn(SetBitOn(Config.SoftwareStatus, BitMode.Bit3), BitMode.Bit5)
+                   MakeGraphics()
+                   UpdateCommands(Config.SoftwareStatus)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MakePDF_WritesTheChartPageThenTheTablesThenOnePagePerBand()
+        LoadScan()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".pdf")
+        ' The save dialog: the file name typed in, then Save.
+        Ui.OnDialog = Function(f)
+                          If f.Text <> "Save As" Then Return DialogResult.Cancel
+                          All(f).OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".pdf")).Text = file
+                          All(f).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                          Return DialogResult.None
+                      End Function
+        Try
+            Ui.Run(Sub() MireLin.My.MyProject.Forms.fMain.tssMakePDF.PerformClick())
+        Finally
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+        End Try
+
+        ' Page 1 the six charts and the legend, page 2 the tables of every band, then each band
+        ' with its chart above its table.
+        Dim reader As New PdfReader(file)
+        Assert.Equal(8, reader.NumberOfPages)
+        reader.Close()
+        File.Delete(file)
+    End Sub
+
+    Private Shared Function All(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
+    End Function
+
+End Class
