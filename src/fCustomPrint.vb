@@ -573,6 +573,8 @@ Partial Public Class fCustomPrint
         prtDoc.OriginAtMargins = True
         ' This name also appears in the footer of every page.
         prtDoc.DocumentName = Functions.CreateFileName()
+        ' Each page reaches the printer as one page image (Mono misplaces text drawn on its printer).
+        prtDoc.PrintController = New PageImagePrintController()
 
         Try
             ' Print runs BeginPrint, every PrintPage and EndPrint before returning. Any exception
@@ -594,6 +596,11 @@ Partial Public Class fCustomPrint
 
         'Now Set Printer Name
         prtDoc.PrinterSettings.PrinterName = cmbPrinterList.SelectedItem
+        ' Print at the resolution pdfExport.PrinterResolution names, which the table column widths
+        ' scale with (Mono otherwise leaves a 200 dpi placeholder in all but a process's first settings).
+        For Each res As Printing.PrinterResolution In prtDoc.PrinterSettings.PrinterResolutions
+            If res.X = PrinterResolution.PixelX AndAlso res.Y = PrinterResolution.PixelY Then prtDoc.DefaultPageSettings.PrinterResolution = res
+        Next
         pSize = prtDoc.DefaultPageSettings.PrintableArea
         ' udCopies is limited to 1 to 10, so the value always fits in Int16.
         prtDoc.PrinterSettings.Copies = Convert.ToInt16(udCopies.Value)

@@ -976,6 +976,8 @@ Partial Module pdfExport
     Public Sub PrintGraphicAndLegend(ByVal e As PrintPageEventArgs, ByVal mode As Integer, ByVal band As Integer)
         Dim charts() As DataVisualization.Charting.Chart = {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
         Dim area As Rectangle = e.MarginBounds
+        ' The footer starts at y MarginBounds.Height.
+        area.Height = e.MarginBounds.Height - e.MarginBounds.Y
         If mode = 1 Then area.Height = e.MarginBounds.Height \ 3 + 40
         Dim legendWidth As Integer = 130
         Dim chartRect As New Rectangle(area.X, area.Y, area.Width - legendWidth - 10, area.Height)

@@ -45,11 +45,11 @@ Public Class ReportsTests
     <Fact>
     Public Sub MakePDF_WritesTheChartPageThenTheTablesThenOnePagePerBand()
         LoadScan()
-        Dim file As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".pdf")
+        Dim pdf As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".pdf")
         ' The save dialog: the file name typed in, then Save.
         Ui.OnDialog = Function(f)
                           If f.Text <> "Save As" Then Return DialogResult.Cancel
-                          All(f).OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".pdf")).Text = file
+                          All(f).OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".pdf")).Text = pdf
                           All(f).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
                           Return DialogResult.None
                       End Function
@@ -61,10 +61,41 @@ Public Class ReportsTests
 
         ' Page 1 the six charts and the legend, page 2 the tables of every band, then each band
         ' with its chart above its table.
-        Dim reader As New PdfReader(file)
+        Dim reader As New PdfReader(pdf)
         Assert.Equal(8, reader.NumberOfPages)
         reader.Close()
-        File.Delete(file)
+        File.Delete(pdf)
+    End Sub
+
+    <Fact>
+    Public Sub Print_FullPagePerGraph_ReachesThePrinter()
+        LoadScan()
+        ' cups-pdf writes each job under ~/PDF of the user who printed (its home in the user database).
+        Dim home As String = File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(p) p(0) = Environment.UserName)(5)
+        Dim printed As String = Path.Combine(home, "PDF")
+        Dim before As Integer = If(Directory.Exists(printed), Directory.GetFiles(printed).Length, 0)
+        Dim status As String = Nothing
+        Ui.OnDialog = Function(f)
+                          Dim dialog = TryCast(f, fCustomPrint)
+                          If dialog Is Nothing Then Return DialogResult.Cancel
+                          If status IsNot Nothing Then Return DialogResult.None
+                          status = dialog.lStatusDescription.Text
+                          dialog.rbFullPage.PerformClick()
+                          dialog.btnPrint.PerformClick()
+                          Return DialogResult.None
+                      End Function
+        Try
+            Ui.Run(Sub() MireLin.My.MyProject.Forms.fMain.tssPrint.PerformClick())
+        Finally
+            Ui.OnDialog = AddressOf Ui.DefaultAnswer
+        End Try
+
+        Assert.Equal(rsstrings.GetString("prtEnabled"), status)
+        Dim limit = DateTime.Now.AddSeconds(60)
+        While Directory.GetFiles(printed).Length = before AndAlso DateTime.Now < limit
+            Threading.Thread.Sleep(500)
+        End While
+        Assert.Equal(before + 1, Directory.GetFiles(printed).Length)
     End Sub
 
     Private Shared Function All(c As Control) As IEnumerable(Of Control)
