@@ -31,7 +31,7 @@ Public Class pdfPrintDocument
                 OnQueryPageSettings(New QueryPageSettingsEventArgs(settings))
                 ' One pixel per hundredth of an inch, the unit of the page code (and of a printer's
                 ' Graphics), so the page image has a fixed resolution of 100 dpi.
-                Using page As New Bitmap(827, 1169)
+                Using page As New Bitmap(827, 1169, PixelFormat.Format24bppRgb)
                     page.SetResolution(100, 100)
                     Using g As Graphics = Graphics.FromImage(page)
                         g.Clear(Color.White)

@@ -81,7 +81,8 @@ Public Class ReportsTests
                           If status IsNot Nothing Then Return DialogResult.None
                           status = dialog.lStatusDescription.Text
                           dialog.rbFullPage.PerformClick()
-                          dialog.btnPrint.PerformClick()
+                          ' Clicked once this answer is done, so a message the print opens gets answered.
+                          dialog.BeginInvoke(New Action(AddressOf dialog.btnPrint.PerformClick))
                           Return DialogResult.None
                       End Function
         Try
