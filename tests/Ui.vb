@@ -54,13 +54,17 @@ Public Module Ui
 
     ''' <summary>The program's main window, shown once (Load, HandleCreated and Shown run).</summary>
     Public Function ShowMain() As fMain
-        Return Run(Function()
-                       ' Not a first start: the first-start Options dialog would open otherwise.
-                       clRegKey.UpdateKey("First installation", False)
-                       Dim f As fMain = MireLin.My.MyProject.Forms.fMain
-                       If Not f.Visible Then f.Show()
-                       Return f
-                   End Function)
+        Dim main = Run(Function()
+                           ' Not a first start: the first-start Options dialog would open otherwise.
+                           clRegKey.UpdateKey("First installation", False)
+                           Dim f As fMain = MireLin.My.MyProject.Forms.fMain
+                           If Not f.Visible Then f.Show()
+                           Return f
+                       End Function)
+        ' The start's module check (first timer tick, fWaiting while it connects) is over: while
+        ' fWaiting is up the window takes no clicks.
+        WaitFor(Function() Not main.tCheckTelit.Enabled AndAlso Not Application.OpenForms.OfType(Of fWaiting).Any())
+        Return main
     End Function
 
     Private Sub Start()
@@ -80,6 +84,15 @@ Public Module Ui
         uiThread.IsBackground = True
         uiThread.Start()
         ready.WaitOne()
+        ' The forms are disposed on their own thread before the runner exits: left to the
+        ' finalizers, Mono's toolstrip text boxes fail in GDI+ at shutdown.
+        AddHandler AppDomain.CurrentDomain.ProcessExit,
+            Sub() pump.Invoke(New Action(Sub()
+                                             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                 f.Dispose()
+                                             Next
+                                             Application.ExitThread()
+                                         End Sub))
     End Sub
 
     Private Sub AnswerDialogs(sender As Object, e As EventArgs)
