@@ -1,4 +1,6 @@
+Imports System.ComponentModel
 Imports System.IO
+Imports System.Reflection
 Imports System.Text
 Imports System.Windows.Forms
 Imports iTextSharp.text.pdf
@@ -17,28 +19,18 @@ Public Class ReportsTests
         "earfcn: 3100 rxLev: -74 pci: 601 mcc: 222 mnc: 50 cellId: 2221003 tac: 31001 cellStatus: CELL_SUITABLE rsrp: -101 rsrq: -12"}
 
     ''' <summary>
-    ''' What the end of a scan does with the module's lines (fMain's bkgWorker_RunWorkerCompleted):
-    ''' the cells go into DataGraphic with their frequency and operator, the header details are
-    ''' those saved with the scan, and the band charts are drawn.
+    ''' A scan as the program completes it when the survey ends (GoScan clears the charts, the worker
+    ''' hands over the module's lines), with the header details the user stored.
     ''' </summary>
-    Friend Shared Sub LoadScan()
-        Ui.ShowMain()
+    Private Shared Sub LoadScan()
+        Dim main = Ui.ShowMain()
         Ui.Run(Sub()
+                   clRegKey.UpdateKey("cKeyU", Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Roma 1|Roma|Antenne Srl|info@antenne.it|Mario|06 1234|Rossi|00100|www.antenne.it")))
+                   clRegKey.UpdateKey("cKeyF", Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Verdi 2|Milano|Condominio Verdi|verdi@mail.it|scala B|Luca|02 9876|Bianchi|20100")))
                    ClearAllGraphs()
-                   Dim dt As DataTable = dsProject.Tables("DataGraphic")
-                   dt.Clear()
-                   dt.Merge(ExtractDataFromSurvey(Survey.ToList()))
-                   For Each row As DataRow In dt.Rows
-                       row(10) = ChannelToFrequency(row(0), row(9))
-                       Dim service As DataRow = dtServices.Select("id='" & row(2) & "'").First()
-                       row(8) = service(0)
-                       row(5) = service(2)
-                   Next
-                   InfosDataCfg.ExtraInfosUFromScan = Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Roma 1|Roma|Antenne Srl|info@antenne.it|Mario|06 1234|Rossi|00100|www.antenne.it"))
-                   InfosDataCfg.ExtraInfosFCFromScan = Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Verdi 2|Milano|Condominio Verdi|verdi@mail.it|scala B|Luca|02 9876|Bianchi|20100"))
-                   Config.SoftwareStatus = SetBitOn(SetBitOn(Config.SoftwareStatus, BitMode.Bit3), BitMode.Bit5)
-                   MakeGraphics()
-                   UpdateCommands(Config.SoftwareStatus)
+                   fObj = New ListCom With {.lList = Survey.ToList(), .cmStatus = False}
+                   GetType(fMain).GetMethod("bkgWorker_RunWorkerCompleted", BindingFlags.NonPublic Or BindingFlags.Instance) _
+                       .Invoke(main, {main.bkgWorker, New RunWorkerCompletedEventArgs(Nothing, Nothing, False)})
                End Sub)
     End Sub
 
