@@ -41,8 +41,8 @@ Public Class ReportsTests
         ' The save dialog: the file name typed in, then Save.
         Ui.OnDialog = Function(f)
                           If f.Text <> "Save As" Then Return DialogResult.Cancel
-                          All(f).OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".pdf")).Text = pdf
-                          All(f).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                          f.Controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".pdf")).Text = pdf
+                          f.BeginInvoke(New Action(AddressOf CType(f.AcceptButton, Button).PerformClick))
                           Return DialogResult.None
                       End Function
         Try
@@ -65,7 +65,8 @@ Public Class ReportsTests
         ' cups-pdf writes each job under ~/PDF of the user who printed (its home in the user database).
         Dim home As String = File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(p) p(0) = Environment.UserName)(5)
         Dim printed As String = Path.Combine(home, "PDF")
-        Dim before As Integer = If(Directory.Exists(printed), Directory.GetFiles(printed).Length, 0)
+        Dim count = Function() If(Directory.Exists(printed), Directory.GetFiles(printed).Length, 0)
+        Dim before As Integer = count()
         Dim status As String = Nothing
         Ui.OnDialog = Function(f)
                           Dim dialog = TryCast(f, fCustomPrint)
@@ -85,14 +86,10 @@ Public Class ReportsTests
 
         Assert.Equal(rsstrings.GetString("prtEnabled"), status)
         Dim limit = DateTime.Now.AddSeconds(60)
-        While Directory.GetFiles(printed).Length = before AndAlso DateTime.Now < limit
+        While count() = before AndAlso DateTime.Now < limit
             Threading.Thread.Sleep(500)
         End While
-        Assert.Equal(before + 1, Directory.GetFiles(printed).Length)
+        Assert.Equal(before + 1, count())
     End Sub
-
-    Private Shared Function All(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
-    End Function
 
 End Class
