@@ -544,6 +544,12 @@ Partial Module pdfExport
         ' Every case that exits early skips this line, so pPageIndex counts only pages a case has
         ' finished.
         pPageIndex = pPageIndex + 1
+        ' A band skipped for lack of data gets no page, not a blank one (pages 3 to 8 are bands 1 to 6).
+        Dim charts() As DataVisualization.Charting.Chart = {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
+        While bSkipNoData AndAlso pPage >= 3 AndAlso pPage <= 8 AndAlso charts(pPage - 3).Series.Count = 0
+            pPage = pPage + 1
+        End While
+        If pPage > 8 Then e.HasMorePages = False
 
     End Sub
 
