@@ -544,6 +544,12 @@ Partial Module pdfExport
         ' Every case that exits early skips this line, so pPageIndex counts only pages a case has
         ' finished.
         pPageIndex = pPageIndex + 1
+        ' A band skipped for lack of data gets no page, not a blank one (pages 3 to 8 are bands 1 to 6).
+        Dim charts() As DataVisualization.Charting.Chart = {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
+        While bSkipNoData AndAlso pPage >= 3 AndAlso pPage <= 8 AndAlso charts(pPage - 3).Series.Count = 0
+            pPage = pPage + 1
+        End While
+        If pPage > 8 Then e.HasMorePages = False
 
     End Sub
 
@@ -976,6 +982,8 @@ Partial Module pdfExport
     Public Sub PrintGraphicAndLegend(ByVal e As PrintPageEventArgs, ByVal mode As Integer, ByVal band As Integer)
         Dim charts() As DataVisualization.Charting.Chart = {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
         Dim area As Rectangle = e.MarginBounds
+        ' The footer starts at y MarginBounds.Height.
+        area.Height = e.MarginBounds.Height - e.MarginBounds.Y
         If mode = 1 Then area.Height = e.MarginBounds.Height \ 3 + 40
         Dim legendWidth As Integer = 130
         Dim chartRect As New Rectangle(area.X, area.Y, area.Width - legendWidth - 10, area.Height)
