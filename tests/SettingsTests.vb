@@ -39,6 +39,9 @@ Public Class SettingsTests
                                                 End Sub
         Dim locator = GetType(Form).Assembly.GetType("System.MonoToolsLocator").GetField("Mono")
         Dim mono = locator.GetValue(Nothing)
+        ' Closing the window for the restart asks whether to save a connected module's scan: kept.
+        Dim answer = Ui.OnDialog
+        Ui.OnDialog = Function(f) If(TypeOf f Is fAskSaveScan, DialogResult.Cancel, answer(f))
         Dim open = Ui.Run(Function() Application.OpenForms.Cast(Of Form).ToList())
         Ui.Run(Sub() open.ForEach(Sub(f) AddHandler f.FormClosing, refuse))
         locator.SetValue(Nothing, "/bin/true")
