@@ -615,7 +615,7 @@ Partial Public Class fMain
 
         Try
 
-            System.Diagnostics.Process.Start(strFileName)
+            OpenWithShell(strFileName)
 
         Catch ex As Exception
 

@@ -136,7 +136,7 @@ Partial Public Class fMain
 
     Public Sub GoWeb()
 
-        System.Diagnostics.Process.Start(Config.WebLink)
+        OpenWithShell(Config.WebLink)
 
     End Sub
 

@@ -168,6 +168,18 @@ Partial Public Class functions
         Return dt
     End Function
 
+    ''' <summary>
+    ''' Opens a document or a web address with the system's viewer. Mono hands neither to the
+    ''' desktop itself, so on Linux xdg-open gets it (a path with '/' separators).
+    ''' </summary>
+    Public Shared Sub OpenWithShell(ByVal target As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" & target.Replace("\", "/") & """")
+        Else
+            Process.Start(target)
+        End If
+    End Sub
+
     Public Shared Sub WriteLog(port As Integer, row As String)
 
     End Sub

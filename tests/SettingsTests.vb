@@ -347,4 +347,27 @@ Public Class SettingsTests
         Assert.Contains(program.GetCustomAttribute(Of AssemblyCopyrightAttribute)().Copyright, shown)
     End Sub
 
+    <Fact>
+    Public Sub HelpAndWebPage_FromTheMenus_ReachTheViewer()
+        Dim main = Ui.ShowMain()
+        ' The viewer xdg-open hands them to: a script that notes what it was given.
+        Dim dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "mirelin-viewer-" & Guid.NewGuid().ToString("N"))).FullName
+        Dim seen = IO.Path.Combine(dir, "seen.txt")
+        Dim viewer = IO.Path.Combine(dir, "viewer")
+        IO.File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & seen & """" & vbLf)
+        Process.Start("chmod", "+x """ & viewer & """").WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", viewer)
+        Ui.Run(Sub() main.miHelp.PerformClick())
+        Ui.Run(Sub() main.miExternalWeb.PerformClick())
+        Dim lines As String() = {}
+        For i = 1 To 50
+            If IO.File.Exists(seen) Then lines = IO.File.ReadAllLines(seen)
+            If lines.Length >= 2 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.Equal(2, lines.Length)
+        Assert.True(IO.File.Exists(lines.Single(Function(l) l.EndsWith("help/it/index.htm"))))
+        Assert.Contains(Ui.Run(Function() CStr(Config.WebLink)), lines)
+    End Sub
+
 End Class
