@@ -573,6 +573,8 @@ Partial Public Class fCustomPrint
         prtDoc.OriginAtMargins = True
         ' This name also appears in the footer of every page.
         prtDoc.DocumentName = Functions.CreateFileName()
+        ' Each page reaches the printer as one page image (Mono misplaces text drawn on its printer).
+        prtDoc.PrintController = New PageImagePrintController()
 
         Try
             ' Print runs BeginPrint, every PrintPage and EndPrint before returning. Any exception
@@ -594,6 +596,11 @@ Partial Public Class fCustomPrint
 
         'Now Set Printer Name
         prtDoc.PrinterSettings.PrinterName = cmbPrinterList.SelectedItem
+        ' Print at the resolution pdfExport.PrinterResolution names, which the table column widths
+        ' scale with (Mono otherwise leaves a 200 dpi placeholder in all but a process's first settings).
+        For Each res As Printing.PrinterResolution In prtDoc.PrinterSettings.PrinterResolutions
+            If res.X = PrinterResolution.PixelX AndAlso res.Y = PrinterResolution.PixelY Then prtDoc.DefaultPageSettings.PrinterResolution = res
+        Next
         pSize = prtDoc.DefaultPageSettings.PrintableArea
         ' udCopies is limited to 1 to 10, so the value always fits in Int16.
         prtDoc.PrinterSettings.Copies = Convert.ToInt16(udCopies.Value)
@@ -627,6 +634,10 @@ Partial Public Class fCustomPrint
             Listpages.Add(2)
             Listpages.Add(21)
         End If
+        ' Bands skipped for lack of data get no entry (codes 3 to 20 run 700 to 2600 in groups of six),
+        ' so the last entry is the last page printed and no page looks past the end of the list.
+        Dim charts() As DataVisualization.Charting.Chart = {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
+        If bSkipNoData Then Listpages.RemoveAll(Function(p) p >= 3 AndAlso p <= 20 AndAlso charts((p - 3) Mod 6).Series.Count = 0)
 
     End Sub
 
