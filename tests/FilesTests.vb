@@ -24,15 +24,9 @@ Public Class FilesTests
         Ui.Run(Sub() Config.ShowFileInfo = False)
     End Sub
 
-    ' What GoScan clears before a scan and its worker hands over when the survey ends: the program
-    ' completes the scan from it.
+    ' A scan of the cells, completed by the program (Ui.CompleteScan).
     Private Sub Scan()
-        Ui.Run(Sub()
-                   ClearAllGraphs()
-                   fObj = New ListCom With {.lList = Cells.ToList(), .cmStatus = False}
-                   GetType(fMain).GetMethod("bkgWorker_RunWorkerCompleted", BindingFlags.NonPublic Or BindingFlags.Instance) _
-                       .Invoke(main, {main.bkgWorker, New RunWorkerCompletedEventArgs(Nothing, Nothing, False)})
-               End Sub)
+        Ui.Run(Sub() Ui.CompleteScan(main, Cells))
     End Sub
 
     ' Answers the file dialog (Mono's is a form) by typing the name and pressing Open/Save; other

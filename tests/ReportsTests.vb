@@ -27,10 +27,7 @@ Public Class ReportsTests
         Ui.Run(Sub()
                    clRegKey.UpdateKey("cKeyU", Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Roma 1|Roma|Antenne Srl|info@antenne.it|Mario|06 1234|Rossi|00100|www.antenne.it")))
                    clRegKey.UpdateKey("cKeyF", Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Verdi 2|Milano|Condominio Verdi|verdi@mail.it|scala B|Luca|02 9876|Bianchi|20100")))
-                   ClearAllGraphs()
-                   fObj = New ListCom With {.lList = Survey.ToList(), .cmStatus = False}
-                   GetType(fMain).GetMethod("bkgWorker_RunWorkerCompleted", BindingFlags.NonPublic Or BindingFlags.Instance) _
-                       .Invoke(main, {main.bkgWorker, New RunWorkerCompletedEventArgs(Nothing, Nothing, False)})
+                   Ui.CompleteScan(main, Survey)
                End Sub)
     End Sub
 

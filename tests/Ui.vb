@@ -67,6 +67,17 @@ Public Module Ui
         Return main
     End Function
 
+    ''' <summary>
+    ''' What GoScan clears before a scan and its worker hands over when the survey ends: the program
+    ''' completes the scan from these survey lines. Call it on the UI thread.
+    ''' </summary>
+    Public Sub CompleteScan(main As fMain, lines As IEnumerable(Of String))
+        ClearAllGraphs()
+        fObj = New ListCom With {.lList = lines.ToList(), .cmStatus = False}
+        GetType(fMain).GetMethod("bkgWorker_RunWorkerCompleted", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance) _
+            .Invoke(main, {main.bkgWorker, New System.ComponentModel.RunWorkerCompletedEventArgs(Nothing, Nothing, False)})
+    End Sub
+
     Private Sub Start()
         If uiThread IsNot Nothing Then Exit Sub
         Dim ready As New ManualResetEvent(False)
