@@ -636,7 +636,7 @@ Partial Public Class fCustomPrint
         End If
         ' Bands skipped for lack of data get no entry (codes 3 to 20 run 700 to 2600 in groups of six),
         ' so the last entry is the last page printed and no page looks past the end of the list.
-        Dim charts() As DataVisualization.Charting.Chart = {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
+        Dim charts() As DataVisualization.Charting.Chart = BandCharts()
         If bSkipNoData Then Listpages.RemoveAll(Function(p) p >= 3 AndAlso p <= 20 AndAlso charts((p - 3) Mod 6).Series.Count = 0)
 
     End Sub

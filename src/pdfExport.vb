@@ -545,7 +545,7 @@ Partial Module pdfExport
         ' finished.
         pPageIndex = pPageIndex + 1
         ' A band skipped for lack of data gets no page, not a blank one (pages 3 to 8 are bands 1 to 6).
-        Dim charts() As DataVisualization.Charting.Chart = {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
+        Dim charts() As DataVisualization.Charting.Chart = BandCharts()
         While bSkipNoData AndAlso pPage >= 3 AndAlso pPage <= 8 AndAlso charts(pPage - 3).Series.Count = 0
             pPage = pPage + 1
         End While
@@ -975,12 +975,19 @@ Partial Module pdfExport
     End Function
 
     ''' <summary>
+    ''' The six band charts, 700 MHz to 2600 MHz (band 1 to 6 at index 0 to 5).
+    ''' </summary>
+    Public Function BandCharts() As DataVisualization.Charting.Chart()
+        Return {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
+    End Function
+
+    ''' <summary>
     ''' Prints the chart of one band (1 = 700 MHz ... 6 = 2600 MHz) in a 1-pixel frame with its legend
     ''' beside it: the operators of the band and the enabled markers. Mode 0 uses the whole margin area,
     ''' mode 1 its top third, above the band's table.
     ''' </summary>
     Public Sub PrintGraphicAndLegend(ByVal e As PrintPageEventArgs, ByVal mode As Integer, ByVal band As Integer)
-        Dim charts() As DataVisualization.Charting.Chart = {fMain.chart700, fMain.chart800, fMain.chart900, fMain.chart1800, fMain.chart2100, fMain.chart2600}
+        Dim charts() As DataVisualization.Charting.Chart = BandCharts()
         Dim area As Rectangle = e.MarginBounds
         ' The footer starts at y MarginBounds.Height.
         area.Height = e.MarginBounds.Height - e.MarginBounds.Y
