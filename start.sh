@@ -7,7 +7,8 @@
 set -u
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-dpkg -s cups printer-driver-cups-pdf >/dev/null 2>&1 || apt-get install -y cups printer-driver-cups-pdf
+# xdg-open (xdg-utils) opens the help page and the web site for the program.
+dpkg -s cups printer-driver-cups-pdf xdg-utils >/dev/null 2>&1 || apt-get install -y cups printer-driver-cups-pdf xdg-utils
 pgrep -x cupsd >/dev/null || cupsd
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -E
 lpadmin -d PDF
