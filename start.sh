@@ -13,6 +13,9 @@ pgrep -x cupsd >/dev/null || cupsd
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -E
 lpadmin -d PDF
 bash stubs/start-module.sh "$@" || exit 1
+# The update package: the setup stand-in packed into stubs/update-server/MireLinSetup.zip, and the
+# msiexec stand-in it starts (stubs/Msiexec/build, put on the PATH below).
+dotnet build stubs/Setup/Setup.vbproj -nologo -v q || exit 1
 curl -s -o /dev/null http://localhost:8990/update.xml ||
     (python3 -m http.server 8990 --bind 127.0.0.1 --directory stubs/update-server >/dev/null 2>&1 &)
 dotnet build src/MireLin.vbproj -nologo -v q || exit 1
@@ -21,5 +24,5 @@ if [ -z "${DISPLAY:-}" ]; then
     (Xvfb :$n -screen 0 1280x1024x24 >/dev/null 2>&1 &)
     export DISPLAY=:$n; sleep 1; echo "Display :$n"
 fi
-export LD_PRELOAD=$PWD/stubs/ptyshim.so
+export LD_PRELOAD=$PWD/stubs/ptyshim.so PATH=$PWD/stubs/Msiexec/build:$PATH
 cd src/bin/Debug/net48 && exec mono MireLin.exe

@@ -287,11 +287,11 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub UpdateCheck_OffersANewerServerVersionSaysLatestWhenEqualAndNothingWhenAhead()
-        ' The stand-in server says 1.0.0. Yes on the offer ends in the check's own Catch here: Mono's
-        ' download dialog throws, and the package holds no setup.exe to run.
+        ' The stand-in server says 1.0.0. The offer is answered No: Yes downloads the package, starts
+        ' its setup and ends the process.
         Assert.Empty(CheckWithLocalVersion("1.0.0", 0, DialogResult.OK))
         Assert.Empty(CheckWithLocalVersion("1.1.0", 1, DialogResult.OK))
-        Dim older = CheckWithLocalVersion("0.9.0", 1, DialogResult.Yes)
+        Dim older = CheckWithLocalVersion("0.9.0", 1, DialogResult.No)
         Assert.Equal(1, older.Count)
         Assert.Contains("1.0.0", older(0))
         Assert.Contains("0.9.0", older(0))
