@@ -3,7 +3,8 @@
 # linked where Mono lists serial ports (default /dev/ttyACM0), the stand-in answers on the other.
 # Builds the modem-line shim (ptyshim.so, LD_PRELOAD for the program and the stand-in) and the
 # stand-in when missing.
-#   stubs/start-module.sh [--cells FILE] [--fw VERSION] [--imei N] [--model M] [--port /dev/ttyACMn]
+#   stubs/start-module.sh [--cells FILE] [--fw VERSION] [--imei N] [--model M] [--survey-seconds S]
+#                         [--port /dev/ttyACMn]
 #   stubs/start-module.sh stop [--port /dev/ttyACMn]
 # TELIT_LINK sets the default --port. The program then runs with LD_PRELOAD=$(pwd)/stubs/ptyshim.so.
 set -u
@@ -15,7 +16,7 @@ while [ $# -gt 0 ]; do
         stop) cmd=stop ;;
         --port) port=$2; shift ;;
         --cells) cells=$(realpath "$2"); shift ;;
-        --fw|--imei|--model) args+=("$1" "$2"); shift ;;
+        --fw|--imei|--model|--survey-seconds) args+=("$1" "$2"); shift ;;
         *) echo "unknown option $1" >&2; exit 2 ;;
     esac
     shift

@@ -29,8 +29,9 @@ Public Class ScanTests
     End Function
 
     ''' <summary>What GoScan starts once the licence check has passed and "No" was answered to saving
-    ''' the buffer (other tests leave bars without the "has data" bit); then waits for the worker.</summary>
-    Private Shared Sub Scan(f As fMain, Optional stopAtOnce As Boolean = False)
+    ''' the buffer (other tests leave bars without the "has data" bit); then waits for the worker.
+    ''' With stopAt, Stop is pressed while the progress text counts stopAt.</summary>
+    Private Shared Sub Scan(f As fMain, Optional stopAt As Integer = 0)
         Ui.Run(Sub()
                    If Config.GraphZoomed <> 0 Then f.RestoreFullGraphics()
                    ClearAllGraphs()
@@ -47,8 +48,15 @@ Public Class ScanTests
                    f.bkgWorker.WorkerReportsProgress = True
                    f.bkgWorker.WorkerSupportsCancellation = True
                    f.bkgWorker.RunWorkerAsync()
-                   If stopAtOnce Then f.tssStopScan.PerformClick()
                End Sub)
+        If stopAt > 0 Then
+            Dim counted = Ui.Run(Function() String.Format(rsstrings.GetString("pBarOnSearch"), stopAt))
+            Assert.True(Ui.WaitFor(Function() f.tsProgressBar.Text = counted))
+            Ui.Run(Sub()
+                       Assert.True(f.bkgWorker.IsBusy)
+                       f.tssStopScan.PerformClick()
+                   End Sub)
+        End If
         ' RunWorkerCompleted clears "in progress" first; the dialogs it opens then pump the messages.
         Dim done = Function() Not f.bkgWorker.IsBusy AndAlso Not CheckBitStatus(Config.SoftwareStatus, BitMode.Bit4) AndAlso
                        Not Application.OpenForms.Cast(Of Form).Any(Function(d) d.Modal)
@@ -94,7 +102,8 @@ Public Class ScanTests
     <Fact>
     Public Sub StopScan_CancelsTheWorkerAndKeepsNoData()
         Dim f = MainConnected()
-        Scan(f, stopAtOnce:=True)
+        ' Mid-survey: the stand-in .ci/run starts takes 4 s to send it.
+        Scan(f, stopAt:=3)
         Ui.Run(Sub()
                    Assert.False(CheckBitStatus(Config.SoftwareStatus, BitMode.Bit3))
                    Assert.True(f.tssExchangeData.Enabled AndAlso f.miScan.Enabled)
@@ -115,7 +124,7 @@ Public Class ScanTests
         Dim root = Path.GetFullPath("../../../..")
         Dim link = "/dev/ttyACM9"
         Dim start = Sub(args As String) Process.Start(New ProcessStartInfo("bash", $"{root}/stubs/start-module.sh {args} --port {link}") With {.UseShellExecute = False}).WaitForExit()
-        start($"--cells {root}/stubs/TelitModule/cells-unknown.txt")
+        start($"--cells {root}/stubs/TelitModule/cells-unknown.txt --survey-seconds 1")
         Dim port = Config.srPort
         Dim asked As New List(Of Integer)
         Ui.OnDialog = Function(d)
