@@ -35,6 +35,8 @@ stop
 [ "$cmd" = stop ] && exit 0
 
 mkdir -p "$run"
+# A new module has the firmware of its options: none loaded by the updater's stand-in, no reset.
+rm -f "$run/firmware" "$run/reset"
 [ "$here/ptyshim.so" -nt "$here/ptyshim.c" ] || gcc -shared -fPIC -O2 -o "$here/ptyshim.so" "$here/ptyshim.c" -ldl || exit 1
 exe=$here/TelitModule/bin/Debug/net48/TelitModule.exe
 [ "$exe" -nt "$here/TelitModule/TelitModule.vb" ] || dotnet build "$here/TelitModule/TelitModule.vbproj" -nologo -v q >"$run/build.log" || { cat "$run/build.log"; exit 1; }

@@ -27,7 +27,8 @@ Public Class ModuleTests
         Dim before = Ui.Dialogs.Count
         Ui.OnDialog = Function(d) DialogResult.No
         Try
-            ' src/firmware holds 25.30.226: the module's own version is no offer, an older one is.
+            ' The build's firmware package holds 25.30.226: the module's own version is no offer, an
+            ' older one is.
             Ui.Run(Sub() Call New BriribexAutoUpdate().CheckFirmwareUpdate("25.30.226-P0F.225000"))
             Assert.Equal(before, Ui.Dialogs.Count)
             Ui.Run(Sub() Call New BriribexAutoUpdate().CheckFirmwareUpdate("25.30.225-P0F.225000"))

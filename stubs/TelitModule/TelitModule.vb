@@ -12,6 +12,9 @@
 ' TELIT_FW, TELIT_SURVEY_SECONDS).
 ' A band search (AT#CSURV=start,stop) answers the cells of one radio type, the one AT+WS46 last
 ' chose alone (LTE while it names several, as the program's AT+WS46=25 does).
+' AT#ENHRST (the reset before a firmware update) writes "reset" into the folder of its port (the
+' run folder of ../start-module.sh); the updater's stand-in (stubs/FirmwareUpdater) then writes
+' the new version there as "firmware", which AT#SWPKGV answers from then on.
 Imports System.IO.Ports
 
 Module TelitModule
@@ -60,7 +63,10 @@ Module TelitModule
         Dim info As New List(Of String)
         Dim ok = True
         Dim pause = 0
-        If c = "AT" OrElse c.StartsWith("AT#GPIO=") OrElse c.StartsWith("AT#SLED=") OrElse c.StartsWith("AT+CFUN=") OrElse c.StartsWith("AT#ENHRST=") Then
+        Dim run = IO.Path.GetDirectoryName(IO.Path.GetFullPath(port.PortName))
+        If c = "AT" OrElse c.StartsWith("AT#GPIO=") OrElse c.StartsWith("AT#SLED=") OrElse c.StartsWith("AT+CFUN=") Then
+        ElseIf c.StartsWith("AT#ENHRST=") Then
+            IO.File.WriteAllText(IO.Path.Combine(run, "reset"), "")
         ElseIf c = "AT+CGMI" Then
             info.Add("Telit")
         ElseIf c = "AT+CGMM" Then
@@ -68,6 +74,7 @@ Module TelitModule
         ElseIf c = "AT+CGSN" Then
             info.Add(imei)
         ElseIf c = "AT#SWPKGV" Then
+            If IO.File.Exists(IO.Path.Combine(run, "firmware")) Then firmware = IO.File.ReadAllText(IO.Path.Combine(run, "firmware")).Trim()
             info.Add(firmware)
         ElseIf c = "AT#TESTMODE?" Then
             info.Add("#TESTMODE: " & testMode)
