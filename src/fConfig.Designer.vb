@@ -57,7 +57,7 @@ Partial Class fConfig
         Me.lFrameColor = New System.Windows.Forms.Label()
         Me.tabOperators = New System.Windows.Forms.TabPage()
         Me.grpServiceList = New System.Windows.Forms.GroupBox()
-        Me.dgOperators = New System.Windows.Forms.DataGridView()
+        Me.dgOperators = New MireLin.OperatorsGrid()
         Me.TabToolTipServiceOpt = New System.Windows.Forms.TabPage()
         Me.grpScan = New System.Windows.Forms.GroupBox()
         Me.rbtChannelsScan = New System.Windows.Forms.RadioButton()

@@ -683,6 +683,49 @@ Public Class fConfig
 End Class
 
 ''' <summary>
+''' dgOperators. Mono's DataGridView, bound to a table, takes its new row away when the user enters it
+''' and shows the table's added row last instead: the end of any cell edit in that row then counts as
+''' the end of the new row, and the grid drops the row under the current cell and cancels the added one
+''' (Tab or a click in the row killed the program). Under Mono the row is added above the new row when
+''' the user starts editing, as .NET does, and goes into the table when the user leaves it; a refusal
+''' (an id in use or missing) raises DataError and keeps the user in the row, a row left empty is dropped.
+''' </summary>
+Public Class OperatorsGrid
+    Inherits DataGridView
+
+    Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
+    Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+        ' Mono's binding position (never the new row) has moved the current cell up: back to the new row.
+        If OnMono Then CurrentCell = e.Row.Cells(CurrentCell.ColumnIndex) Else MyBase.OnUserAddedRow(e)
+    End Sub
+
+    Public Overrides Function BeginEdit(ByVal selectAll As Boolean) As Boolean
+        If OnMono AndAlso CurrentCell IsNot Nothing AndAlso CurrentCell.RowIndex = NewRowIndex Then BindingContext(DataSource).AddNew()
+        Return MyBase.BeginEdit(selectAll)
+    End Function
+
+    Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+        Dim added As DataRowView = If(OnMono AndAlso CurrentRow IsNot Nothing AndAlso rowIndex <> CurrentRow.Index, TryCast(CurrentRow.DataBoundItem, DataRowView), Nothing)
+        If added IsNot Nothing AndAlso added.IsNew Then
+            If Not EndEdit() Then Return False
+            Try
+                BindingContext(DataSource).EndCurrentEdit()
+                ' Mono's grid shows one more row for the stored one.
+                Rows.RemoveAt(NewRowIndex - 1)
+            Catch ex As Exception When String.Concat(added.Row.ItemArray) = ""
+                BindingContext(DataSource).CancelCurrentEdit()
+                rowIndex = Math.Min(rowIndex, NewRowIndex)
+            Catch ex As Exception
+                OnDataError(False, New DataGridViewDataErrorEventArgs(ex, CurrentCell.ColumnIndex, CurrentCell.RowIndex, DataGridViewDataErrorContexts.Commit))
+                Return False
+            End Try
+        End If
+        Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+    End Function
+End Class
+
+''' <summary>
 ''' A language of cmbLanguage: its name as shown and the culture it stands for.
 ''' </summary>
 Public Class ctryItem
