@@ -448,11 +448,11 @@ Public Class fConfig
         dlg.CustomColors = ParseAndLoadCustomColours()
         If e.ColumnIndex = 2 Then
             ' The cell stores the colour as a signed ARGB integer. For example, opaque red is
-            ' 0xFFFF0000, stored as -65536.
-            dlg.Color = Color.FromArgb(CInt(dgOperators.CurrentCell.Value))
+            ' 0xFFFF0000, stored as -65536. A row being added has none yet (DBNull, shown as "").
+            dlg.Color = Color.FromArgb(CInt(Val(dgOperators(e.ColumnIndex, e.RowIndex).FormattedValue)))
             If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                dgOperators.CurrentCell.Style.BackColor = dlg.Color
-                dgOperators.CurrentCell.Value = dgOperators.CurrentCell.Style.BackColor.ToArgb
+                dgOperators(e.ColumnIndex, e.RowIndex).Style.BackColor = dlg.Color
+                dgOperators(e.ColumnIndex, e.RowIndex).Value = dgOperators(e.ColumnIndex, e.RowIndex).Style.BackColor.ToArgb
             End If
         End If
         ' Custom colours are saved even when the dialog was cancelled or another column was
