@@ -20,6 +20,38 @@ Public Class SettingsTests
         Return If(fi Is Nothing, f.Text, CStr(fi.GetValue(f)))
     End Function
 
+    ''' <summary>A click on a grid cell: the grid takes the focus, then its own mouse handling runs.</summary>
+    Private Shared Sub Click(g As DataGridView, col As Integer, row As Integer)
+        g.Focus()
+        Dim r = g.GetCellDisplayRectangle(col, row, False)
+        GetType(DataGridView).GetMethod("OnMouseDown", Flags).Invoke(g, {New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0)})
+    End Sub
+
+    ''' <summary>
+    ''' A quick double-click on a cell as Mono's grid takes it: the cell under the pointer gets CellDoubleClick,
+    ''' the presses land where the last click was (the current cell stays).
+    ''' </summary>
+    Private Shared Sub DoubleClick(g As DataGridView, col As Integer, row As Integer)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Flags).Invoke(g, {New DataGridViewCellEventArgs(col, row)})
+    End Sub
+
+    ''' <summary>
+    ''' Keys typed (SendKeys' notation) as X key events to the focused control, one by one; a Tab or an Enter
+    ''' goes to its PreProcessMessage first, as the dialog's own loop does (DoEvents leaves that out).
+    ''' </summary>
+    Private Shared Sub Type(f As Form, text As String)
+        Dim sk = GetType(SendKeys), st = BindingFlags.Static Or BindingFlags.NonPublic
+        Dim xplat = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+        For Each k As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(text, "{[^}]+}|.")
+            Dim focused = Control.FromHandle(CType(xplat.GetMethod("GetFocus", st).Invoke(Nothing, Nothing), IntPtr))
+            Dim dialogKey = If(k.Value = "{TAB}", Keys.Tab, If(k.Value = "{ENTER}", Keys.Return, Keys.None))
+            If dialogKey <> Keys.None AndAlso focused.PreProcessMessage(Windows.Forms.Message.Create(focused.Handle, &H100, New IntPtr(dialogKey), IntPtr.Zero)) Then Continue For
+            sk.GetMethod("Parse", st).Invoke(Nothing, {k.Value})
+            xplat.GetMethod("SendInput", st).Invoke(Nothing, {f.Handle, sk.GetField("keys", st).GetValue(Nothing)})
+            Application.DoEvents()
+        Next
+    End Sub
+
     ''' <summary>The ColorDialog behind Mono's colour dialog window, or Nothing.</summary>
     Private Shared Function ColorDialogOf(f As Form) As ColorDialog
         Dim fi = f.GetType().GetField("owner", Flags)
@@ -105,9 +137,13 @@ Public Class SettingsTests
                               .chkBoxTTOpInfos.SetItemChecked(8, True)
                               .rbtChannelsScan.PerformClick()
                               .tabContainer.SelectedTab = .tabOperators
-                              ' Double-click on the first operator's colour.
-                              .dgOperators.CurrentCell = .dgOperators(2, 0)
-                              .dgOperators.GetType().GetMethod("OnCellDoubleClick", Flags).Invoke(.dgOperators, {New DataGridViewCellEventArgs(2, 0)})
+                              ' A new operator: its name in the new row, Tab, a double-click on its colour, its
+                              ' MCC+MNC, Enter; then a click on the first operator's MCC+MNC, a double-click on its colour.
+                              Dim g = .dgOperators, row = g.NewRowIndex
+                              Click(g, 0, row) : Type(c, "New Op{TAB}")
+                              DoubleClick(g, 2, row)
+                              Click(g, 3, row) : Type(c, "22277{ENTER}")
+                              Click(g, 3, 0) : DoubleClick(g, 2, 0)
                               .tabContainer.SelectedTab = .tabCustomerData
                               .txName.Text = "Ada"
                               .btnOk.PerformClick()
@@ -132,8 +168,9 @@ Public Class SettingsTests
             Assert.True(s.chkbx_RSRP)
             Assert.False(s.FullScanMode)
             Assert.Contains("|Ada|", System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(clRegKey.ReadKey("cKeyU", ""))))
-            ' The recoloured operator comes back from local.xml.
+            ' The recoloured and the added operator come back from local.xml.
             Assert.Equal(CStr(Color.FromArgb(255, 0, 200, 0).ToArgb), CStr(dtServices.Select("id='" & recoloured & "'")(0)("color")))
+            Assert.Equal({"New Op", CStr(Color.FromArgb(255, 0, 200, 0).ToArgb)}, {CStr(dtServices.Select("id='22277'")(0)("name")), CStr(dtServices.Select("id='22277'")(0)("color"))})
         Finally
             Ui.Run(Sub()
                        Config = before
@@ -149,11 +186,11 @@ Public Class SettingsTests
     <Fact>
     Public Sub Options_RefusesADuplicateOperatorId()
         Dim main = Ui.ShowMain()
-        Dim refused As String = Nothing
+        Dim refused As New List(Of String)
         Dim busy = False, stuck = 0
         Ui.OnDialog = Function(f)
                           If Not TypeOf f Is fConfig Then
-                              If refused Is Nothing Then refused = Message(f)
+                              refused.Add(Message(f))
                               Return DialogResult.OK
                           End If
                           ' A dialog that can't close (its Load broke) is thrown away after 30 s.
@@ -164,16 +201,12 @@ Public Class SettingsTests
                           c.BeginInvoke(New Action(Sub()
                                                        Try
                                                        c.tabContainer.SelectedTab = c.tabOperators
-                                                       Dim g = c.dgOperators
-                                                       ' The second operator's id typed as the first's, then the row left.
-                                                       g.CurrentCell = g(3, 1)
-                                                       g.BeginEdit(True)
-                                                       g.EditingControl.Text = CStr(g(3, 0).Value)
-                                                       g.EndEdit()
-                                                       g.CurrentCell = g(3, 0)
-                                                       ' Escape, then Cancel.
-                                                       g.CancelEdit()
-                                                       CType(c.BindingContext(g.DataSource), CurrencyManager).CancelCurrentEdit()
+                                                       Dim g = c.dgOperators, used = CStr(g(3, 0).Value), row = g.NewRowIndex
+                                                       ' The first operator's id typed into the new row, Enter; then a free one.
+                                                       Click(g, 3, row) : Type(c, used & "{ENTER}")
+                                                       Click(g, 3, row) : Type(c, "9{ENTER}")
+                                                       ' The first operator's id typed over the second's, Enter; then Cancel.
+                                                       Click(g, 3, 1) : Type(c, used & "{ENTER}")
                                                        Finally
                                                            c.DialogResult = DialogResult.Cancel
                                                        End Try
@@ -185,7 +218,8 @@ Public Class SettingsTests
         Finally
             Ui.OnDialog = AddressOf Ui.DefaultAnswer
         End Try
-        Assert.Equal(rsstrings.GetString("cMCCMNCUnique"), refused)
+        Dim unique = rsstrings.GetString("cMCCMNCUnique")
+        Assert.Equal({unique, unique}, refused)
     End Sub
 
     <Fact>
