@@ -714,8 +714,9 @@ Public Class OperatorsGrid
                 ' Mono's grid shows one more row for the stored one.
                 Rows.RemoveAt(NewRowIndex - 1)
             Catch ex As Exception When String.Concat(added.Row.ItemArray) = ""
+                ' Left empty for a row above: dropped. The new row below it looks the same: the user stays.
+                If rowIndex > CurrentRow.Index Then Return False
                 BindingContext(DataSource).CancelCurrentEdit()
-                rowIndex = Math.Min(rowIndex, NewRowIndex)
             Catch ex As Exception
                 OnDataError(False, New DataGridViewDataErrorEventArgs(ex, CurrentCell.ColumnIndex, CurrentCell.RowIndex, DataGridViewDataErrorContexts.Commit))
                 Return False
