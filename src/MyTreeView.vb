@@ -12,7 +12,7 @@ Public Class MyTreeView
     ''' </summary>
     Protected Overrides Sub OnDrawNode(e As DrawTreeNodeEventArgs)
         MyBase.OnDrawNode(e)
-        If e.DrawDefault AndAlso CheckBoxes AndAlso e.Node.Level > 1 AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+        If e.DrawDefault AndAlso CheckBoxes AndAlso e.Node.Level > 1 AndAlso OnMono Then
             Dim left As Integer = e.Node.Bounds.Left + 5 - Indent - If(ImageList Is Nothing, 0, ImageList.ImageSize.Width + 3)
             CheckBoxRenderer.DrawCheckBox(e.Graphics, New Point(left - 1, e.Bounds.Top + (e.Bounds.Height - 13) \ 2),
                 If(e.Node.Checked, VisualStyles.CheckBoxState.CheckedNormal, VisualStyles.CheckBoxState.UncheckedNormal))

@@ -693,8 +693,6 @@ End Class
 Public Class OperatorsGrid
     Inherits DataGridView
 
-    Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
-
     Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
         ' Mono's binding position (never the new row) has moved the current cell up: back to the new row.
         If OnMono Then CurrentCell = e.Row.Cells(CurrentCell.ColumnIndex) Else MyBase.OnUserAddedRow(e)

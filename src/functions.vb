@@ -168,6 +168,9 @@ Partial Public Class functions
         Return dt
     End Function
 
+    ''' <summary>True when Mono's Windows Forms runs the program (MyTreeView, OperatorsGrid make up for it).</summary>
+    Friend Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
     ''' <summary>
     ''' Opens a document or a web address with the system's viewer. Mono hands neither to the
     ''' desktop itself, so on Linux xdg-open gets it (a path with '/' separators).
