@@ -74,7 +74,8 @@ Module TelitModule
         ElseIf c = "AT+CGSN" Then
             info.Add(imei)
         ElseIf c = "AT#SWPKGV" Then
-            If IO.File.Exists(IO.Path.Combine(run, "firmware")) Then firmware = IO.File.ReadAllText(IO.Path.Combine(run, "firmware")).Trim()
+            Dim loaded = IO.Path.Combine(run, "firmware")
+            If IO.File.Exists(loaded) Then firmware = IO.File.ReadAllText(loaded).Trim()
             info.Add(firmware)
         ElseIf c = "AT#TESTMODE?" Then
             info.Add("#TESTMODE: " & testMode)
