@@ -46,19 +46,10 @@ Public Class FilesTests
                End Function
     End Function
 
-    Private Sub Click(item As Func(Of ToolStripItem), Optional answer As Func(Of Form, DialogResult) = Nothing)
-        Ui.OnDialog = If(answer, AddressOf Ui.DefaultAnswer)
-        Try
-            Ui.Run(Sub() item().PerformClick())
-        Finally
-            Ui.OnDialog = AddressOf Ui.DefaultAnswer
-        End Try
-    End Sub
-
     Private Function SavedScan() As String
         Scan()
         Dim file = Path.Combine(dir, "scan.xml")
-        Click(Function() main.miFileSave, FileDialogAnswer(file))
+        Ui.Click(Function() main.miFileSave, FileDialogAnswer(file))
         Return file
     End Function
 
@@ -135,7 +126,7 @@ Public Class FilesTests
         Scan()
         Dim scanned = Rows()
         Dim file = Path.Combine(dir, "saved.xml")
-        Click(Function() main.tssSaveAs, FileDialogAnswer(file))
+        Ui.Click(Function() main.tssSaveAs, FileDialogAnswer(file))
         Ui.Run(Sub()
                    InitProjectData()
                    ClearAllGraphs()
@@ -149,8 +140,8 @@ Public Class FilesTests
     Public Sub ExportCsv_FromMenuAndToolbar_WritesEveryRowUnderItsBand()
         Scan()
         Dim csv = Path.Combine(dir, "scan.csv"), csv2 = Path.Combine(dir, "scan2.csv")
-        Click(Function() main.miExportData, FileDialogAnswer(csv))
-        Click(Function() main.tssMakeExcel, FileDialogAnswer(csv2))
+        Ui.Click(Function() main.miExportData, FileDialogAnswer(csv))
+        Ui.Click(Function() main.tssMakeExcel, FileDialogAnswer(csv2))
         ' A title line per band, the column header, then the band's rows (frequency first).
         Dim sections = File.ReadAllText(csv).Split({vbCrLf & vbCrLf}, StringSplitOptions.None).Skip(1) _
             .Select(Function(s) s.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)).ToList()
@@ -170,7 +161,7 @@ Public Class FilesTests
         Dim asked = Function() Ui.Dialogs.Where(Function(d) d.StartsWith(Ui.Run(Function() rsstrings.GetString("fAskSaveScan")) & ":")).Count()
         Dim count = asked()
         ' Cancel, from the menu and from the window's close box: the program stays, with its scan.
-        Click(Function() main.miExit)
+        Ui.Click(Function() main.miExit)
         Ui.Run(Sub() main.Close())
         Assert.Equal(count + 2, asked())
         Assert.True(Ui.Run(Function() main.Visible))

@@ -36,17 +36,13 @@ Public Class ReportsTests
         LoadScan()
         Dim pdf As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".pdf")
         ' The save dialog: the file name typed in, then Save.
-        Ui.OnDialog = Function(f)
-                          If f.Text <> "Save As" Then Return DialogResult.Cancel
-                          f.Controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".pdf")).Text = pdf
-                          f.BeginInvoke(New Action(AddressOf CType(f.AcceptButton, Button).PerformClick))
-                          Return DialogResult.None
-                      End Function
-        Try
-            Ui.Run(Sub() MireLin.My.MyProject.Forms.fMain.tssMakePDF.PerformClick())
-        Finally
-            Ui.OnDialog = AddressOf Ui.DefaultAnswer
-        End Try
+        Ui.Click(Function() MireLin.My.MyProject.Forms.fMain.tssMakePDF,
+                 Function(f)
+                     If f.Text <> "Save As" Then Return DialogResult.Cancel
+                     f.Controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".pdf")).Text = pdf
+                     f.BeginInvoke(New Action(AddressOf CType(f.AcceptButton, Button).PerformClick))
+                     Return DialogResult.None
+                 End Function)
 
         ' Page 1 the six charts and the legend, page 2 the tables of every band, then each band
         ' with its chart above its table.
@@ -65,21 +61,17 @@ Public Class ReportsTests
         Dim count = Function() If(Directory.Exists(printed), Directory.GetFiles(printed).Length, 0)
         Dim before As Integer = count()
         Dim status As String = Nothing
-        Ui.OnDialog = Function(f)
-                          Dim dialog = TryCast(f, fCustomPrint)
-                          If dialog Is Nothing Then Return DialogResult.Cancel
-                          If status IsNot Nothing Then Return DialogResult.None
-                          status = dialog.lStatusDescription.Text
-                          dialog.rbFullPage.PerformClick()
-                          ' Clicked once this answer is done, so a message the print opens gets answered.
-                          dialog.BeginInvoke(New Action(AddressOf dialog.btnPrint.PerformClick))
-                          Return DialogResult.None
-                      End Function
-        Try
-            Ui.Run(Sub() MireLin.My.MyProject.Forms.fMain.tssPrint.PerformClick())
-        Finally
-            Ui.OnDialog = AddressOf Ui.DefaultAnswer
-        End Try
+        Ui.Click(Function() MireLin.My.MyProject.Forms.fMain.tssPrint,
+                 Function(f)
+                     Dim dialog = TryCast(f, fCustomPrint)
+                     If dialog Is Nothing Then Return DialogResult.Cancel
+                     If status IsNot Nothing Then Return DialogResult.None
+                     status = dialog.lStatusDescription.Text
+                     dialog.rbFullPage.PerformClick()
+                     ' Clicked once this answer is done, so a message the print opens gets answered.
+                     dialog.BeginInvoke(New Action(AddressOf dialog.btnPrint.PerformClick))
+                     Return DialogResult.None
+                 End Function)
 
         Assert.Equal(rsstrings.GetString("prtEnabled"), status)
         Dim limit = DateTime.Now.AddSeconds(60)

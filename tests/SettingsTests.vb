@@ -188,36 +188,32 @@ Public Class SettingsTests
         Dim main = Ui.ShowMain()
         Dim refused As New List(Of String)
         Dim busy = False, stuck = 0
-        Ui.OnDialog = Function(f)
-                          If Not TypeOf f Is fConfig Then
-                              refused.Add(Message(f))
-                              Return DialogResult.OK
-                          End If
-                          ' A dialog that can't close (its Load broke) is thrown away after 30 s.
-                          If busy Then stuck += 1 : If stuck = 200 Then f.Dispose()
-                          If busy Then Return DialogResult.None
-                          busy = True
-                          Dim c = DirectCast(f, fConfig)
-                          c.BeginInvoke(New Action(Sub()
-                                                       Try
-                                                       c.tabContainer.SelectedTab = c.tabOperators
-                                                       Dim g = c.dgOperators, used = CStr(g(3, 0).Value), row = g.NewRowIndex
-                                                       ' The first operator's id typed into the new row, Enter; then a free one.
-                                                       Click(g, 3, row) : Type(c, used & "{ENTER}")
-                                                       Click(g, 3, row) : Type(c, "9{ENTER}")
-                                                       ' The first operator's id typed over the second's, Enter; then Cancel.
-                                                       Click(g, 3, 1) : Type(c, used & "{ENTER}")
-                                                       Finally
-                                                           c.DialogResult = DialogResult.Cancel
-                                                       End Try
-                                                   End Sub))
-                          Return DialogResult.None
-                      End Function
-        Try
-            Ui.Run(Sub() main.miOptions.PerformClick())
-        Finally
-            Ui.OnDialog = AddressOf Ui.DefaultAnswer
-        End Try
+        Ui.Click(Function() main.miOptions,
+                 Function(f)
+                     If Not TypeOf f Is fConfig Then
+                         refused.Add(Message(f))
+                         Return DialogResult.OK
+                     End If
+                     ' A dialog that can't close (its Load broke) is thrown away after 30 s.
+                     If busy Then stuck += 1 : If stuck = 200 Then f.Dispose()
+                     If busy Then Return DialogResult.None
+                     busy = True
+                     Dim c = DirectCast(f, fConfig)
+                     c.BeginInvoke(New Action(Sub()
+                                                  Try
+                                                  c.tabContainer.SelectedTab = c.tabOperators
+                                                  Dim g = c.dgOperators, used = CStr(g(3, 0).Value), row = g.NewRowIndex
+                                                  ' The first operator's id typed into the new row, Enter; then a free one.
+                                                  Click(g, 3, row) : Type(c, used & "{ENTER}")
+                                                  Click(g, 3, row) : Type(c, "9{ENTER}")
+                                                  ' The first operator's id typed over the second's, Enter; then Cancel.
+                                                  Click(g, 3, 1) : Type(c, used & "{ENTER}")
+                                                  Finally
+                                                      c.DialogResult = DialogResult.Cancel
+                                                  End Try
+                                              End Sub))
+                     Return DialogResult.None
+                 End Function)
         Dim unique = rsstrings.GetString("cMCCMNCUnique")
         Assert.Equal({unique, unique}, refused)
     End Sub
@@ -365,15 +361,11 @@ Public Class SettingsTests
     Public Sub About_ShowsNameVersionAndCopyright()
         Dim main = Ui.ShowMain()
         Dim shown As String = Nothing
-        Ui.OnDialog = Function(f)
-                          shown = String.Join(vbLf, f.Controls.Cast(Of Control).Select(Function(c) c.Text))
-                          Return DialogResult.OK
-                      End Function
-        Try
-            Ui.Run(Sub() main.miAboutBox.PerformClick())
-        Finally
-            Ui.OnDialog = AddressOf Ui.DefaultAnswer
-        End Try
+        Ui.Click(Function() main.miAboutBox,
+                 Function(f)
+                     shown = String.Join(vbLf, f.Controls.Cast(Of Control).Select(Function(c) c.Text))
+                     Return DialogResult.OK
+                 End Function)
         ' The program's name, version and copyright: under the runner the program is the runner.
         Dim program = Assembly.GetEntryAssembly()
         Assert.Contains(Application.ProductName, shown)

@@ -42,6 +42,16 @@ Public Module Ui
         Return result
     End Function
 
+    ''' <summary>Clicks the menu or toolbar item on the UI thread, answering the dialogs it opens.</summary>
+    Public Sub Click(item As Func(Of ToolStripItem), Optional answer As Func(Of Form, DialogResult) = Nothing)
+        OnDialog = If(answer, AddressOf DefaultAnswer)
+        Try
+            Run(Sub() item().PerformClick())
+        Finally
+            OnDialog = AddressOf DefaultAnswer
+        End Try
+    End Sub
+
     ''' <summary>Waits (letting the UI thread work) until the condition holds on the UI thread.</summary>
     Public Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 60) As Boolean
         Dim limit = DateTime.Now.AddSeconds(seconds)
