@@ -8,14 +8,20 @@ Public Class MyTreeView
     ''' In OwnerDrawAll mode Mono draws only the text of a node the DrawNode handler leaves to the
     ''' control (DrawDefault), where Windows draws its check box too: the box is drawn here, over the
     ''' place where Mono takes a click on it (its CheckBoxLeft, 1 to 9 pixels to the right). Level 1
-    ''' holds the group nodes, whose box fMain's HideCheckBox hides.
+    ''' holds the group nodes, whose box fMain's HideCheckBox hides. The node's image (an operator's
+    ''' colour swatch) is drawn here too, in the gap Mono leaves for it before the text.
     ''' </summary>
     Protected Overrides Sub OnDrawNode(e As DrawTreeNodeEventArgs)
         MyBase.OnDrawNode(e)
-        If e.DrawDefault AndAlso CheckBoxes AndAlso e.Node.Level > 1 AndAlso OnMono Then
+        If Not e.DrawDefault OrElse Not OnMono Then Exit Sub
+        If CheckBoxes AndAlso e.Node.Level > 1 Then
             Dim left As Integer = e.Node.Bounds.Left + 5 - Indent - If(ImageList Is Nothing, 0, ImageList.ImageSize.Width + 3)
             CheckBoxRenderer.DrawCheckBox(e.Graphics, New Point(left - 1, e.Bounds.Top + (e.Bounds.Height - 13) \ 2),
                 If(e.Node.Checked, VisualStyles.CheckBoxState.CheckedNormal, VisualStyles.CheckBoxState.UncheckedNormal))
+        End If
+        If ImageList IsNot Nothing AndAlso e.Node.ImageIndex >= 0 AndAlso e.Node.ImageIndex < ImageList.Images.Count Then
+            ImageList.Draw(e.Graphics, e.Node.Bounds.Left - ImageList.ImageSize.Width - 3,
+                e.Bounds.Top + (e.Bounds.Height - ImageList.ImageSize.Height) \ 2, e.Node.ImageIndex)
         End If
     End Sub
 
