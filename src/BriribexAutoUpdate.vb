@@ -97,6 +97,10 @@ Public Class BriribexAutoUpdate
                 fwProc.Start()
 
                 Application.Exit()
+                ' Mono's Application.Exit ends only the innermost message loop (the first-start Options
+                ' dialog's, when the offer comes during it) and leaves this call to return into the
+                ' module check: End ends the program, as the software update does.
+                End
 
             End If
 

@@ -763,10 +763,6 @@ Partial Public Class fMain
 
             ConnectTelitModule()
             updateModuleInfo()
-            ' A firmware update (Yes to its offer) ended the program with Application.Exit, which
-            ' disposed this window: UpdateCommands would get a new fMain from My.Forms, whose
-            ' construction fails under Mono and keeps the program from ending.
-            If IsDisposed Then Exit Sub
 
         Else
 

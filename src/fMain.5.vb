@@ -226,10 +226,6 @@ Partial Public Class fMain
                 UpdateRegisty()
                 MsgBox(rsstrings.GetString("cRestartApplication"), 0 + 0, rsstrings.GetString("cUserMessage"))
                 Application.Restart()
-            ElseIf IsDisposed Then
-                ' A firmware update (Yes to its offer) ended the program from inside this dialog:
-                ' Mono's Application.Exit ended only the dialog's loop, not the main one.
-                End
             End If
         End If
     End Sub
