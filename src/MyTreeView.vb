@@ -14,14 +14,14 @@ Public Class MyTreeView
     Protected Overrides Sub OnDrawNode(e As DrawTreeNodeEventArgs)
         MyBase.OnDrawNode(e)
         If Not e.DrawDefault OrElse Not OnMono Then Exit Sub
+        ' Mono places the text 3 pixels right of the image's place, the image's place right of the box's.
+        Dim imageLeft As Integer = e.Node.Bounds.Left - If(ImageList Is Nothing, 0, ImageList.ImageSize.Width + 3)
         If CheckBoxes AndAlso e.Node.Level > 1 Then
-            Dim left As Integer = e.Node.Bounds.Left + 5 - Indent - If(ImageList Is Nothing, 0, ImageList.ImageSize.Width + 3)
-            CheckBoxRenderer.DrawCheckBox(e.Graphics, New Point(left - 1, e.Bounds.Top + (e.Bounds.Height - 13) \ 2),
+            CheckBoxRenderer.DrawCheckBox(e.Graphics, New Point(imageLeft + 4 - Indent, e.Bounds.Top + (e.Bounds.Height - 13) \ 2),
                 If(e.Node.Checked, VisualStyles.CheckBoxState.CheckedNormal, VisualStyles.CheckBoxState.UncheckedNormal))
         End If
         If ImageList IsNot Nothing AndAlso e.Node.ImageIndex >= 0 AndAlso e.Node.ImageIndex < ImageList.Images.Count Then
-            ImageList.Draw(e.Graphics, e.Node.Bounds.Left - ImageList.ImageSize.Width - 3,
-                e.Bounds.Top + (e.Bounds.Height - ImageList.ImageSize.Height) \ 2, e.Node.ImageIndex)
+            ImageList.Draw(e.Graphics, imageLeft, e.Bounds.Top + (e.Bounds.Height - ImageList.ImageSize.Height) \ 2, e.Node.ImageIndex)
         End If
     End Sub
 
