@@ -79,7 +79,7 @@ Partial Public Class functions
         ' Position values are percentages of the chart. Y = 10 leaves the top tenth for the title.
         fMain.chart700.ChartAreas(0).Position.X = 0
         fMain.chart700.ChartAreas(0).Position.Width = 100
-        fMain.chart700.ChartAreas(0).Position.Height = 100
+        fMain.chart700.ChartAreas(0).Position.Height = 90
         fMain.chart700.ChartAreas(0).Position.Y = 10
         fMain.chart700.IsSoftShadows = True
 
@@ -161,7 +161,7 @@ Partial Public Class functions
 
         fMain.chart800.ChartAreas(0).Position.X = 0
         fMain.chart800.ChartAreas(0).Position.Width = 100
-        fMain.chart800.ChartAreas(0).Position.Height = 100
+        fMain.chart800.ChartAreas(0).Position.Height = 90
         fMain.chart800.ChartAreas(0).Position.Y = 10
 
     End Sub

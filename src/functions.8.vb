@@ -65,10 +65,11 @@ Partial Public Class functions
         fMain.chart900.ChartAreas(0).AxisY.LabelAutoFitStyle = LabelAutoFitStyles.DecreaseFont
 
         ' Position values are percentages of the chart, and setting them turns off automatic
-        ' layout. Y = 10 pushes the plot area down, below the title.
+        ' layout. Y = 10 pushes the plot area down, below the title, and Height = 90 ends it at
+        ' the chart's bottom edge.
         fMain.chart900.ChartAreas(0).Position.X = 0
         fMain.chart900.ChartAreas(0).Position.Width = 100
-        fMain.chart900.ChartAreas(0).Position.Height = 100
+        fMain.chart900.ChartAreas(0).Position.Height = 90
         fMain.chart900.ChartAreas(0).Position.Y = 10
 
     End Sub
@@ -123,7 +124,7 @@ Partial Public Class functions
 
         fMain.chart1800.ChartAreas(0).Position.X = 0
         fMain.chart1800.ChartAreas(0).Position.Width = 100
-        fMain.chart1800.ChartAreas(0).Position.Height = 100
+        fMain.chart1800.ChartAreas(0).Position.Height = 90
         fMain.chart1800.ChartAreas(0).Position.Y = 10
 
     End Sub
@@ -178,7 +179,7 @@ Partial Public Class functions
 
         fMain.chart2100.ChartAreas(0).Position.X = 0
         fMain.chart2100.ChartAreas(0).Position.Width = 100
-        fMain.chart2100.ChartAreas(0).Position.Height = 100
+        fMain.chart2100.ChartAreas(0).Position.Height = 90
         fMain.chart2100.ChartAreas(0).Position.Y = 10
 
     End Sub

@@ -55,7 +55,7 @@ Partial Public Class functions
 
         fMain.chart2600.ChartAreas(0).Position.X = 0
         fMain.chart2600.ChartAreas(0).Position.Width = 100
-        fMain.chart2600.ChartAreas(0).Position.Height = 100
+        fMain.chart2600.ChartAreas(0).Position.Height = 90
         fMain.chart2600.ChartAreas(0).Position.Y = 10
 
     End Sub

@@ -77,4 +77,14 @@ Public Class ChartsTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub BandCharts_AtStart_PlotAreaEndsAtTheChartsBottomEdge()
+        Dim f = ShowMain()
+        Ui.Run(Sub()
+                   For Each c In {f.chart700, f.chart800, f.chart900, f.chart1800, f.chart2100, f.chart2600}
+                       Assert.Equal(100.0F, c.ChartAreas(0).Position.Y + c.ChartAreas(0).Position.Height)
+                   Next
+               End Sub)
+    End Sub
+
 End Class
