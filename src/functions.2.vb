@@ -87,38 +87,43 @@ Partial Public Class functions
         objAnnotationObject5.Name = "marker-1"
         objAnnotationObject6.Name = "marker-1"
         ' Annotation names must be unique within a chart. A chart that already holds a "marker-1"
-        ' from an earlier call rejects this Add, and the empty Catch goes on to the next chart.
-        ' The existing annotation is then the one found by name and restyled, and it keeps the
-        ' orientation it was created with.
+        ' from an earlier call rejects this Add, and the Catch puts the new object in place of the
+        ' old one, so the line follows the bar direction set now.
         Try
             fMain.chart700.Annotations.Add(objAnnotationObject)
         Catch ex As Exception
-
+            fMain.chart700.Annotations.Remove(fMain.chart700.Annotations("marker-1"))
+            fMain.chart700.Annotations.Add(objAnnotationObject)
         End Try
         Try
             fMain.chart800.Annotations.Add(objAnnotationObject2)
         Catch ex As Exception
-
+            fMain.chart800.Annotations.Remove(fMain.chart800.Annotations("marker-1"))
+            fMain.chart800.Annotations.Add(objAnnotationObject2)
         End Try
         Try
             fMain.chart900.Annotations.Add(objAnnotationObject3)
         Catch ex As Exception
-
+            fMain.chart900.Annotations.Remove(fMain.chart900.Annotations("marker-1"))
+            fMain.chart900.Annotations.Add(objAnnotationObject3)
         End Try
         Try
             fMain.chart1800.Annotations.Add(objAnnotationObject4)
         Catch ex As Exception
-
+            fMain.chart1800.Annotations.Remove(fMain.chart1800.Annotations("marker-1"))
+            fMain.chart1800.Annotations.Add(objAnnotationObject4)
         End Try
         Try
             fMain.chart2100.Annotations.Add(objAnnotationObject5)
         Catch ex As Exception
-
+            fMain.chart2100.Annotations.Remove(fMain.chart2100.Annotations("marker-1"))
+            fMain.chart2100.Annotations.Add(objAnnotationObject5)
         End Try
         Try
             fMain.chart2600.Annotations.Add(objAnnotationObject6)
         Catch ex As Exception
-
+            fMain.chart2600.Annotations.Remove(fMain.chart2600.Annotations("marker-1"))
+            fMain.chart2600.Annotations.Add(objAnnotationObject6)
         End Try
 
 
@@ -162,8 +167,7 @@ Partial Public Class functions
 
 
 
-        ' Fetched by name rather than using the new object, because after a rejected Add the chart
-        ' still holds the earlier annotation.
+        ' Fetched by name, as the annotation the chart holds.
         If fMain.chart700.Series.Count > 0 Then
             objAnnotationObject = CType(fMain.chart700.Annotations("marker-1"), DataVisualization.Charting.LineAnnotation)
             ' Non-relative sizing puts position and size in axis units, so the anchor value maps

@@ -40,31 +40,43 @@ Partial Public Class functions
         anotG26.Name = "marker-2"
 
         ' Annotation names must be unique within a chart, so a second call finds "marker-2"
-        ' already present. Add then throws and the new object is dropped, and the catch keeps that
-        ' from stopping the other charts.
+        ' already present. Add then throws, and the catch puts the new object in place of the old
+        ' one, so the line follows the bar direction set now.
         Try
             fMain.chart700.Annotations.Add(anotG7)
         Catch ex As Exception
+            fMain.chart700.Annotations.Remove(fMain.chart700.Annotations.Item("marker-2"))
+            fMain.chart700.Annotations.Add(anotG7)
         End Try
         Try
             fMain.chart800.Annotations.Add(anotG8)
         Catch ex As Exception
+            fMain.chart800.Annotations.Remove(fMain.chart800.Annotations.Item("marker-2"))
+            fMain.chart800.Annotations.Add(anotG8)
         End Try
         Try
             fMain.chart900.Annotations.Add(anotG9)
         Catch ex As Exception
+            fMain.chart900.Annotations.Remove(fMain.chart900.Annotations.Item("marker-2"))
+            fMain.chart900.Annotations.Add(anotG9)
         End Try
         Try
             fMain.chart1800.Annotations.Add(anotG18)
         Catch ex As Exception
+            fMain.chart1800.Annotations.Remove(fMain.chart1800.Annotations.Item("marker-2"))
+            fMain.chart1800.Annotations.Add(anotG18)
         End Try
         Try
             fMain.chart2100.Annotations.Add(anotG21)
         Catch ex As Exception
+            fMain.chart2100.Annotations.Remove(fMain.chart2100.Annotations.Item("marker-2"))
+            fMain.chart2100.Annotations.Add(anotG21)
         End Try
         Try
             fMain.chart2600.Annotations.Add(anotG26)
         Catch ex As Exception
+            fMain.chart2600.Annotations.Remove(fMain.chart2600.Annotations.Item("marker-2"))
+            fMain.chart2600.Annotations.Add(anotG26)
         End Try
         ' A chart with no series shows no marker. The Item lookup relies on the Add above having
         ' left an annotation with this name on every chart.
@@ -100,7 +112,6 @@ Partial Public Class functions
         End If
 
         ' Re-fetch by name so the settings below go to the annotation actually held by the chart.
-        ' On a repeat call that is the one added earlier, not the new object.
         If Not fMain.chart700.Series.Count <= 0 Then
             anotG7 = fMain.chart700.Annotations.Item("marker-2")
             ' False makes the anchors count in axis units, so value is read on the same scale as

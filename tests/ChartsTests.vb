@@ -78,6 +78,25 @@ Public Class ChartsTests
     End Sub
 
     <Fact>
+    Public Sub EnableMarker2_AfterTheBarDirectionChanged_DrawsTheLineOfTheNewDirection()
+        Dim f = Plot()
+        Ui.Run(Sub()
+                   Dim vertical = Config.BarVertical
+                   Try
+                       Config.BarVertical = True
+                       EnableMarker2(50)
+                       Config.BarVertical = False
+                       EnableMarker2(40)
+                   Finally
+                       Config.BarVertical = vertical
+                   End Try
+                   Dim m = f.chart900.Annotations.Single()
+                   Assert.IsType(Of VerticalLineAnnotation)(m)
+                   Assert.Equal({40.0, Double.NaN}, {m.AnchorX, m.AnchorY})
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub BandCharts_AtStart_PlotAreaEndsAtTheChartsBottomEdge()
         Dim f = ShowMain()
         Ui.Run(Sub()
