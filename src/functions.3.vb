@@ -313,9 +313,10 @@ Partial Public Class functions
         ' 20x12 placeholder for image index 0. The transparent fill leaves it blank, so mode and
         ' "All" nodes show no colour swatch.
         Dim oBitmap2 As New Bitmap(20, 12)
-        Dim oGraphic2 As Graphics = Graphics.FromImage(oBitmap2)
-        Dim oRectangle2 As New Rectangle(1, 1, 18, 10)
-        oGraphic2.FillRectangle(New SolidBrush(Color.Transparent), oRectangle2)
+        Using oGraphic2 As Graphics = Graphics.FromImage(oBitmap2), oBrush2 As New SolidBrush(Color.Transparent)
+            Dim oRectangle2 As New Rectangle(1, 1, 18, 10)
+            oGraphic2.FillRectangle(oBrush2, oRectangle2)
+        End Using
         ImageList1.Images.Add(oBitmap2)
 
         ' Nodes(1) holds the network modes and Nodes(0) the services. Both start with their "All"
@@ -355,11 +356,12 @@ Partial Public Class functions
                 If sRec1.ServiceColor <> 0 Then
 
                     Dim oBitmap As New Bitmap(20, 12)
-                    Dim oGraphic As Graphics = Graphics.FromImage(oBitmap)
-                    Dim oRectangle As New Rectangle(1, 1, 18, 10)
                     ' ServiceColor is read as a packed ARGB integer. A value whose alpha byte is 0
                     ' draws an invisible swatch.
-                    oGraphic.FillRectangle(New SolidBrush(Color.FromArgb(sRec1.ServiceColor)), oRectangle)
+                    Using oGraphic As Graphics = Graphics.FromImage(oBitmap), oBrush As New SolidBrush(Color.FromArgb(sRec1.ServiceColor))
+                        Dim oRectangle As New Rectangle(1, 1, 18, 10)
+                        oGraphic.FillRectangle(oBrush, oRectangle)
+                    End Using
                     ImageList1.Images.Add(oBitmap)
                 Else
                     ImageList1.Images.Add(My.Resources.cross_section)
