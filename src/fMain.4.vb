@@ -29,7 +29,6 @@ Partial Public Class fMain
                 spModule.Open()
             End If
         Catch ex As Exception
-            spModule.Container.Dispose()
             ' cmStatus = True marks the returned result as a failed serial session.
             RetList.cmStatus = True
             spModule.Close()

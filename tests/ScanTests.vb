@@ -117,6 +117,27 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub Scan_OnAPortThatDoesNotOpen_EndsAsFailedWithoutTheLastScansBars()
+        Dim f = MainConnected()
+        Scan(f)
+        Dim port = Config.srPort
+        Try
+            Ui.Run(Sub()
+                       spModule.Close()
+                       Config.srPort = "/dev/ttyACM7"
+                   End Sub)
+            Scan(f)
+        Finally
+            Ui.Run(Sub() Config.srPort = port)
+        End Try
+        Ui.Run(Sub()
+                   Assert.True(fObj.cmStatus)
+                   Assert.False(CheckBitStatus(Config.SoftwareStatus, BitMode.Bit3))
+                   Assert.All(Charts(f), Sub(c) Assert.Empty(c.Series))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Scan_AsksOnceForEachUnknownOperatorAndDrawsItInItsNewColour()
         Dim f = MainConnected()
         ' A second stand-in answering with cells-unknown.txt: 222 99 (two cells) and 222 98 are
