@@ -114,10 +114,11 @@ ReadLine:
             While (True)
 
                 If bkgWorker.CancellationPending = True Then
-                    spModule.BaseStream.Dispose()
+                    ' The AT aborts the survey; the port is released once its answer is dropped.
                     spModule.WriteLine("AT")
                     Thread.Sleep(300)
                     spModule.DiscardInBuffer()
+                    spModule.Close()
                     e.Cancel = True
                     Exit Sub
                 End If

@@ -110,6 +110,10 @@ Public Class ScanTests
                    Assert.False(f.tssStopScan.Enabled)
                    Assert.All(Charts(f), Sub(c) Assert.Empty(c.Series))
                End Sub)
+        ' The stop reached the module too: nothing more of its survey comes.
+        Ui.Run(Sub() SafetyModemAccess())
+        Threading.Thread.Sleep(3000)
+        Ui.Run(Sub() Assert.Equal(0, spModule.BytesToRead))
         ' The module answers the next scan, started a moment later, as before.
         Threading.Thread.Sleep(1000)
         Scan(f)
