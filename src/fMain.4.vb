@@ -108,7 +108,7 @@ LableBandFullScan:
             spModule.ReadTimeout = 300
 
 ' From here on ReadLine gives up after 300 ms. A timeout lands in the catch below and retries, so
-' a band ends only on an OK or ERROR line or on cancellation.
+' a band ends only on an OK or ERROR line, on cancellation or on a failed read.
 ReadLine:
 
             While (True)
@@ -130,9 +130,9 @@ ReadLine:
 
                 Try
                     sTemp = spModule.ReadLine()
-                Catch ex As Exception
+                Catch ex As TimeoutException
                     ' This jumps back to the top of the read loop, so cancellation is still
-                    ' checked between timeouts.
+                    ' checked between timeouts. Any other read failure ends the scan as failed.
                     GoTo ReadLine
                 End Try
 
