@@ -312,166 +312,169 @@ Partial Public Class fMain
         End If
 
 
-        If spModule.IsOpen Then
+        Try
+            If spModule.IsOpen Then
 
-            Dim ATResponse As New List(Of String)
-            Dim ATString As String = ""
+                Dim ATResponse As New List(Of String)
+                Dim ATString As String = ""
 
-            ' Longer timeout for the first query than for the reads that follow.
-            spModule.ReadTimeout = 5000
+                ' Longer timeout for the first query than for the reads that follow.
+                spModule.ReadTimeout = 5000
 
 
-            '-------------------------------------------------
-            spModule.WriteLine("AT#TESTMODE?" & vbCr)
-            WriteLog(5, "AT#TESTMODE?" & vbCrLf)
-            ' Only a line equal to "OK" ends this loop; any other final reply leaves ReadLine
-            ' waiting out ReadTimeout, and the exception is not caught in this method.
-            Do
+                '-------------------------------------------------
+                spModule.WriteLine("AT#TESTMODE?" & vbCr)
+                WriteLog(5, "AT#TESTMODE?" & vbCrLf)
+                ' Only a line equal to "OK" ends this loop; any other final reply leaves ReadLine
+                ' waiting out ReadTimeout, and the exception leaves this method through the
+                ' Finally below, which closes the port.
+                Do
 
-                ATString = spModule.ReadLine
-                ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
-                WriteLog(5, ATResponse.Last & vbCrLf)
+                    ATString = spModule.ReadLine
+                    ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
+                    WriteLog(5, ATResponse.Last & vbCrLf)
 
-            Loop Until ATResponse.Last = "OK"
-            '-------------------------------------------------
-            For i As Integer = 0 To ATResponse.Count - 1
+                Loop Until ATResponse.Last = "OK"
+                '-------------------------------------------------
+                For i As Integer = 0 To ATResponse.Count - 1
 
-                If ATResponse(i).Contains("TESTMODE") Then
+                    If ATResponse(i).Contains("TESTMODE") Then
 
-                    Dim valRead As String = (ATResponse(i).Split(" ").FirstOrDefault(Function(f) IsNumeric(f)))
+                        Dim valRead As String = (ATResponse(i).Split(" ").FirstOrDefault(Function(f) IsNumeric(f)))
 
-                    If valRead IsNot Nothing Then
+                        If valRead IsNot Nothing Then
 
-                        ' Numeric opeTestMode is compared with the string read from the reply
-                        ' through VB conversion. On a mismatch the module is switched and the
-                        ' method returns before IMEI, model and firmware are read.
-                        If Config.opeTestMode <> valRead Then
+                            ' Numeric opeTestMode is compared with the string read from the reply
+                            ' through VB conversion. On a mismatch the module is switched and the
+                            ' method returns before IMEI, model and firmware are read.
+                            If Config.opeTestMode <> valRead Then
 
-                            ATResponse.Clear()
-                            spModule.ReadTimeout = 1000
-                            spModule.WriteLine(String.Format("AT#TESTMODE=""{0}"" ", "OM") & vbCr)
-                            WriteLog(5, String.Format("AT#TESTMODE=""{0}"" ", "OM") & vbCrLf)
-                            Do
+                                ATResponse.Clear()
+                                spModule.ReadTimeout = 1000
+                                spModule.WriteLine(String.Format("AT#TESTMODE=""{0}"" ", "OM") & vbCr)
+                                WriteLog(5, String.Format("AT#TESTMODE=""{0}"" ", "OM") & vbCrLf)
+                                Do
 
-                                ATString = spModule.ReadLine
-                                ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
-                                WriteLog(5, ATResponse.Last & vbCrLf)
+                                    ATString = spModule.ReadLine
+                                    ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
+                                    WriteLog(5, ATResponse.Last & vbCrLf)
 
-                            Loop Until ATResponse.Last = "OK"
-                            Exit Sub
+                                Loop Until ATResponse.Last = "OK"
+                                Exit Sub
+
+                            End If
 
                         End If
 
                     End If
+                Next
+                '-------------------------------------------------
+
+                If Config.opeTestMode = 0 Then
+
+                    ATResponse.Clear()
+                    spModule.ReadTimeout = 1000
+                    spModule.WriteLine("AT+CGSN" & vbCr)
+                    WriteLog(5, "AT+CGSN" & vbCrLf)
+                    Do
+
+                        ATString = spModule.ReadLine
+                        ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
+                        WriteLog(5, ATResponse.Last & vbCrLf)
+
+                    Loop Until ATResponse.Last = "OK"
+
+                    ' Index 2 relies on the fixed line order of the reply; blank lines are kept in
+                    ' ATResponse here, unlike in TelitScanner, so they count toward the index.
+                    Config.imei = CLng(ATResponse(2).Split(" ").FirstOrDefault(Function(f) IsNumeric(f)))
+
+
+                    ATResponse.Clear()
+                    spModule.ReadTimeout = 1000
+                    spModule.WriteLine("AT+CGMM" & vbCr)
+                    WriteLog(5, "AT+CGMM" & vbCrLf)
+                    Do
+
+                        ATString = spModule.ReadLine
+                        ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
+                        WriteLog(5, ATResponse.Last & vbCrLf)
+
+                    Loop Until ATResponse.Last = "OK"
+
+                    Config.telitModule = ATResponse(2)
+
+                    ATResponse.Clear()
+                    spModule.WriteLine("AT#SWPKGV" & vbCr)
+                    WriteLog(5, "AT#SWPKGV" & vbCrLf)
+                    Do
+
+                        ATString = spModule.ReadLine
+                        ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
+                        WriteLog(5, ATResponse.Last & vbCrLf)
+
+                    Loop Until ATResponse.Last = "OK"
+                    Config.telitFw = ATResponse(2)
+
+
+                    ATResponse.Clear()
+
+                    spModule.ReadTimeout = 5000
+                    spModule.WriteLine("AT#GPIO=1,0,2" & vbCr)
+                    WriteLog(5, "AT#GPIO=1,0,2" & vbCrLf)
+                    Do
+
+                        ATString = spModule.ReadLine
+                        ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
+                        WriteLog(5, ATResponse.Last & vbCrLf)
+
+                    Loop Until ATResponse.Last = "OK"
+
+                    ATResponse.Clear()
+
+                    spModule.ReadTimeout = 5000
+                    spModule.WriteLine("AT#SLED=2" & vbCr)
+                    WriteLog(5, "AT#SLED=2" & vbCrLf)
+                    Do
+
+                        ATString = spModule.ReadLine
+                        ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
+                        WriteLog(5, ATResponse.Last & vbCrLf)
+
+                    Loop Until ATResponse.Last = "OK"
+
+
+                    ATResponse.Clear()
+
+                    spModule.ReadTimeout = 5000
+                    spModule.WriteLine("AT+WS46=25" & vbCr)
+                    WriteLog(5, "AT+WS46=25" & vbCrLf)
+                    Do
+
+                        ATString = spModule.ReadLine
+                        ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
+                        WriteLog(5, ATResponse.Last & vbCrLf)
+
+                    Loop Until ATResponse.Last = "OK"
+
+                    ATResponse.Clear()
+
+                    spModule.ReadTimeout = 5000
+                    spModule.WriteLine("AT+CFUN=1" & vbCr)
+                    WriteLog(5, "AT+CFUN=1" & vbCrLf)
+                    Do
+
+                        ATString = spModule.ReadLine
+                        ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
+                        WriteLog(5, ATResponse.Last & vbCrLf)
+
+                    Loop Until ATResponse.Last = "OK"
 
                 End If
-            Next
-            '-------------------------------------------------
-
-            If Config.opeTestMode = 0 Then
-
-                ATResponse.Clear()
-                spModule.ReadTimeout = 1000
-                spModule.WriteLine("AT+CGSN" & vbCr)
-                WriteLog(5, "AT+CGSN" & vbCrLf)
-                Do
-
-                    ATString = spModule.ReadLine
-                    ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
-                    WriteLog(5, ATResponse.Last & vbCrLf)
-
-                Loop Until ATResponse.Last = "OK"
-
-                ' Index 2 relies on the fixed line order of the reply; blank lines are kept in
-                ' ATResponse here, unlike in TelitScanner, so they count toward the index.
-                Config.imei = CLng(ATResponse(2).Split(" ").FirstOrDefault(Function(f) IsNumeric(f)))
-
-
-                ATResponse.Clear()
-                spModule.ReadTimeout = 1000
-                spModule.WriteLine("AT+CGMM" & vbCr)
-                WriteLog(5, "AT+CGMM" & vbCrLf)
-                Do
-
-                    ATString = spModule.ReadLine
-                    ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
-                    WriteLog(5, ATResponse.Last & vbCrLf)
-
-                Loop Until ATResponse.Last = "OK"
-
-                Config.telitModule = ATResponse(2)
-
-                ATResponse.Clear()
-                spModule.WriteLine("AT#SWPKGV" & vbCr)
-                WriteLog(5, "AT#SWPKGV" & vbCrLf)
-                Do
-
-                    ATString = spModule.ReadLine
-                    ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
-                    WriteLog(5, ATResponse.Last & vbCrLf)
-
-                Loop Until ATResponse.Last = "OK"
-                Config.telitFw = ATResponse(2)
-
-
-                ATResponse.Clear()
-
-                spModule.ReadTimeout = 5000
-                spModule.WriteLine("AT#GPIO=1,0,2" & vbCr)
-                WriteLog(5, "AT#GPIO=1,0,2" & vbCrLf)
-                Do
-
-                    ATString = spModule.ReadLine
-                    ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
-                    WriteLog(5, ATResponse.Last & vbCrLf)
-
-                Loop Until ATResponse.Last = "OK"
-
-                ATResponse.Clear()
-
-                spModule.ReadTimeout = 5000
-                spModule.WriteLine("AT#SLED=2" & vbCr)
-                WriteLog(5, "AT#SLED=2" & vbCrLf)
-                Do
-
-                    ATString = spModule.ReadLine
-                    ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
-                    WriteLog(5, ATResponse.Last & vbCrLf)
-
-                Loop Until ATResponse.Last = "OK"
-
-
-                ATResponse.Clear()
-
-                spModule.ReadTimeout = 5000
-                spModule.WriteLine("AT+WS46=25" & vbCr)
-                WriteLog(5, "AT+WS46=25" & vbCrLf)
-                Do
-
-                    ATString = spModule.ReadLine
-                    ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
-                    WriteLog(5, ATResponse.Last & vbCrLf)
-
-                Loop Until ATResponse.Last = "OK"
-
-                ATResponse.Clear()
-
-                spModule.ReadTimeout = 5000
-                spModule.WriteLine("AT+CFUN=1" & vbCr)
-                WriteLog(5, "AT+CFUN=1" & vbCrLf)
-                Do
-
-                    ATString = spModule.ReadLine
-                    ATResponse.Add(ATString.Replace(vbCr, "").Replace(vbLf, ""))
-                    WriteLog(5, ATResponse.Last & vbCrLf)
-
-                Loop Until ATResponse.Last = "OK"
 
             End If
-
-        End If
-
-        If spModule.IsOpen Then spModule.Close()
+        Finally
+            If spModule.IsOpen Then spModule.Close()
+        End Try
 
     End Sub
 

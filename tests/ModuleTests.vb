@@ -22,6 +22,34 @@ Public Class ModuleTests
     End Sub
 
     <Fact>
+    Public Sub SetTelitModule_ClosesThePortWhenItStopsEarly()
+        Dim f As fMain = Ui.Run(Function() MireLin.My.MyProject.Forms.fMain)
+        ' The module reports another test mode than the one configured: it is switched, and no more.
+        Config.opeTestMode = 1
+        Try
+            f.ConnectTelitModuleAction()
+        Finally
+            Config.opeTestMode = 0
+        End Try
+        Assert.False(spModule.IsOpen)
+
+        ' A port where nothing answers: the first read times out.
+        Dim link = "/dev/ttyACM8"
+        Dim silent = Process.Start(New ProcessStartInfo("socat", $"-u pty,raw,echo=0,link={link} open:/dev/null") With {.UseShellExecute = False})
+        Dim port = Config.srPort
+        Try
+            Assert.True(Ui.WaitFor(Function() IO.File.Exists(link), 5))
+            Config.srPort = link
+            Assert.Throws(Of TimeoutException)(Sub() f.SetTelitModule())
+            Assert.False(spModule.IsOpen)
+        Finally
+            Config.srPort = port
+            Process.Start("kill", silent.Id.ToString()).WaitForExit()
+            silent.WaitForExit(5000)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CheckFirmwareUpdate_OffersOnlyAPackageNewerThanTheModule()
         fCheckAndSetRESXCulture()
         Dim before = Ui.Dialogs.Count
