@@ -133,19 +133,20 @@ Partial Public Class fMain
         Config.IsModemConnected = False
         ' Presence is decided from WMI Win32_POTSModem, not from the serial port list; the flag is
         ' reset first so no matching modem means disconnected.
-        Dim searcher As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_POTSModem")
-        For Each queryObj As ManagementObject In searcher.Get()
+        Using searcher As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_POTSModem")
+            For Each queryObj As ManagementObject In searcher.Get()
 
-            Dim DeviceName = queryObj("Description")
+                Dim DeviceName = queryObj("Description")
 
-            ' Needs both Status "OK" and a Description containing "Telit" (case-sensitive).
-            If queryObj("Status") = "OK" AndAlso DeviceName.ToString.Contains("Telit") Then
+                ' Needs both Status "OK" and a Description containing "Telit" (case-sensitive).
+                If queryObj("Status") = "OK" AndAlso DeviceName.ToString.Contains("Telit") Then
 
-                Config.IsModemConnected = True
+                    Config.IsModemConnected = True
 
-            End If
+                End If
 
-        Next
+            Next
+        End Using
 
     End Sub
 

@@ -369,7 +369,7 @@ ErrorSerial:
             Dim LeftMargin As New Rectangle(fillrectangle + tvListOfOptions.Margin.Left, fillrectangle + e.Bounds.Top, e.Bounds.Height - fillrectangle * 2, e.Bounds.Height - fillrectangle * 2)
 
             'Fill a rectangle (height of a node) to indent the node.
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromKnownColor(KnownColor.Control)), LeftMargin)
+            e.Graphics.FillRectangle(SystemBrushes.Control, LeftMargin)
             'Draw a border around the last rectangle to make it more attractive.
             e.Graphics.DrawRectangle(Pens.Silver, LeftMargin)
 
@@ -377,7 +377,7 @@ ErrorSerial:
             Dim glyphFormat As New StringFormat()
             glyphFormat.LineAlignment = StringAlignment.Center
             glyphFormat.Alignment = StringAlignment.Center
-            e.Graphics.DrawString(If(e.Node.IsExpanded, "-", "+"), tvListOfOptions.Font, New SolidBrush(Color.Blue), LeftMargin, glyphFormat)
+            e.Graphics.DrawString(If(e.Node.IsExpanded, "-", "+"), tvListOfOptions.Font, Brushes.Blue, LeftMargin, glyphFormat)
 
             'Draw the connecting lines 
             Using myPen As New Pen(Color.Black)
@@ -392,10 +392,13 @@ ErrorSerial:
             'If the node is Selected then show it highlighted 
             If e.Node.IsSelected Then
                 Dim strsize As SizeF = e.Graphics.MeasureString(e.Node.Text, tvListOfOptions.Font)
-                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), New RectangleF(nodeRectangle.Left, nodeRectangle.Top, strsize.Width, nodeRectangle.Height))
+                e.Graphics.FillRectangle(SystemBrushes.Highlight, New RectangleF(nodeRectangle.Left, nodeRectangle.Top, strsize.Width, nodeRectangle.Height))
             End If
 
-            e.Graphics.DrawString(e.Node.Text, tvListOfOptions.Font, New SolidBrush(tvListOfOptions.ForeColor), nodeRectangle, glyphFormat)
+            Using textBrush As New SolidBrush(tvListOfOptions.ForeColor)
+                e.Graphics.DrawString(e.Node.Text, tvListOfOptions.Font, textBrush, nodeRectangle, glyphFormat)
+            End Using
+            glyphFormat.Dispose()
         Else
             ' Every node below the root is drawn by the control.
             e.DrawDefault = True

@@ -43,7 +43,9 @@ Partial Public Class fMain
             For Each child As TreeNode In e.Node.Nodes
                 ' A child whose right edge is 120 with a 60-pixel label gives 180, which replaces
                 ' a current width of 150.
-                width = Math.Max(width, child.Bounds.Right + TextRenderer.MeasureText(child.Text, New Font("Microsoft Sans Serif", 7.8)).Width)
+                Using childFont As New Font("Microsoft Sans Serif", 7.8)
+                    width = Math.Max(width, child.Bounds.Right + TextRenderer.MeasureText(child.Text, childFont).Width)
+                End Using
             Next child
         End If
         Me.tvListOfOptions.ClientSize = New Size(width, Me.tvListOfOptions.ClientSize.Height)
@@ -118,7 +120,7 @@ Partial Public Class fMain
 
             gr.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
-            gr.DrawString(rec.ToString, SystemFonts.DefaultFont, Brushes.Black, New PointF(CSng(pb.Width / 2 - gr.MeasureString(rec.ToString & "%", SystemFonts.DefaultFont).Width / 2), CSng(pb.Height / 2 - gr.MeasureString(rec.ToString & "%", SystemFonts.DefaultFont).Height / 2)))
+            gr.DrawString(rec.ToString & "%", SystemFonts.DefaultFont, Brushes.Black, New PointF(CSng(pb.Width / 2 - gr.MeasureString(rec.ToString & "%", SystemFonts.DefaultFont).Width / 2), CSng(pb.Height / 2 - gr.MeasureString(rec.ToString & "%", SystemFonts.DefaultFont).Height / 2)))
         End Using
     End Sub
 
