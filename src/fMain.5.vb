@@ -255,7 +255,7 @@ Partial Public Class fMain
             clRegKey.UpdateKey("Key", securKey)
             ' The installed value is always written as 1, whatever it held before.
             clRegKey.UpdateKey("installed", 1)
-            My.Computer.FileSystem.DeleteFile(Config.LocalDataPath & "\local.xml")
+            If IO.File.Exists(Config.LocalDataPath & "\local.xml") Then My.Computer.FileSystem.DeleteFile(Config.LocalDataPath & "\local.xml")
             MsgBox(rsstrings.GetString("cRestartApplication"), 0 + 0, rsstrings.GetString("cUserMessage"))
             ' A restart is needed so the defaults are loaded in place of the settings held in
             ' memory.

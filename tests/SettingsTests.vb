@@ -258,8 +258,10 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub FactorySettings_KeepOnlyTheLicenceKeyDropLocalXmlAndRestart()
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub FactorySettings_KeepOnlyTheLicenceKeyDropLocalXmlAndRestart(withLocalXml As Boolean)
         Dim main = Ui.ShowMain()
         Dim local = Path.Combine(Config.LocalDataPath, "local.xml")
         Dim before = Config
@@ -267,7 +269,8 @@ Public Class SettingsTests
                    clRegKey.UpdateKey("Key", "141421")
                    clRegKey.UpdateKey("Vertical mode", True)
                End Sub)
-        File.WriteAllText(local, "<DocumentElement />")
+        ' Without: no operator was ever added or recoloured.
+        If withLocalXml Then File.WriteAllText(local, "<DocumentElement />") Else File.Delete(local)
         Dim asked As New List(Of String)
         Ui.OnDialog = Function(f)
                           asked.Add(Message(f))
