@@ -29,7 +29,6 @@ Partial Public Class fMain
                 spModule.Open()
             End If
         Catch ex As Exception
-            spModule.Container.Dispose()
             ' cmStatus = True marks the returned result as a failed serial session.
             RetList.cmStatus = True
             spModule.Close()
@@ -109,16 +108,17 @@ LableBandFullScan:
             spModule.ReadTimeout = 300
 
 ' From here on ReadLine gives up after 300 ms. A timeout lands in the catch below and retries, so
-' a band ends only on an OK or ERROR line or on cancellation.
+' a band ends only on an OK or ERROR line, on cancellation or on a failed read.
 ReadLine:
 
             While (True)
 
                 If bkgWorker.CancellationPending = True Then
-                    spModule.BaseStream.Dispose()
+                    ' The AT aborts the survey; the port is released once its answer is dropped.
                     spModule.WriteLine("AT")
                     Thread.Sleep(300)
                     spModule.DiscardInBuffer()
+                    spModule.Close()
                     e.Cancel = True
                     Exit Sub
                 End If
@@ -130,9 +130,9 @@ ReadLine:
 
                 Try
                     sTemp = spModule.ReadLine()
-                Catch ex As Exception
+                Catch ex As TimeoutException
                     ' This jumps back to the top of the read loop, so cancellation is still
-                    ' checked between timeouts.
+                    ' checked between timeouts. Any other read failure ends the scan as failed.
                     GoTo ReadLine
                 End Try
 
@@ -369,7 +369,7 @@ ErrorSerial:
             Dim LeftMargin As New Rectangle(fillrectangle + tvListOfOptions.Margin.Left, fillrectangle + e.Bounds.Top, e.Bounds.Height - fillrectangle * 2, e.Bounds.Height - fillrectangle * 2)
 
             'Fill a rectangle (height of a node) to indent the node.
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromKnownColor(KnownColor.Control)), LeftMargin)
+            e.Graphics.FillRectangle(SystemBrushes.Control, LeftMargin)
             'Draw a border around the last rectangle to make it more attractive.
             e.Graphics.DrawRectangle(Pens.Silver, LeftMargin)
 
@@ -377,7 +377,7 @@ ErrorSerial:
             Dim glyphFormat As New StringFormat()
             glyphFormat.LineAlignment = StringAlignment.Center
             glyphFormat.Alignment = StringAlignment.Center
-            e.Graphics.DrawString(If(e.Node.IsExpanded, "-", "+"), tvListOfOptions.Font, New SolidBrush(Color.Blue), LeftMargin, glyphFormat)
+            e.Graphics.DrawString(If(e.Node.IsExpanded, "-", "+"), tvListOfOptions.Font, Brushes.Blue, LeftMargin, glyphFormat)
 
             'Draw the connecting lines 
             Using myPen As New Pen(Color.Black)
@@ -392,10 +392,13 @@ ErrorSerial:
             'If the node is Selected then show it highlighted 
             If e.Node.IsSelected Then
                 Dim strsize As SizeF = e.Graphics.MeasureString(e.Node.Text, tvListOfOptions.Font)
-                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), New RectangleF(nodeRectangle.Left, nodeRectangle.Top, strsize.Width, nodeRectangle.Height))
+                e.Graphics.FillRectangle(SystemBrushes.Highlight, New RectangleF(nodeRectangle.Left, nodeRectangle.Top, strsize.Width, nodeRectangle.Height))
             End If
 
-            e.Graphics.DrawString(e.Node.Text, tvListOfOptions.Font, New SolidBrush(tvListOfOptions.ForeColor), nodeRectangle, glyphFormat)
+            Using textBrush As New SolidBrush(tvListOfOptions.ForeColor)
+                e.Graphics.DrawString(e.Node.Text, tvListOfOptions.Font, textBrush, nodeRectangle, glyphFormat)
+            End Using
+            glyphFormat.Dispose()
         Else
             ' Every node below the root is drawn by the control.
             e.DrawDefault = True

@@ -110,10 +110,35 @@ Public Class ScanTests
                    Assert.False(f.tssStopScan.Enabled)
                    Assert.All(Charts(f), Sub(c) Assert.Empty(c.Series))
                End Sub)
+        ' The stop reached the module too: nothing more of its survey comes.
+        Ui.Run(Sub() SafetyModemAccess())
+        Threading.Thread.Sleep(3000)
+        Ui.Run(Sub() Assert.Equal(0, spModule.BytesToRead))
         ' The module answers the next scan, started a moment later, as before.
         Threading.Thread.Sleep(1000)
         Scan(f)
         Ui.Run(Sub() Assert.Equal(CellsPerBand.Sum(), Charts(f).Sum(Function(c) c.Series("data").Points.Count)))
+    End Sub
+
+    <Fact>
+    Public Sub Scan_OnAPortThatDoesNotOpen_EndsAsFailedWithoutTheLastScansBars()
+        Dim f = MainConnected()
+        Scan(f)
+        Dim port = Config.srPort
+        Try
+            Ui.Run(Sub()
+                       spModule.Close()
+                       Config.srPort = "/dev/ttyACM7"
+                   End Sub)
+            Scan(f)
+        Finally
+            Ui.Run(Sub() Config.srPort = port)
+        End Try
+        Ui.Run(Sub()
+                   Assert.True(fObj.cmStatus)
+                   Assert.False(CheckBitStatus(Config.SoftwareStatus, BitMode.Bit3))
+                   Assert.All(Charts(f), Sub(c) Assert.Empty(c.Series))
+               End Sub)
     End Sub
 
     <Fact>
