@@ -863,6 +863,15 @@ Partial Public Class fCustomPrint
                         LastYPos = PrintAllTables(e, 1, 0)
                         ptrTable = Graph._B700
                         bStartPrintFullTables = True
+                        ' Band 1 goes on past this page: stepped back, ptrTable leads the next
+                        ' page's loop to band 1 again, which resumes at iTableRowIndex.
+                        If LastYPos = 0 Then
+                            PrintFooterInfo(e)
+                            e.HasMorePages = True
+                            pPage += 1
+                            ptrTable -= 1
+                            Exit Sub
+                        End If
                     End If
                     Do
                         ' ptrTable is passed straight through as the band number, so the Graph

@@ -356,6 +356,14 @@ Partial Module pdfExport
                     LastYPos = PrintAllTables(e, 1, 0)
                     ptrTable = 1
                     bStartPrintFullTables = True
+                    ' Band 1 goes on past this page: stepped back, ptrTable leads the next page's
+                    ' loop to band 1 again, which resumes at iTableRowIndex.
+                    If LastYPos = 0 Then
+                        PrintFooterInfo(DocName, e)
+                        e.HasMorePages = True
+                        ptrTable = ptrTable - 1
+                        Exit Sub
+                    End If
                 End If
 
                 ' The loop ends only after band 6 returns a non-zero position, that is, after

@@ -22,18 +22,61 @@ Public Class ReportsTests
     ''' A scan as the program completes it when the survey ends (GoScan clears the charts, the worker
     ''' hands over the module's lines), with the header details the user stored.
     ''' </summary>
-    Private Shared Sub LoadScan()
+    Private Shared Sub LoadScan(Optional lines As IEnumerable(Of String) = Nothing)
         Dim main = Ui.ShowMain()
         Ui.Run(Sub()
                    clRegKey.UpdateKey("cKeyU", Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Roma 1|Roma|Antenne Srl|info@antenne.it|Mario|06 1234|Rossi|00100|www.antenne.it")))
                    clRegKey.UpdateKey("cKeyF", Convert.ToBase64String(Encoding.UTF8.GetBytes("Via Verdi 2|Milano|Condominio Verdi|verdi@mail.it|scala B|Luca|02 9876|Bianchi|20100")))
-                   Ui.CompleteScan(main, Survey)
+                   Ui.CompleteScan(main, If(lines, Survey))
                End Sub)
     End Sub
 
-    <Fact>
-    Public Sub MakePDF_WritesTheChartPageThenTheTablesThenOnePagePerBand()
-        LoadScan()
+    ' cups-pdf writes each job under ~/PDF of the user who printed (its home in the user database).
+    Private Shared ReadOnly Printed As String = Path.Combine(File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(p) p(0) = Environment.UserName)(5), "PDF")
+
+    Private Shared Function PrintedFiles() As String()
+        Return If(Directory.Exists(Printed), Directory.GetFiles(Printed), {})
+    End Function
+
+    ' Prints through the print dialog in the layout of the given radio button; returns the file
+    ' cups-pdf writes for the job.
+    Private Shared Function Print(layout As Func(Of fCustomPrint, RadioButton), Optional status As Action(Of String) = Nothing) As String
+        Dim before = PrintedFiles()
+        Dim clicked As Boolean = False
+        Ui.Click(Function() MireLin.My.MyProject.Forms.fMain.tssPrint,
+                 Function(f)
+                     Dim dialog = TryCast(f, fCustomPrint)
+                     If dialog Is Nothing Then Return DialogResult.Cancel
+                     If clicked Then Return DialogResult.None
+                     clicked = True
+                     status?.Invoke(dialog.lStatusDescription.Text)
+                     layout(dialog).PerformClick()
+                     ' Clicked once this answer is done, so a message the print opens gets answered.
+                     dialog.BeginInvoke(New Action(AddressOf dialog.btnPrint.PerformClick))
+                     Return DialogResult.None
+                 End Function)
+        Dim limit = DateTime.Now.AddSeconds(60)
+        While PrintedFiles().Length = before.Length AndAlso DateTime.Now < limit
+            Threading.Thread.Sleep(500)
+        End While
+        Dim added = PrintedFiles().Except(before).ToList()
+        Assert.Single(added)
+        ' cups-pdf writes the file while the job runs: read it once its size stops changing.
+        Dim size As Long = -1
+        While New FileInfo(added(0)).Length <> size
+            size = New FileInfo(added(0)).Length
+            Threading.Thread.Sleep(1000)
+        End While
+        Return added(0)
+    End Function
+
+    Private Shared Function PageCount(pdf As String) As Integer
+        Dim reader As New PdfReader(pdf)
+        PageCount = reader.NumberOfPages
+        reader.Close()
+    End Function
+
+    Private Shared Function MakePDF() As String
         Dim pdf As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".pdf")
         ' The save dialog: the file name typed in, then Save.
         Ui.Click(Function() MireLin.My.MyProject.Forms.fMain.tssMakePDF,
@@ -43,42 +86,40 @@ Public Class ReportsTests
                      f.BeginInvoke(New Action(AddressOf CType(f.AcceptButton, Button).PerformClick))
                      Return DialogResult.None
                  End Function)
+        Return pdf
+    End Function
+
+    <Fact>
+    Public Sub MakePDF_WritesTheChartPageThenTheTablesThenOnePagePerBand()
+        LoadScan()
+        Dim pdf As String = MakePDF()
 
         ' Page 1 the six charts and the legend, page 2 the tables of every band, then each band
         ' with its chart above its table.
-        Dim reader As New PdfReader(pdf)
-        Assert.Equal(8, reader.NumberOfPages)
-        reader.Close()
+        Assert.Equal(8, PageCount(pdf))
         File.Delete(pdf)
     End Sub
 
     <Fact>
     Public Sub Print_FullPagePerGraph_ReachesThePrinter()
         LoadScan()
-        ' cups-pdf writes each job under ~/PDF of the user who printed (its home in the user database).
-        Dim home As String = File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(p) p(0) = Environment.UserName)(5)
-        Dim printed As String = Path.Combine(home, "PDF")
-        Dim count = Function() If(Directory.Exists(printed), Directory.GetFiles(printed).Length, 0)
-        Dim before As Integer = count()
         Dim status As String = Nothing
-        Ui.Click(Function() MireLin.My.MyProject.Forms.fMain.tssPrint,
-                 Function(f)
-                     Dim dialog = TryCast(f, fCustomPrint)
-                     If dialog Is Nothing Then Return DialogResult.Cancel
-                     If status IsNot Nothing Then Return DialogResult.None
-                     status = dialog.lStatusDescription.Text
-                     dialog.rbFullPage.PerformClick()
-                     ' Clicked once this answer is done, so a message the print opens gets answered.
-                     dialog.BeginInvoke(New Action(AddressOf dialog.btnPrint.PerformClick))
-                     Return DialogResult.None
-                 End Function)
-
+        Print(Function(d) d.rbFullPage, Sub(s) status = s)
         Assert.Equal(rsstrings.GetString("prtEnabled"), status)
-        Dim limit = DateTime.Now.AddSeconds(60)
-        While count() = before AndAlso DateTime.Now < limit
-            Threading.Thread.Sleep(500)
-        End While
-        Assert.Equal(before + 1, count())
+    End Sub
+
+    <Fact>
+    Public Sub FirstBandTableLongerThanAPage_GoesOnOnTheNextPage()
+        ' 60 cells more in 700 MHz: its table fills the first tables page and goes on over the next.
+        LoadScan(Survey.Concat(Enumerable.Range(1, 60).Select(Function(i) $"earfcn: 9360 rxLev: -80 pci: {i} mcc: 222 mnc: 10 cellId: {5000 + i} tac: 30101 cellStatus: CELL_SUITABLE rsrp: -105 rsrq: -12")))
+        ' The PDF: the charts, the tables over three pages (700 MHz's goes on over the second, where
+        ' 2600 MHz's no longer fits), then each band with its chart above its table (700 MHz's over
+        ' three pages).
+        Dim pdf As String = MakePDF()
+        Assert.Equal(12, PageCount(pdf))
+        File.Delete(pdf)
+        ' The print's simple layout: the charts, then the tables as in the PDF.
+        Assert.Equal(4, PageCount(Print(Function(d) d.rbSimple)))
     End Sub
 
 End Class
