@@ -230,9 +230,9 @@ Partial Public Class fCustomPrint
             CH_Top = r.Y
             dg.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
             For j = 0 To dg.ColumnCount - 1
-                ' Column widths scale with the printer resolution. A 40-unit string at resolution
-                ' 600 gives a 40 * 6 = 240 wide column.
-                dg.Columns(j).Width = RetMaxStringSize(dg, j).Width * (value.PageSettings.PrinterResolution.X / 100)
+                ' The page is drawn in hundredths of an inch whatever the printer's resolution: a
+                ' measured 40 gives a 40 * 6 = 240 wide column, as in pdfExport's tables.
+                dg.Columns(j).Width = RetMaxStringSize(dg, j).Width * (PrinterResolution.PixelX / 100)
             Next
 
 
@@ -596,8 +596,8 @@ Partial Public Class fCustomPrint
 
         'Now Set Printer Name
         prtDoc.PrinterSettings.PrinterName = cmbPrinterList.SelectedItem
-        ' Print at the resolution pdfExport.PrinterResolution names, which the table column widths
-        ' scale with (Mono otherwise leaves a 200 dpi placeholder in all but a process's first settings).
+        ' Print at the resolution pdfExport.PrinterResolution names (Mono otherwise leaves a 200 dpi
+        ' placeholder in all but a process's first settings).
         For Each res As Printing.PrinterResolution In prtDoc.PrinterSettings.PrinterResolutions
             If res.X = PrinterResolution.PixelX AndAlso res.Y = PrinterResolution.PixelY Then prtDoc.DefaultPageSettings.PrinterResolution = res
         Next
@@ -1356,7 +1356,7 @@ Partial Public Class fCustomPrint
             CH_Top = rExtraTitle.Y
             dg.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
             For j = 0 To dg.ColumnCount - 1
-                dg.Columns(j).Width = RetMaxStringSize(dg, j).Width * (value.PageSettings.PrinterResolution.X / 100)
+                dg.Columns(j).Width = RetMaxStringSize(dg, j).Width * (PrinterResolution.PixelX / 100)
             Next
 
 

@@ -122,4 +122,19 @@ Public Class ReportsTests
         Assert.Equal(4, PageCount(Print(Function(d) d.rbSimple)))
     End Sub
 
+    <Fact>
+    Public Sub PrintTable_PrinterOfDraftResolution_DrawsTheTable()
+        LoadScan()
+        ' A printer that tells its resolution by kind only (Draft, X -1): the page is drawn in
+        ' hundredths of an inch whatever the printer's resolution.
+        Dim bottom As Integer = Ui.Run(Function()
+                                           Using dialog As New fCustomPrint(), page As New Drawing.Bitmap(827, 1169), g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
+                                               Dim settings As New Drawing.Printing.PageSettings() With {.PrinterResolution = New Drawing.Printing.PrinterResolution() With {.Kind = Drawing.Printing.PrinterResolutionKind.Draft, .X = -1, .Y = -1}}
+                                               Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(25, 25, 777, 1119), New Drawing.Rectangle(0, 0, 827, 1169), settings)
+                                               Return CInt(GetType(fCustomPrint).GetMethod("PrintTable", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, {e, 0, 1, False}))
+                                           End Using
+                                       End Function)
+        Assert.True(bottom > 65)
+    End Sub
+
 End Class
