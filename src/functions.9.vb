@@ -284,104 +284,108 @@ Partial Public Class functions
         ' File number 6 is shared with PrintHeader and PrintData, so those may only run between
         ' this FileOpen and the FileClose below.
         FileOpen(6, fn, OpenMode.Output, OpenAccess.Write)
-        Dim UserData As New AncillaryData
-        Dim CustomerData As New FinalCustomerData
+        ' The file is closed also when the stored details fail to decode, so it is not left open.
+        Try
+            Dim UserData As New AncillaryData
+            Dim CustomerData As New FinalCustomerData
 
-        Dim b64_user As String = ""
-        Dim b64_customer As String = ""
+            Dim b64_user As String = ""
+            Dim b64_customer As String = ""
 
-        ' When bit value 16 is set, the details come from the scan fields; otherwise they come
-        ' from the file fields. CreateFileName makes the same choice for the date.
-        If (Config.SoftwareStatus And 16) = 16 Then
-            b64_user = InfosDataCfg.ExtraInfosUFromScan
-            b64_customer = InfosDataCfg.ExtraInfosFCFromScan
-        Else
-            b64_user = InfosDataCfg.ExtraInfosUFromFile
-            b64_customer = InfosDataCfg.ExtraInfosFCFromFile
-        End If
-
-        ' FromBase64String throws FormatException if the stored text is not valid Base64.
-        Dim data As Byte() = Convert.FromBase64String(b64_user)
-        Dim decodedString As String = System.Text.Encoding.UTF8.GetString(data)
-
-        ' Fields are read by position: address, city, company, email, name, phone, surname, ZIP,
-        ' web. The encoded text must hold at least nine pipe-separated fields, or indexing throws.
-        Dim sl As List(Of String) = decodedString.Split("|"c).ToList
-        UserData.UserAddress = sl(0)
-        UserData.UserCity = sl(1)
-        UserData.UserCompany = sl(2)
-        UserData.UserEmail = sl(3)
-        UserData.UserName = sl(4)
-        UserData.UserPhone = sl(5)
-        UserData.UserSurname = sl(6)
-        UserData.UserZIP = sl(7)
-        UserData.UserWWW = sl(8)
-
-
-        Dim datac As Byte() = Convert.FromBase64String(b64_customer)
-        Dim decodedStringc As String = System.Text.Encoding.UTF8.GetString(datac)
-        Dim slc As List(Of String) = decodedStringc.Split("|"c).ToList
-        ' The customer field order differs from the user order: address, city, company, email,
-        ' more, name, phone, surname, ZIP.
-        CustomerData.FinalCustomerAddress = slc(0)
-        CustomerData.FinalCustomerCity = slc(1)
-        CustomerData.FinalCustomerCompany = slc(2)
-        CustomerData.FinalCustomerEmail = slc(3)
-        CustomerData.FinalCustomerMore = slc(4)
-        CustomerData.FinalCustomerName = slc(5)
-        CustomerData.FinalCustomerPhone = slc(6)
-        CustomerData.FinalCustomerSurname = slc(7)
-        CustomerData.FinalCustomerZIP = slc(8)
-
-
-        Print(6, Application.ProductName & " | " & Application.ProductVersion)
-        Print(6, vbNewLine)
-
-        Print(6, rsstrings.GetString("csvUser") & ";" & UserData.UserName & " - " & UserData.UserAddress & " - " & UserData.UserPhone & " - " & UserData.UserEmail & " - " & UserData.UserWWW)
-        Print(6, vbNewLine)
-        Print(6, rsstrings.GetString("csvCustomer") & ";" & CustomerData.FinalCustomerName & " - " & CustomerData.FinalCustomerAddress & " - " & CustomerData.FinalCustomerMore)
-        Print(6, vbNewLine)
-
-        ' One list per band. Index 0 to 5 must follow the same order as the "graph" rows and the
-        ' PrintHeader cases (700 up to 2600 MHz).
-        For x As Integer = 0 To 5
-            AllData.Add(New List(Of DataRow))
-        Next
-
-        Dim xDataRange = (From dr In dsSoftwareParams.Tables("graph").Rows().Cast(Of DataRow) Select dr.ItemArray()).ToArray()
-
-
-        For Each r As Object In dtSorted.Rows
-            Dim ChanNumber As Object = r(10)
-            ' Bands are tested in order 0 to 5 against the inclusive lower and upper bounds in
-            ' columns 0 and 1 of each "graph" row, and the first match wins. A row whose column 10
-            ' value falls outside every range is left out of the report. The comparisons are late
-            ' bound on Object values.
-            If CType(ChanNumber >= xDataRange(0)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(0)(1), Boolean) = True Then  '700Mhz
-                AllData(0).Add(r)
-            ElseIf CType(ChanNumber >= xDataRange(1)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(1)(1), Boolean) = True Then
-                AllData(1).Add(r)
-            ElseIf CType(ChanNumber >= xDataRange(2)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(2)(1), Boolean) = True Then
-                AllData(2).Add(r)
-            ElseIf CType(ChanNumber >= xDataRange(3)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(3)(1), Boolean) = True Then
-                AllData(3).Add(r)
-            ElseIf CType(ChanNumber >= xDataRange(4)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(4)(1), Boolean) = True Then
-                AllData(4).Add(r)
-            ElseIf CType(ChanNumber >= xDataRange(5)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(5)(1), Boolean) = True Then
-
-                AllData(5).Add(r)
+            ' When bit value 16 is set, the details come from the scan fields; otherwise they come
+            ' from the file fields. CreateFileName makes the same choice for the date.
+            If (Config.SoftwareStatus And 16) = 16 Then
+                b64_user = InfosDataCfg.ExtraInfosUFromScan
+                b64_customer = InfosDataCfg.ExtraInfosFCFromScan
+            Else
+                b64_user = InfosDataCfg.ExtraInfosUFromFile
+                b64_customer = InfosDataCfg.ExtraInfosFCFromFile
             End If
-        Next
 
-        For ii As Integer = 0 To 5
-            If AllData(ii).Count > 0 Then
-                PrintHeader(ii)
-                For y As Integer = 0 To AllData(ii).Count - 1
-                    PrintData(AllData(ii)(y))
-                Next
-            End If
-        Next
-        FileClose(6)
+            ' FromBase64String throws FormatException if the stored text is not valid Base64.
+            Dim data As Byte() = Convert.FromBase64String(b64_user)
+            Dim decodedString As String = System.Text.Encoding.UTF8.GetString(data)
+
+            ' Fields are read by position: address, city, company, email, name, phone, surname, ZIP,
+            ' web. The encoded text must hold at least nine pipe-separated fields, or indexing throws.
+            Dim sl As List(Of String) = decodedString.Split("|"c).ToList
+            UserData.UserAddress = sl(0)
+            UserData.UserCity = sl(1)
+            UserData.UserCompany = sl(2)
+            UserData.UserEmail = sl(3)
+            UserData.UserName = sl(4)
+            UserData.UserPhone = sl(5)
+            UserData.UserSurname = sl(6)
+            UserData.UserZIP = sl(7)
+            UserData.UserWWW = sl(8)
+
+
+            Dim datac As Byte() = Convert.FromBase64String(b64_customer)
+            Dim decodedStringc As String = System.Text.Encoding.UTF8.GetString(datac)
+            Dim slc As List(Of String) = decodedStringc.Split("|"c).ToList
+            ' The customer field order differs from the user order: address, city, company, email,
+            ' more, name, phone, surname, ZIP.
+            CustomerData.FinalCustomerAddress = slc(0)
+            CustomerData.FinalCustomerCity = slc(1)
+            CustomerData.FinalCustomerCompany = slc(2)
+            CustomerData.FinalCustomerEmail = slc(3)
+            CustomerData.FinalCustomerMore = slc(4)
+            CustomerData.FinalCustomerName = slc(5)
+            CustomerData.FinalCustomerPhone = slc(6)
+            CustomerData.FinalCustomerSurname = slc(7)
+            CustomerData.FinalCustomerZIP = slc(8)
+
+
+            Print(6, Application.ProductName & " | " & Application.ProductVersion)
+            Print(6, vbNewLine)
+
+            Print(6, rsstrings.GetString("csvUser") & ";" & UserData.UserName & " - " & UserData.UserAddress & " - " & UserData.UserPhone & " - " & UserData.UserEmail & " - " & UserData.UserWWW)
+            Print(6, vbNewLine)
+            Print(6, rsstrings.GetString("csvCustomer") & ";" & CustomerData.FinalCustomerName & " - " & CustomerData.FinalCustomerAddress & " - " & CustomerData.FinalCustomerMore)
+            Print(6, vbNewLine)
+
+            ' One list per band. Index 0 to 5 must follow the same order as the "graph" rows and the
+            ' PrintHeader cases (700 up to 2600 MHz).
+            For x As Integer = 0 To 5
+                AllData.Add(New List(Of DataRow))
+            Next
+
+            Dim xDataRange = (From dr In dsSoftwareParams.Tables("graph").Rows().Cast(Of DataRow) Select dr.ItemArray()).ToArray()
+
+
+            For Each r As Object In dtSorted.Rows
+                Dim ChanNumber As Object = r(10)
+                ' Bands are tested in order 0 to 5 against the inclusive lower and upper bounds in
+                ' columns 0 and 1 of each "graph" row, and the first match wins. A row whose column 10
+                ' value falls outside every range is left out of the report. The comparisons are late
+                ' bound on Object values.
+                If CType(ChanNumber >= xDataRange(0)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(0)(1), Boolean) = True Then  '700Mhz
+                    AllData(0).Add(r)
+                ElseIf CType(ChanNumber >= xDataRange(1)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(1)(1), Boolean) = True Then
+                    AllData(1).Add(r)
+                ElseIf CType(ChanNumber >= xDataRange(2)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(2)(1), Boolean) = True Then
+                    AllData(2).Add(r)
+                ElseIf CType(ChanNumber >= xDataRange(3)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(3)(1), Boolean) = True Then
+                    AllData(3).Add(r)
+                ElseIf CType(ChanNumber >= xDataRange(4)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(4)(1), Boolean) = True Then
+                    AllData(4).Add(r)
+                ElseIf CType(ChanNumber >= xDataRange(5)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(5)(1), Boolean) = True Then
+
+                    AllData(5).Add(r)
+                End If
+            Next
+
+            For ii As Integer = 0 To 5
+                If AllData(ii).Count > 0 Then
+                    PrintHeader(ii)
+                    For y As Integer = 0 To AllData(ii).Count - 1
+                        PrintData(AllData(ii)(y))
+                    Next
+                End If
+            Next
+        Finally
+            FileClose(6)
+        End Try
     End Sub
 
 End Class

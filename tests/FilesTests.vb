@@ -154,6 +154,20 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Public Sub ExportCsv_StoredDetailsOfTwoFields_FailsAndTheNextExportWrites()
+        Ui.Run(Sub() clRegKey.UpdateKey("cKeyU", Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Via Po 2|Torino"))))
+        Scan()
+        Dim csv = Path.Combine(dir, "short.csv")
+        Assert.ThrowsAny(Of Exception)(Sub() Ui.Click(Function() main.miExportData, FileDialogAnswer(csv)))
+        ' Nine fields again: the export writes its file.
+        Ui.Run(Sub() clRegKey.UpdateKey("cKeyU", Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Via Po 2|Torino|Acme|l@a.it|Luca|011|Bianchi|10100|www"))))
+        Scan()
+        File.Delete(csv)
+        Ui.Click(Function() main.miExportData, FileDialogAnswer(csv))
+        Assert.Contains("Luca - Via Po 2", File.ReadAllText(csv))
+    End Sub
+
+    <Fact>
     Public Sub Exit_WithScannedData_AsksAndDoesWhatTheAnswerSays()
         Scan()
         ' The module that made the scan is connected: MakeTerminate offers to save only then.
