@@ -93,7 +93,9 @@ Public Class fShowInfosFromLoaded
         End If
       End If
     End If
-    lFinalCustomerDetail.Text = CompactString(FinalC, lFinalCustomerDetail.Width, lFinalCustomerDetail.Font, TextFormatFlags.PathEllipsis)
+    ' The detail labels size themselves to their text and are still empty here, so the text is
+    ' fitted to the file name's width, the detail column's width in both groups.
+    lFinalCustomerDetail.Text = CompactString(FinalC, lFileNameDetail.Width, lFinalCustomerDetail.Font, TextFormatFlags.PathEllipsis)
 
     Dim Installer As String = ""
     If Not String.IsNullOrEmpty(InstallerData.UserName) Then
@@ -105,7 +107,7 @@ Public Class fShowInfosFromLoaded
         End If
       End If
     End If
-    lOperatorFullNameDetail.Text = CompactString(Installer, lOperatorFullNameDetail.Width, lOperatorFullNameDetail.Font, TextFormatFlags.PathEllipsis)
+    lOperatorFullNameDetail.Text = CompactString(Installer, lFileNameDetail.Width, lOperatorFullNameDetail.Font, TextFormatFlags.PathEllipsis)
 
 
   End Sub
