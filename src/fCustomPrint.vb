@@ -431,7 +431,8 @@ Partial Public Class fCustomPrint
 
         Next
 
-
+        queryCollection.Dispose()
+        searcher.Dispose()
         Return response
     End Function
     Private Sub AddPrinterInComboList()
@@ -763,11 +764,10 @@ Partial Public Class fCustomPrint
                     For Each drow As sRec In myDistinctList
                         LegendRect.Y += 25
 
-                        Dim fillcolour As Brush = New SolidBrush(Color.FromArgb(drow.ServiceColor))
-
-                        Dim writecolour As Brush = New SolidBrush(HightContrastColor(Color.FromArgb(drow.ServiceColor)))
-                        e.Graphics.FillRectangle(fillcolour, LegendRect)
-                        e.Graphics.DrawString(drow.ServiceName, New Font("Arial", 8), writecolour, LegendRect, stringFormat)
+                        Using fillcolour As Brush = New SolidBrush(Color.FromArgb(drow.ServiceColor)), writecolour As Brush = New SolidBrush(HightContrastColor(Color.FromArgb(drow.ServiceColor))), entryFont As New Font("Arial", 8)
+                            e.Graphics.FillRectangle(fillcolour, LegendRect)
+                            e.Graphics.DrawString(drow.ServiceName, entryFont, writecolour, LegendRect, stringFormat)
+                        End Using
 
                     Next
                     LegendRect.Y += 50

@@ -179,12 +179,12 @@ Partial Public Class functions
         Dim ris As SizeF
         ' A 1x1 bitmap only supplies a Graphics to measure with. The result is the size of the
         ' widest text, header included, and cells with no value are skipped.
-        Using gr As Drawing.Graphics = Drawing.Graphics.FromImage(New Drawing.Bitmap(1, 1))
-            ris = gr.MeasureString(dd.Columns(c).HeaderText, New Drawing.Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Document))
+        Using bmp As New Drawing.Bitmap(1, 1), gr As Drawing.Graphics = Drawing.Graphics.FromImage(bmp), measureFont As New Drawing.Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Document)
+            ris = gr.MeasureString(dd.Columns(c).HeaderText, measureFont)
 
             For i = 0 To dd.Rows.Count - 1
                 If dd(c, i).Value <> Nothing Then
-                    Dim n As SizeF = gr.MeasureString(dd(c, i).Value.ToString, New Drawing.Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Document))
+                    Dim n As SizeF = gr.MeasureString(dd(c, i).Value.ToString, measureFont)
                     If ris.Width < n.Width Then
                         ris = n
                     End If

@@ -391,11 +391,12 @@ Partial Public Class functions
     ''' </summary>
     Public Shared Function ReadData(value As String) As String
         Dim tempDataSet As New DataSet
+        Dim reader As XmlTextReader = Nothing
 
         Try
             tempDataSet.Clear()
 
-            Dim reader As New XmlTextReader(New StreamReader(value))
+            reader = New XmlTextReader(New StreamReader(value))
             ' DTDs are rejected and no resolver is set, so the file cannot pull in external
             ' entities.
             reader.DtdProcessing = DtdProcessing.Prohibit
@@ -432,6 +433,8 @@ Partial Public Class functions
             MakeUpdateFrameInfo(1, value)
 
         Catch ex As Exception
+            ' A file that fails to parse is released too.
+            If reader IsNot Nothing Then reader.Close()
             MsgBox(rsstrings.GetString("cCorruptedFile"), MsgBoxStyle.OkCancel, rsstrings.GetString("cUserMessage"))
             Return 1
         End Try

@@ -259,11 +259,10 @@ Partial Module pdfExport
                 For Each S As sRec In simpleList
                     reclocal.Y = reclocal.Y + 25
 
-                    Dim opeBrush As New SolidBrush(Color.FromArgb(S.ServiceColor))
-                    Dim opeTextBrush As New SolidBrush(HightContrastColor(Color.FromArgb(S.ServiceColor)))
-
-                    e.Graphics.FillRectangle(opeBrush, reclocal)
-                    e.Graphics.DrawString(S.ServiceName, New Font("Arial", 8), opeTextBrush, reclocal, sfLegend)
+                    Using opeBrush As New SolidBrush(Color.FromArgb(S.ServiceColor)), opeTextBrush As New SolidBrush(HightContrastColor(Color.FromArgb(S.ServiceColor))), opeFont As New Font("Arial", 8)
+                        e.Graphics.FillRectangle(opeBrush, reclocal)
+                        e.Graphics.DrawString(S.ServiceName, opeFont, opeTextBrush, reclocal, sfLegend)
+                    End Using
 
                 Next
 

@@ -111,9 +111,13 @@ Namespace System.Management
 
     Public Class ManagementObjectCollection
         Inherits ObjectModel.ReadOnlyCollection(Of ManagementObject)
+        Implements IDisposable
 
         Friend Sub New(items As IList(Of ManagementObject))
             MyBase.New(items)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
 
