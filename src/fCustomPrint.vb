@@ -230,9 +230,9 @@ Partial Public Class fCustomPrint
             CH_Top = r.Y
             dg.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
             For j = 0 To dg.ColumnCount - 1
-                ' Column widths scale with the printer resolution. A 40-unit string at resolution
-                ' 600 gives a 40 * 6 = 240 wide column.
-                dg.Columns(j).Width = RetMaxStringSize(dg, j).Width * (value.PageSettings.PrinterResolution.X / 100)
+                ' The page is drawn in hundredths of an inch whatever the printer's resolution: a
+                ' measured 40 gives a 40 * 6 = 240 wide column, as in pdfExport's tables.
+                dg.Columns(j).Width = RetMaxStringSize(dg, j).Width * (PrinterResolution.PixelX / 100)
             Next
 
 
@@ -431,7 +431,8 @@ Partial Public Class fCustomPrint
 
         Next
 
-
+        queryCollection.Dispose()
+        searcher.Dispose()
         Return response
     End Function
     Private Sub AddPrinterInComboList()
@@ -596,8 +597,8 @@ Partial Public Class fCustomPrint
 
         'Now Set Printer Name
         prtDoc.PrinterSettings.PrinterName = cmbPrinterList.SelectedItem
-        ' Print at the resolution pdfExport.PrinterResolution names, which the table column widths
-        ' scale with (Mono otherwise leaves a 200 dpi placeholder in all but a process's first settings).
+        ' Print at the resolution pdfExport.PrinterResolution names (Mono otherwise leaves a 200 dpi
+        ' placeholder in all but a process's first settings).
         For Each res As Printing.PrinterResolution In prtDoc.PrinterSettings.PrinterResolutions
             If res.X = PrinterResolution.PixelX AndAlso res.Y = PrinterResolution.PixelY Then prtDoc.DefaultPageSettings.PrinterResolution = res
         Next
@@ -763,11 +764,10 @@ Partial Public Class fCustomPrint
                     For Each drow As sRec In myDistinctList
                         LegendRect.Y += 25
 
-                        Dim fillcolour As Brush = New SolidBrush(Color.FromArgb(drow.ServiceColor))
-
-                        Dim writecolour As Brush = New SolidBrush(HightContrastColor(Color.FromArgb(drow.ServiceColor)))
-                        e.Graphics.FillRectangle(fillcolour, LegendRect)
-                        e.Graphics.DrawString(drow.ServiceName, New Font("Arial", 8), writecolour, LegendRect, stringFormat)
+                        Using fillcolour As Brush = New SolidBrush(Color.FromArgb(drow.ServiceColor)), writecolour As Brush = New SolidBrush(HightContrastColor(Color.FromArgb(drow.ServiceColor))), entryFont As New Font("Arial", 8)
+                            e.Graphics.FillRectangle(fillcolour, LegendRect)
+                            e.Graphics.DrawString(drow.ServiceName, entryFont, writecolour, LegendRect, stringFormat)
+                        End Using
 
                     Next
                     LegendRect.Y += 50
@@ -863,6 +863,15 @@ Partial Public Class fCustomPrint
                         LastYPos = PrintAllTables(e, 1, 0)
                         ptrTable = Graph._B700
                         bStartPrintFullTables = True
+                        ' Band 1 goes on past this page: stepped back, ptrTable leads the next
+                        ' page's loop to band 1 again, which resumes at iTableRowIndex.
+                        If LastYPos = 0 Then
+                            PrintFooterInfo(e)
+                            e.HasMorePages = True
+                            pPage += 1
+                            ptrTable -= 1
+                            Exit Sub
+                        End If
                     End If
                     Do
                         ' ptrTable is passed straight through as the band number, so the Graph
@@ -1347,7 +1356,7 @@ Partial Public Class fCustomPrint
             CH_Top = rExtraTitle.Y
             dg.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
             For j = 0 To dg.ColumnCount - 1
-                dg.Columns(j).Width = RetMaxStringSize(dg, j).Width * (value.PageSettings.PrinterResolution.X / 100)
+                dg.Columns(j).Width = RetMaxStringSize(dg, j).Width * (PrinterResolution.PixelX / 100)
             Next
 
 

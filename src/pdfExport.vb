@@ -259,11 +259,10 @@ Partial Module pdfExport
                 For Each S As sRec In simpleList
                     reclocal.Y = reclocal.Y + 25
 
-                    Dim opeBrush As New SolidBrush(Color.FromArgb(S.ServiceColor))
-                    Dim opeTextBrush As New SolidBrush(HightContrastColor(Color.FromArgb(S.ServiceColor)))
-
-                    e.Graphics.FillRectangle(opeBrush, reclocal)
-                    e.Graphics.DrawString(S.ServiceName, New Font("Arial", 8), opeTextBrush, reclocal, sfLegend)
+                    Using opeBrush As New SolidBrush(Color.FromArgb(S.ServiceColor)), opeTextBrush As New SolidBrush(HightContrastColor(Color.FromArgb(S.ServiceColor))), opeFont As New Font("Arial", 8)
+                        e.Graphics.FillRectangle(opeBrush, reclocal)
+                        e.Graphics.DrawString(S.ServiceName, opeFont, opeTextBrush, reclocal, sfLegend)
+                    End Using
 
                 Next
 
@@ -356,6 +355,14 @@ Partial Module pdfExport
                     LastYPos = PrintAllTables(e, 1, 0)
                     ptrTable = 1
                     bStartPrintFullTables = True
+                    ' Band 1 goes on past this page: stepped back, ptrTable leads the next page's
+                    ' loop to band 1 again, which resumes at iTableRowIndex.
+                    If LastYPos = 0 Then
+                        PrintFooterInfo(DocName, e)
+                        e.HasMorePages = True
+                        ptrTable = ptrTable - 1
+                        Exit Sub
+                    End If
                 End If
 
                 ' The loop ends only after band 6 returns a non-zero position, that is, after
