@@ -85,6 +85,7 @@ Public Class fConfig
             dtnLocal.WriteXml(declarations.Config.LocalDataPath & "\local.xml", True)
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
+            Exit Sub
         End If
         If Initstatus = True Then
             bShallBeCancelled = False
@@ -388,7 +389,7 @@ Public Class fConfig
     ''' The chosen language reaches localcfg only when focus leaves the combo.
     ''' </summary>
     Private Sub cmbLanguage_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbLanguage.LostFocus
-        localcfg.language = cmbLanguage.SelectedItem.abbreviation
+        If cmbLanguage.SelectedItem IsNot Nothing Then localcfg.language = cmbLanguage.SelectedItem.abbreviation
     End Sub
 
     Private Sub chkContextHelp_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkContextHelp.CheckedChanged

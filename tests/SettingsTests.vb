@@ -155,8 +155,13 @@ Public Class SettingsTests
                           Return DialogResult.None
                       End Function
         Dim recoloured = CStr(dtServices.Rows(0)("id"))
+        ' An operator a services file gives no colour (0): the services stay whole after OK.
+        Dim uncoloured = Path.Combine(Application.StartupPath, "services", "uncoloured.xml")
+        File.WriteAllText(uncoloured, "<services><iddata><name>Plain</name><virtual>no</virtual><color>0</color><id>22299</id></iddata></services>")
+        Ui.Run(Sub() LoadServicesDS())
         Try
             Assert.True(RunRestarting(Sub() main.miOptions.PerformClick()))
+            Assert.Equal(1, dtServices.Select("id='22299' AND color='0'").Length)
 
             Dim s = SettingsAtStart()
             Assert.Equal("de-DE", s.language)
@@ -177,6 +182,7 @@ Public Class SettingsTests
                        UpdateRegisty()
                        clRegKey.UpdateKey("cKeyU", "fHx8fHx8fHx8fA==")
                        File.Delete(local)
+                       File.Delete(uncoloured)
                        LoadServicesDS()
                        fCheckAndSetRESXCulture()
                    End Sub)
@@ -216,6 +222,41 @@ Public Class SettingsTests
                  End Function)
         Dim unique = rsstrings.GetString("cMCCMNCUnique")
         Assert.Equal({unique, unique}, refused)
+    End Sub
+
+    <Fact>
+    Public Sub Options_LeavingTheLanguageUnchosenKeepsASavedOneNotListed()
+        Dim main = Ui.ShowMain()
+        Dim before = Config
+        Dim others As New List(Of String)
+        Dim busy = False
+        Ui.Run(Sub() Config.language = "pt-BR")
+        Try
+            Ui.Click(Function() main.miOptions,
+                     Function(f)
+                         If Not TypeOf f Is fConfig Then
+                             others.Add(Message(f))
+                             Return DialogResult.OK
+                         End If
+                         If busy Then Return DialogResult.None
+                         busy = True
+                         Dim c = DirectCast(f, fConfig)
+                         c.BeginInvoke(New Action(Sub()
+                                                      Try
+                                                          ' Nothing is chosen in the list: focus in and out of it.
+                                                          c.tabContainer.SelectedTab = c.tabGeneral
+                                                          c.cmbLanguage.Focus()
+                                                          c.txtLicense.Focus()
+                                                      Finally
+                                                          c.DialogResult = DialogResult.Cancel
+                                                      End Try
+                                                  End Sub))
+                         Return DialogResult.None
+                     End Function)
+            Assert.Empty(others)
+        Finally
+            Ui.Run(Sub() Config = before)
+        End Try
     End Sub
 
     <Fact>
