@@ -30,7 +30,7 @@ Public Class BriribexAutoUpdate
         Dim part3 As String
         part1 = Microsoft.VisualBasic.Mid(value.ToString, Len(value.ToString) - 3)
         part2 = Microsoft.VisualBasic.Mid(value.ToString, Len(value.ToString) - 6, 3)
-        part3 = Microsoft.VisualBasic.Mid(value.ToString, 1, 2)
+        part3 = Microsoft.VisualBasic.Mid(value.ToString, 1, Len(value.ToString) - 7)
         Return String.Format("{0}.{1}.{2}", CInt(part3), CInt(part2), CInt(part1))
 
     End Function
@@ -152,6 +152,7 @@ Public Class BriribexAutoUpdate
                     End Select
                 End If
             End While
+            reader.Close()
 
 
             Dim r As System.Net.HttpWebRequest = System.Net.WebRequest.Create(LocalParameter.Serverpath & "/update.xml")
@@ -203,7 +204,7 @@ Public Class BriribexAutoUpdate
 
                         Try
 
-                            My.Computer.Network.DownloadFile(New Uri(LocalParameter.Serverpath & "/" & LocalParameter.FileName), IO.Path.GetTempPath & "\" & LocalParameter.FileName, "", "", True, 6000, True)
+                            My.Computer.Network.DownloadFile(New Uri(LocalParameter.Serverpath & "/" & Serverparameter.FileName), IO.Path.GetTempPath & "\" & IO.Path.GetFileName(Serverparameter.FileName), "", "", True, 6000, True)
 
                             Dim destTempDirectory As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.IO.Path.GetRandomFileName())
 
@@ -214,7 +215,7 @@ Public Class BriribexAutoUpdate
                                 My.Computer.FileSystem.CreateDirectory(destTempDirectory)
                             End If
 
-                            Using zip1 As ZipFile = ZipFile.Read(IO.Path.GetTempPath & LocalParameter.FileName)
+                            Using zip1 As ZipFile = ZipFile.Read(IO.Path.GetTempPath & IO.Path.GetFileName(Serverparameter.FileName))
                                 Dim e As ZipEntry
                                 ' here, we extract every entry, but we could extract conditionally,
                                 ' based on entry name, size, date, checkbox status, etc.  
@@ -229,10 +230,12 @@ Public Class BriribexAutoUpdate
                             processStartInfo.WindowStyle = ProcessWindowStyle.Normal
                             processStartInfo.UseShellExecute = False
 
-                            System.Diagnostics.Process.Start(processStartInfo)
+                            Dim setup As Process = System.Diagnostics.Process.Start(processStartInfo)
 
                             Dim bMsiExecRunning As Boolean = False
                             While bMsiExecRunning = False
+                                ' The setup hands the install to msiexec: ended before this look and no msiexec running, it failed.
+                                Dim bSetupEnded As Boolean = setup.HasExited
                                 Dim processList() As Process
 
 
@@ -243,6 +246,7 @@ Public Class BriribexAutoUpdate
                                         bMsiExecRunning = True
                                     End If
                                 Next
+                                If bMsiExecRunning = False And bSetupEnded Then Throw New Exception(String.Format("{0}: exit code {1}", processStartInfo.FileName, setup.ExitCode))
 
                                 System.Threading.Thread.Sleep(1000)
                             End While
@@ -250,7 +254,7 @@ Public Class BriribexAutoUpdate
 
                             End
                         Catch ex As Exception
-
+                            MsgBox(ex.Message, MsgBoxStyle.OkOnly, rsstrings.GetString("cUserMessage"))
                         End Try
 
                     End If

@@ -342,15 +342,10 @@ Public Class SettingsTests
                           Return answer
                       End Function
         Try
-            ' The check leaves its reader of update.xml open: let it go before writing the file.
-            GC.Collect()
-            GC.WaitForPendingFinalizers()
             File.WriteAllText(local, shipped.Replace("<Version>1.0.0</Version>", "<Version>" & version & "</Version>"))
             Ui.Run(Sub() main.CheckUpdates(mode))
         Finally
             Ui.OnDialog = AddressOf Ui.DefaultAnswer
-            GC.Collect()
-            GC.WaitForPendingFinalizers()
             File.WriteAllText(local, shipped)
         End Try
         Return seen
