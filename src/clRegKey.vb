@@ -10,7 +10,7 @@ Public Class clRegKey
     ''' </summary>
     Public Shared Sub CheckSubKey()
         Try
-            Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Declarations.cMasterKey & Application.ProductName, True)
+            Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Declarations.cMasterKey & Application.ProductName, True).Close()
         Catch ex As Exception
 
         End Try
@@ -23,10 +23,9 @@ Public Class clRegKey
 
         Dim bReturnValue As Boolean = True
         Try
-            Dim rk As Microsoft.Win32.RegistryKey
-            rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Declarations.cMasterKey & Application.ProductName, True)
-            rk.DeleteSubKey(key, True)
-            rk.Close()
+            Using rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Declarations.cMasterKey & Application.ProductName, True)
+                rk.DeleteSubKey(key, True)
+            End Using
         Catch ex As Exception
             bReturnValue = False
         End Try
@@ -37,12 +36,12 @@ Public Class clRegKey
     Public Shared Function UpdateKey(key As String, value As Object) As Boolean
         Dim bReturnValue As Boolean = True
         ' Creates the settings key first so the OpenSubKey below finds it on a first run.
-        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Declarations.cMasterKey & Application.ProductName, True)
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Declarations.cMasterKey & Application.ProductName, True).Close()
         Try
 
-            Dim rk As Microsoft.Win32.RegistryKey
-            rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Declarations.cMasterKey & Application.ProductName, True)
-            rk.SetValue(key, value)
+            Using rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Declarations.cMasterKey & Application.ProductName, True)
+                rk.SetValue(key, value)
+            End Using
         Catch ex As Exception
             bReturnValue = False
         End Try
@@ -60,10 +59,11 @@ Public Class clRegKey
 
         Dim keyval As Object
         Try
-            keyval = Microsoft.Win32.Registry.CurrentUser.
+            Using rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.
                     OpenSubKey(cMasterKey & Application.ProductName,
-                        True).
-                    GetValue(key, kdef)
+                        True)
+                keyval = rk.GetValue(key, kdef)
+            End Using
         Catch ex As Exception
             Return VariantType.Null
         End Try
