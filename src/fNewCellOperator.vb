@@ -71,7 +71,7 @@ Public Class fNewCellOperator
         End If
     End Sub
     Private Sub btnColor_Click(sender As Object, e As EventArgs) Handles btnColor.Click
-        Dim myColorDialog As New ColorDialog
+        Dim myColorDialog As ColorDialog = Me.ColorDialog
         myColorDialog.AllowFullOpen = True
         myColorDialog.AnyColor = True
         ' A cancelled dialog keeps the previous colour and button look.
