@@ -368,6 +368,14 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub UpdateCheck_YesToAnOfferWhoseSetupFailsSaysSoAndTheProgramGoesOn()
+        ' The package's setup hands the install to msiexec, which is not on the tests' PATH: it fails.
+        Dim seen = CheckWithLocalVersion("0.9.0", 1, DialogResult.Yes)
+        Assert.Equal(2, seen.Count)
+        Assert.Contains("setup.exe: exit code", seen(1))
+    End Sub
+
+    <Fact>
     Public Sub ReportHeader_StoresTheCustomerFieldsAndReopensWithThem()
         Dim main = Ui.ShowMain()
         Ui.OnDialog = Function(f)
