@@ -133,8 +133,8 @@ Partial Public Class fMain
         Config.IsModemConnected = False
         ' Presence is decided from WMI Win32_POTSModem, not from the serial port list; the flag is
         ' reset first so no matching modem means disconnected.
-        Using searcher As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_POTSModem")
-            For Each queryObj As ManagementObject In searcher.Get()
+        Using searcher As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_POTSModem"), modems As ManagementObjectCollection = searcher.Get()
+            For Each queryObj As ManagementObject In modems
 
                 Dim DeviceName = queryObj("Description")
 
