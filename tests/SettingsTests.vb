@@ -87,6 +87,36 @@ Public Class SettingsTests
         Return asked
     End Function
 
+    ''' <summary>
+    ''' Opens Options from the menu, does the steps in the dialog, then Cancel; returns the text of
+    ''' every other dialog shown meanwhile (each answered OK).
+    ''' </summary>
+    Private Shared Function InOptions(main As fMain, steps As Action(Of fConfig)) As List(Of String)
+        Dim others As New List(Of String)
+        Dim busy = False, stuck = 0
+        Ui.Click(Function() main.miOptions,
+                 Function(f)
+                     If Not TypeOf f Is fConfig Then
+                         others.Add(Message(f))
+                         Return DialogResult.OK
+                     End If
+                     ' A dialog that can't close (its Load broke) is thrown away after 30 s.
+                     If busy Then stuck += 1 : If stuck = 200 Then f.Dispose()
+                     If busy Then Return DialogResult.None
+                     busy = True
+                     Dim c = DirectCast(f, fConfig)
+                     c.BeginInvoke(New Action(Sub()
+                                                  Try
+                                                      steps(c)
+                                                  Finally
+                                                      c.DialogResult = DialogResult.Cancel
+                                                  End Try
+                                              End Sub))
+                     Return DialogResult.None
+                 End Function)
+        Return others
+    End Function
+
     ''' <summary>The settings a started program holds: a new fMain reads them from the registry.</summary>
     Private Shared Function SettingsAtStart() As cfg
         Return Ui.Run(Function()
@@ -192,34 +222,15 @@ Public Class SettingsTests
     <Fact>
     Public Sub Options_RefusesADuplicateOperatorId()
         Dim main = Ui.ShowMain()
-        Dim refused As New List(Of String)
-        Dim busy = False, stuck = 0
-        Ui.Click(Function() main.miOptions,
-                 Function(f)
-                     If Not TypeOf f Is fConfig Then
-                         refused.Add(Message(f))
-                         Return DialogResult.OK
-                     End If
-                     ' A dialog that can't close (its Load broke) is thrown away after 30 s.
-                     If busy Then stuck += 1 : If stuck = 200 Then f.Dispose()
-                     If busy Then Return DialogResult.None
-                     busy = True
-                     Dim c = DirectCast(f, fConfig)
-                     c.BeginInvoke(New Action(Sub()
-                                                  Try
-                                                  c.tabContainer.SelectedTab = c.tabOperators
-                                                  Dim g = c.dgOperators, used = CStr(g(3, 0).Value), row = g.NewRowIndex
-                                                  ' The first operator's id typed into the new row, Enter; then a free one.
-                                                  Click(g, 3, row) : Type(c, used & "{ENTER}")
-                                                  Click(g, 3, row) : Type(c, "9{ENTER}")
-                                                  ' The first operator's id typed over the second's, Enter; then Cancel.
-                                                  Click(g, 3, 1) : Type(c, used & "{ENTER}")
-                                                  Finally
-                                                      c.DialogResult = DialogResult.Cancel
-                                                  End Try
-                                              End Sub))
-                     Return DialogResult.None
-                 End Function)
+        Dim refused = InOptions(main, Sub(c)
+                                          c.tabContainer.SelectedTab = c.tabOperators
+                                          Dim g = c.dgOperators, used = CStr(g(3, 0).Value), row = g.NewRowIndex
+                                          ' The first operator's id typed into the new row, Enter; then a free one.
+                                          Click(g, 3, row) : Type(c, used & "{ENTER}")
+                                          Click(g, 3, row) : Type(c, "9{ENTER}")
+                                          ' The first operator's id typed over the second's, Enter; then Cancel.
+                                          Click(g, 3, 1) : Type(c, used & "{ENTER}")
+                                      End Sub)
         Dim unique = rsstrings.GetString("cMCCMNCUnique")
         Assert.Equal({unique, unique}, refused)
     End Sub
@@ -228,32 +239,14 @@ Public Class SettingsTests
     Public Sub Options_LeavingTheLanguageUnchosenKeepsASavedOneNotListed()
         Dim main = Ui.ShowMain()
         Dim before = Config
-        Dim others As New List(Of String)
-        Dim busy = False
         Ui.Run(Sub() Config.language = "pt-BR")
         Try
-            Ui.Click(Function() main.miOptions,
-                     Function(f)
-                         If Not TypeOf f Is fConfig Then
-                             others.Add(Message(f))
-                             Return DialogResult.OK
-                         End If
-                         If busy Then Return DialogResult.None
-                         busy = True
-                         Dim c = DirectCast(f, fConfig)
-                         c.BeginInvoke(New Action(Sub()
-                                                      Try
-                                                          ' Nothing is chosen in the list: focus in and out of it.
-                                                          c.tabContainer.SelectedTab = c.tabGeneral
-                                                          c.cmbLanguage.Focus()
-                                                          c.txtLicense.Focus()
-                                                      Finally
-                                                          c.DialogResult = DialogResult.Cancel
-                                                      End Try
-                                                  End Sub))
-                         Return DialogResult.None
-                     End Function)
-            Assert.Empty(others)
+            Assert.Empty(InOptions(main, Sub(c)
+                                             ' Nothing is chosen in the list: focus in and out of it.
+                                             c.tabContainer.SelectedTab = c.tabGeneral
+                                             c.cmbLanguage.Focus()
+                                             c.txtLicense.Focus()
+                                         End Sub))
         Finally
             Ui.Run(Sub() Config = before)
         End Try
