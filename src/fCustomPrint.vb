@@ -488,7 +488,7 @@ Partial Public Class fCustomPrint
     ''' decoded before any printing can use them. Selecting the default printer fires
     ''' SelectedIndexChanged, which fills in the status label.
     ''' </summary>
-    Private Sub fCustomrPrint_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub fCustomPrint_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         mProjectDataLanguage()
         Decode64()
@@ -538,7 +538,7 @@ Partial Public Class fCustomPrint
             oPS = Nothing
         End Try
     End Function
-    Private Sub CheckBox5_CheckedChanged(sender As Object, e As EventArgs) Handles chkMakeFolder.CheckedChanged
+    Private Sub chkMakeFolder_CheckedChanged(sender As Object, e As EventArgs) Handles chkMakeFolder.CheckedChanged
         If chkMakeFolder.Checked Then
             FoldPicture.Image = My.Resources.MakeFolder
             prtSelected.isCollate = True
@@ -548,7 +548,7 @@ Partial Public Class fCustomPrint
         End If
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnPrinterProperty.Click
+    Private Sub btnPrinterProperty_Click(sender As Object, e As EventArgs) Handles btnPrinterProperty.Click
         Dim pdfPrinterName As String = "Microsoft Print to PDF"
         pdfPrinterName = (cmbPrinterList.SelectedItem)
         Dim proc As Process = New Process()
