@@ -549,14 +549,14 @@ Partial Public Class fCustomPrint
     End Sub
 
     Private Sub btnPrinterProperty_Click(sender As Object, e As EventArgs) Handles btnPrinterProperty.Click
-        Dim pdfPrinterName As String = "Microsoft Print to PDF"
-        pdfPrinterName = (cmbPrinterList.SelectedItem)
+        Dim printerName As String
+        printerName = (cmbPrinterList.SelectedItem)
         Dim proc As Process = New Process()
         Dim Psi As New ProcessStartInfo
         Psi.WindowStyle = ProcessWindowStyle.Hidden
         Psi.FileName = "rundll32.exe"
         ' Double quotes are removed from the name so it cannot end the quoted /n argument early.
-        Psi.Arguments = "printui.dll,PrintUIEntry /p /n " & Chr(34) & Replace(pdfPrinterName, Chr(34), "") & Chr(34)
+        Psi.Arguments = "printui.dll,PrintUIEntry /p /n " & Chr(34) & Replace(printerName, Chr(34), "") & Chr(34)
         proc.StartInfo = Psi
         proc.Start()
 
