@@ -1296,17 +1296,17 @@ Partial Public Class fCustomPrint
         Dim nRow As Integer = 0
         Dim newpage As Boolean = True
         Dim dg As DataGridView = DataGridByBand(band)
-        Dim rExtraTitle As Rectangle = New Rectangle()
-        Dim AlternateScrollTitleRect = New Rectangle()
+        Dim r As Rectangle = New Rectangle()
+        Dim rExtraTitle = New Rectangle()
         Dim YCursor As Integer = position
 
-        AlternateScrollTitleRect = New Rectangle(value.MarginBounds.X, value.MarginBounds.Y + YCursor, value.MarginBounds.Width, 30)
-        rExtraTitle = New Rectangle(value.MarginBounds.X, value.MarginBounds.Y + YCursor + 40, value.MarginBounds.Width, value.MarginBounds.Height - (value.MarginBounds.Y + YCursor + 40))
+        rExtraTitle = New Rectangle(value.MarginBounds.X, value.MarginBounds.Y + YCursor, value.MarginBounds.Width, 30)
+        r = New Rectangle(value.MarginBounds.X, value.MarginBounds.Y + YCursor + 40, value.MarginBounds.Width, value.MarginBounds.Height - (value.MarginBounds.Y + YCursor + 40))
 
         ' When the table would start within 100 units of the bottom margin, nothing is drawn and
         ' the whole band moves to the next page. With Y 25 and Bottom 1075, that happens for any
         ' position of 911 or more.
-        If rExtraTitle.Y > (value.MarginBounds.Bottom - 100) Then
+        If r.Y > (value.MarginBounds.Bottom - 100) Then
             value.HasMorePages = True
             iTableRowIndex = 0
             newpage = True
@@ -1331,7 +1331,7 @@ Partial Public Class fCustomPrint
                 extraStringTitleToPut = rsstrings.GetString("c2600MHZ")
         End Select
         If iTableRowIndex <> 0 Then extraStringTitleToPut &= rsstrings.GetString("cContinue")
-        value.Graphics.DrawString(extraStringTitleToPut, Font, Brushes.Black, AlternateScrollTitleRect, stringFormat)
+        value.Graphics.DrawString(extraStringTitleToPut, Font, Brushes.Black, rExtraTitle, stringFormat)
 
 
         dg.Width = value.MarginBounds.Width - (value.MarginBounds.X * 2)
@@ -1351,9 +1351,9 @@ Partial Public Class fCustomPrint
 
         If newpage Then
             Dim row As DataGridViewRow = dg.Rows(nRow)
-            Dim CH_Left As Integer = rExtraTitle.X
+            Dim CH_Left As Integer = r.X
 
-            CH_Top = rExtraTitle.Y
+            CH_Top = r.Y
             dg.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
             For j = 0 To dg.ColumnCount - 1
                 dg.Columns(j).Width = RetMaxStringSize(dg, j).Width * (PrinterResolution.PixelX / 100)
@@ -1393,7 +1393,7 @@ Partial Public Class fCustomPrint
 
             'Print the next row. 
             Dim row As DataGridViewRow = dg.Rows(i)
-            Dim CH_Left As Integer = rExtraTitle.X
+            Dim CH_Left As Integer = r.X
             For Each cell As DataGridViewCell In row.Cells
                 If cell.Visible Then
                     Dim CR As Rectangle = New Rectangle(CH_Left, CH_Top, cell.Size.Width, cell.Size.Height)
