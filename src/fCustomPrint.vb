@@ -62,7 +62,7 @@ Partial Public Class fCustomPrint
         Dim FCdata As String
         ' Bit 16 of SoftwareStatus selects the details stored with the scan rather than those
         ' stored with the file.
-        If (Config.SoftwareStatus And 16) = 16 Then
+        If (Config.SoftwareStatus And BitMode.Bit5) = BitMode.Bit5 Then
             data = InfosDataCfg.ExtraInfosUFromScan
             FCdata = InfosDataCfg.ExtraInfosFCFromScan
         Else

@@ -54,7 +54,7 @@ Partial Module pdfExport
 
         ' Bit 16 of SoftwareStatus picks the details saved with the scan over those loaded from
         ' file.
-        If (Config.SoftwareStatus And 16) = 16 Then
+        If (Config.SoftwareStatus And BitMode.Bit5) = BitMode.Bit5 Then
             sInstaller = InfosDataCfg.ExtraInfosUFromScan
             sFinalCustomer = InfosDataCfg.ExtraInfosFCFromScan
         Else
