@@ -43,7 +43,7 @@ Partial Module pdfExport
     ''' </summary>
     Private LastYPos As Integer = 0
 
-    Private ptrTable As Integer = 1
+    Private ptrTable As Integer = Graph._B700
     Private bStartPrintFullTables As Boolean = False
 
     Private extraTextOnHeader As String = ""
@@ -126,7 +126,7 @@ Partial Module pdfExport
             pPage = 1
             pPageIndex = 0
             LastYPos = 0
-            ptrTable = 1
+            ptrTable = Graph._B700
             bStartPrintFullTables = False
             ' Decoding runs only after the dialog is accepted, so a cancelled export never reads
             ' the stored details.
@@ -353,7 +353,7 @@ Partial Module pdfExport
                     ' Band 1 is printed only once, from the top of the first table page, and later
                     ' passes continue from band 2.
                     LastYPos = PrintAllTables(e, 1, 0)
-                    ptrTable = 1
+                    ptrTable = Graph._B700
                     bStartPrintFullTables = True
                     ' Band 1 goes on past this page: stepped back, ptrTable leads the next page's
                     ' loop to band 1 again, which resumes at iTableRowIndex.
@@ -389,7 +389,7 @@ Partial Module pdfExport
                     End If
 
 
-                Loop While ptrTable <> 6
+                Loop While ptrTable <> Graph._B2600
 
                 PrintFooterInfo(DocName, e)
                 ' The run ends here only when pPageIndex has reached the last entry of Listpages.
