@@ -147,8 +147,6 @@ Partial Module pdfExport
     End Sub
 
     Private Sub PrintDocPDF_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim ev As System.Drawing.Printing.PrintPageEventArgs = e
-        Dim g As Graphics = ev.Graphics
 
         Select Case pPage
             Case 1
