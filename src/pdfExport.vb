@@ -570,9 +570,9 @@ Partial Module pdfExport
         Dim MyPrintFont As New Font("Arial", 8)
         ' The box sits above the 25-unit top margin and fits one line of 8-point text. LineLimit
         ' with EllipsisWord cuts longer text with an ellipsis instead of a partial line.
-        Dim FooterBox As New Rectangle(25, 0, 777, 18)
-        Dim PrefixFile As String
-        PrefixFile = "" + rsstrings.GetString("csvCustomer") & " " & FinalCustomerData.FinalCustomerName & " - " & FinalCustomerData.FinalCustomerAddress & " - " & FinalCustomerData.FinalCustomerMore
+        Dim HeaderBox As New Rectangle(25, 0, 777, 18)
+        Dim headerText As String
+        headerText = "" + rsstrings.GetString("csvCustomer") & " " & FinalCustomerData.FinalCustomerName & " - " & FinalCustomerData.FinalCustomerAddress & " - " & FinalCustomerData.FinalCustomerMore
 
 
         Dim sfHeader As New StringFormat
@@ -581,39 +581,39 @@ Partial Module pdfExport
         sfHeader.Alignment = StringAlignment.Near
         sfHeader.FormatFlags = StringFormatFlags.LineLimit
 
-        value.Graphics.DrawString(PrefixFile, MyPrintFont, Brushes.Black, FooterBox, sfHeader)
+        value.Graphics.DrawString(headerText, MyPrintFont, Brushes.Black, HeaderBox, sfHeader)
 
     End Sub
 
     Private Sub PrintFooterInfo(ByVal pdfName As String, ByVal value As Object)
-        Dim PrefixFile As String = ""
+        Dim footerText As String = ""
         Dim MyPrintFont As New Font("Arial", 8)
-        Dim sfHeader As New StringFormat
-        sfHeader.Trimming = StringTrimming.EllipsisWord
+        Dim sfFooter As New StringFormat
+        sfFooter.Trimming = StringTrimming.EllipsisWord
         ' The box starts at the AreaSize height of 1119, and its 45 units hold three lines:
         ' installer, file name, and program and version.
         Dim FooterBox As New Rectangle(25, 1119, 777, 45)
 
         Dim versionInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetEntryAssembly.Location)
 
-        PrefixFile = "" + rsstrings.GetString("csvUser") & " " & InstallerData.UserName & " - " & InstallerData.UserAddress & " - " & InstallerData.UserPhone & " - " & InstallerData.UserEmail & " - " & InstallerData.UserWWW
-        PrefixFile = PrefixFile & vbCrLf
+        footerText = "" + rsstrings.GetString("csvUser") & " " & InstallerData.UserName & " - " & InstallerData.UserAddress & " - " & InstallerData.UserPhone & " - " & InstallerData.UserEmail & " - " & InstallerData.UserWWW
+        footerText = footerText & vbCrLf
 
         Dim CompanyName As String = versionInfo.CompanyName
         Dim FileDescription As String = versionInfo.LegalCopyright
         Dim ProductVersion As String = versionInfo.FileVersion
 
-        PrefixFile = PrefixFile & String.Format(rsstrings.GetString("cPrefixFile"), pdfName) & vbCrLf
-        PrefixFile = PrefixFile & My.Application.Info.AssemblyName.ToString() & " - " & My.Application.Info.Copyright.ToString() & " - " & rsstrings.GetString("cVersion") & " " & My.Application.Info.Version.ToString()
+        footerText = footerText & String.Format(rsstrings.GetString("cPrefixFile"), pdfName) & vbCrLf
+        footerText = footerText & My.Application.Info.AssemblyName.ToString() & " - " & My.Application.Info.Copyright.ToString() & " - " & rsstrings.GetString("cVersion") & " " & My.Application.Info.Version.ToString()
 
-        sfHeader.Alignment = StringAlignment.Near
-        sfHeader.LineAlignment = StringAlignment.Near
-        sfHeader.FormatFlags = StringFormatFlags.LineLimit
+        sfFooter.Alignment = StringAlignment.Near
+        sfFooter.LineAlignment = StringAlignment.Near
+        sfFooter.FormatFlags = StringFormatFlags.LineLimit
 
         ' On the first page the graphics are still rotated, so resetting keeps the footer upright.
         value.Graphics.ResetTransform()
 
-        value.Graphics.DrawString(PrefixFile, New Font("Arial", 8), Brushes.Black, FooterBox, sfHeader)
+        value.Graphics.DrawString(footerText, New Font("Arial", 8), Brushes.Black, FooterBox, sfFooter)
     End Sub
 
     ''' <summary>
