@@ -572,7 +572,7 @@ Partial Module pdfExport
         ' with EllipsisWord cuts longer text with an ellipsis instead of a partial line.
         Dim HeaderBox As New Rectangle(25, 0, 777, 18)
         Dim headerText As String
-        headerText = "" + rsstrings.GetString("csvCustomer") & " " & FinalCustomerData.FinalCustomerName & " - " & FinalCustomerData.FinalCustomerAddress & " - " & FinalCustomerData.FinalCustomerMore
+        headerText = rsstrings.GetString("csvCustomer") & " " & FinalCustomerData.FinalCustomerName & " - " & FinalCustomerData.FinalCustomerAddress & " - " & FinalCustomerData.FinalCustomerMore
 
 
         Dim sfHeader As New StringFormat
@@ -596,7 +596,7 @@ Partial Module pdfExport
 
         Dim versionInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetEntryAssembly.Location)
 
-        footerText = "" + rsstrings.GetString("csvUser") & " " & InstallerData.UserName & " - " & InstallerData.UserAddress & " - " & InstallerData.UserPhone & " - " & InstallerData.UserEmail & " - " & InstallerData.UserWWW
+        footerText = rsstrings.GetString("csvUser") & " " & InstallerData.UserName & " - " & InstallerData.UserAddress & " - " & InstallerData.UserPhone & " - " & InstallerData.UserEmail & " - " & InstallerData.UserWWW
         footerText = footerText & vbCrLf
 
         Dim CompanyName As String = versionInfo.CompanyName
