@@ -627,15 +627,15 @@ Partial Module pdfExport
         Dim bFistPageTable As Boolean = True
         Dim Ft As DataGridView = DataGridByBand(band)
 
-        Dim tsize700Rect As New Rectangle
-        Dim tTitleRect700 As New Rectangle
-        tTitleRect700 = New Rectangle(25, 25 + position, value.MarginBounds.width, 30)
+        Dim tableRect As New Rectangle
+        Dim titleRect As New Rectangle
+        titleRect = New Rectangle(25, 25 + position, value.MarginBounds.width, 30)
 
-        tsize700Rect = New Rectangle(25, 25 + position + 40, value.MarginBounds.width, value.MarginBounds.height - (25 + (position + 40)))
+        tableRect = New Rectangle(25, 25 + position + 40, value.MarginBounds.width, value.MarginBounds.height - (25 + (position + 40)))
 
         ' A table whose body would start within 100 units of the bottom is not begun, and it goes
         ' whole to the next page.
-        If tsize700Rect.Y > (value.MarginBounds.Bottom - 100) Then
+        If tableRect.Y > (value.MarginBounds.Bottom - 100) Then
             value.HasMorePages = True
 
             iTableRowIndex = 0
@@ -645,7 +645,7 @@ Partial Module pdfExport
         End If
 
         Dim sfHeader As New StringFormat
-        Dim font700X As New Font("Arial", 12, FontStyle.Bold)
+        Dim titleFont As New Font("Arial", 12, FontStyle.Bold)
 
 
         Dim sTitleText As String = ""
@@ -671,7 +671,7 @@ Partial Module pdfExport
 
         End If
 
-        value.Graphics.DrawString(sTitleText, font700X, Brushes.Black, tTitleRect700, sfHeader)
+        value.Graphics.DrawString(sTitleText, titleFont, Brushes.Black, titleRect, sfHeader)
 
         ' These assignments change the grid object itself, and the widths and auto-size mode stay
         ' set after printing.
@@ -696,8 +696,8 @@ Partial Module pdfExport
             ' Header cells come from row 0 for size and visibility, so a grid with no rows throws
             ' here.
             Row = Ft.Rows(rowTarg)
-            leftMargin = tsize700Rect.X
-            top = tsize700Rect.Y
+            leftMargin = tableRect.X
+            top = tableRect.Y
 
             Ft.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
             For i = 0 To Ft.ColumnCount - 1
@@ -754,7 +754,7 @@ Partial Module pdfExport
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
             Row = Ft.Rows(iRow)
-            leftMargin = tsize700Rect.X
+            leftMargin = tableRect.X
             Dim cell As DataGridViewCell
 
 
@@ -818,19 +818,19 @@ Partial Module pdfExport
         Dim Ft As DataGridView = DataGridByBand(band)
 
         Dim pSet As New PageSettings
-        Dim tsize700Rect As New Rectangle
+        Dim tableRect As New Rectangle
 
         If mode = 1 And forceFullPage = False Then
-            tsize700Rect = New Rectangle(25, 448, 777, 726)
+            tableRect = New Rectangle(25, 448, 777, 726)
         Else
-            Dim tTitleRect700 As Rectangle
-            tTitleRect700 = New Rectangle(25, 25, 777, 30)
+            Dim titleRect As Rectangle
+            titleRect = New Rectangle(25, 25, 777, 30)
 
             ' The body ends at 65 + 1079 = 1144, the bottom of AreaSize.
-            tsize700Rect = New Rectangle(25, 65, 777, 1079)
+            tableRect = New Rectangle(25, 65, 777, 1079)
 
             Dim sfHeader As New StringFormat
-            Dim font700X As New Font("Arial", 12, FontStyle.Bold)
+            Dim titleFont As New Font("Arial", 12, FontStyle.Bold)
 
 
             Dim sTitleText As String = ""
@@ -854,7 +854,7 @@ Partial Module pdfExport
 
             End If
 
-            value.Graphics.DrawString(sTitleText, font700X, Brushes.Black, tTitleRect700, sfHeader)
+            value.Graphics.DrawString(sTitleText, titleFont, Brushes.Black, titleRect, sfHeader)
 
         End If
 
@@ -876,8 +876,8 @@ Partial Module pdfExport
             Dim _cellsize As SizeF
 
             Row = Ft.Rows(rowTarg)
-            leftMargin = tsize700Rect.X
-            top = tsize700Rect.Y
+            leftMargin = tableRect.X
+            top = tableRect.Y
 
             Ft.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
             For i = 0 To Ft.ColumnCount - 1
@@ -929,7 +929,7 @@ Partial Module pdfExport
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
             Row = Ft.Rows(iRow)
-            leftMargin = tsize700Rect.X
+            leftMargin = tableRect.X
             Dim cell As DataGridViewCell
 
 
