@@ -624,7 +624,7 @@ Partial Module pdfExport
     Private Function PrintAllTables(ByVal value As Object, ByVal band As Integer, ByVal position As Integer) As Integer
         Dim RetYPos As Integer = 0
         Dim rowTarg As Integer = 0
-        Dim bFistPageTable As Boolean = True
+        Dim bFirstPageTable As Boolean = True
         Dim Ft As DataGridView = DataGridByBand(band)
 
         Dim tableRect As New Rectangle
@@ -639,7 +639,7 @@ Partial Module pdfExport
             value.HasMorePages = True
 
             iTableRowIndex = 0
-            bFistPageTable = True
+            bFirstPageTable = True
             RetYPos = 0
             Return RetYPos
         End If
@@ -685,9 +685,9 @@ Partial Module pdfExport
         Dim r As Rectangle
 
         Dim cellheight As Integer = 0
-        ' bFistPageTable is a local set True above, so the header row is drawn on every call,
+        ' bFirstPageTable is a local set True above, so the header row is drawn on every call,
         ' continuation pages included.
-        If bFistPageTable Then
+        If bFirstPageTable Then
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
             Dim i As Integer
@@ -744,7 +744,7 @@ Partial Module pdfExport
         End If
 
 
-        bFistPageTable = False
+        bFirstPageTable = False
 
         Dim iRow As Integer
 
@@ -792,7 +792,7 @@ Partial Module pdfExport
             If (top + cellheight) > value.MarginBounds.Bottom - 50 Then
                 value.HasMorePages = True
                 iTableRowIndex = rowTarg
-                bFistPageTable = True
+                bFirstPageTable = True
                 RetYPos = 0
                 Return RetYPos
             End If
@@ -814,7 +814,7 @@ Partial Module pdfExport
     Private Function PrintTable(ByVal value As Object, ByVal mode As Integer, ByVal band As Integer, Optional ByVal forceFullPage As Boolean = False) As Object
         Dim RetYPos As Integer = 0
         Dim rowTarg As Integer = 0
-        Dim bFistPageTable As Boolean = True
+        Dim bFirstPageTable As Boolean = True
         Dim Ft As DataGridView = DataGridByBand(band)
 
         Dim pSet As New PageSettings
@@ -869,7 +869,7 @@ Partial Module pdfExport
         Dim r As Rectangle
 
         Dim cellheight As Integer = 0
-        If bFistPageTable Then
+        If bFirstPageTable Then
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
             Dim i As Integer
@@ -919,7 +919,7 @@ Partial Module pdfExport
         End If
 
 
-        bFistPageTable = False
+        bFirstPageTable = False
 
         Dim iRow As Integer
 
@@ -965,7 +965,7 @@ Partial Module pdfExport
             If (top + cellheight) > value.MarginBounds.Bottom - 50 Then
                 value.HasMorePages = True
                 iTableRowIndex = rowTarg
-                bFistPageTable = True
+                bFirstPageTable = True
                 RetYPos = 0
 
                 Return RetYPos
