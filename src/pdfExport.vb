@@ -625,7 +625,7 @@ Partial Module pdfExport
         Dim RetYPos As Integer = 0
         Dim rowTarg As Integer = 0
         Dim bFirstPageTable As Boolean = True
-        Dim Ft As DataGridView = DataGridByBand(band)
+        Dim dg As DataGridView = DataGridByBand(band)
 
         Dim tableRect As New Rectangle
         Dim titleRect As New Rectangle
@@ -675,7 +675,7 @@ Partial Module pdfExport
 
         ' These assignments change the grid object itself, and the widths and auto-size mode stay
         ' set after printing.
-        Ft.Width = value.MarginBounds.Width - 50
+        dg.Width = value.MarginBounds.Width - 50
 
         Dim sf As New StringFormat(StringFormatFlags.LineLimit)
         sf.LineAlignment = StringAlignment.Center
@@ -695,14 +695,14 @@ Partial Module pdfExport
 
             ' Header cells come from row 0 for size and visibility, so a grid with no rows throws
             ' here.
-            Row = Ft.Rows(rowTarg)
+            Row = dg.Rows(rowTarg)
             leftMargin = tableRect.X
             top = tableRect.Y
 
-            Ft.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-            For i = 0 To Ft.ColumnCount - 1
-                With Ft.Columns(i)
-                    _cellsize = RetMaxStringSize(Ft, i)
+            dg.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
+            For i = 0 To dg.ColumnCount - 1
+                With dg.Columns(i)
+                    _cellsize = RetMaxStringSize(dg, i)
                     ' A measured width of 40 gives 240 here, while PrintTable's factor of 5.95
                     ' gives 238.
                     .Width = CType(_cellsize.Width * 6, Integer)
@@ -718,7 +718,7 @@ Partial Module pdfExport
                     value.Graphics.FillRectangle(Brushes.LightBlue, r)
                     value.Graphics.DrawRectangle(Pens.Black, r)
 
-                    Select Case Ft.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
+                    Select Case dg.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
                         Case DataGridViewContentAlignment.BottomRight, DataGridViewContentAlignment.MiddleRight
                             sf.Alignment = StringAlignment.Far
                             ' Offset moves only the text box. The border is already drawn and
@@ -730,7 +730,7 @@ Partial Module pdfExport
                             sf.Alignment = StringAlignment.Near
                             r.Offset(2, 0)
                     End Select
-                    value.Graphics.DrawString(Ft.Columns(cell.ColumnIndex).HeaderText, Ft.Font, Brushes.Black, r, sf)
+                    value.Graphics.DrawString(dg.Columns(cell.ColumnIndex).HeaderText, dg.Font, Brushes.Black, r, sf)
 
                     leftMargin += r.Width
 
@@ -748,12 +748,12 @@ Partial Module pdfExport
 
         Dim iRow As Integer
 
-        For iRow = iTableRowIndex To Ft.RowCount - 1
-            If Ft.Rows(iRow).IsNewRow Then Exit For
+        For iRow = iTableRowIndex To dg.RowCount - 1
+            If dg.Rows(iRow).IsNewRow Then Exit For
 
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
-            Row = Ft.Rows(iRow)
+            Row = dg.Rows(iRow)
             leftMargin = tableRect.X
             Dim cell As DataGridViewCell
 
@@ -764,7 +764,7 @@ Partial Module pdfExport
                     r = New Rectangle(leftMargin, top, cell.Size.Width, cell.Size.Height)
                     value.Graphics.DrawRectangle(Pens.Black, r)
 
-                    Select Case Ft.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
+                    Select Case dg.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
                         Case DataGridViewContentAlignment.BottomRight, DataGridViewContentAlignment.MiddleRight
                             sf.Alignment = StringAlignment.Far
                             r.Offset(-1, 0)
@@ -774,7 +774,7 @@ Partial Module pdfExport
                             sf.Alignment = StringAlignment.Near
                             r.Offset(2, 0)
                     End Select
-                    value.Graphics.DrawString(cell.FormattedValue.ToString(), Ft.Font, Brushes.Black, r, sf)
+                    value.Graphics.DrawString(cell.FormattedValue.ToString(), dg.Font, Brushes.Black, r, sf)
 
                     leftMargin += r.Width
 
@@ -815,7 +815,7 @@ Partial Module pdfExport
         Dim RetYPos As Integer = 0
         Dim rowTarg As Integer = 0
         Dim bFirstPageTable As Boolean = True
-        Dim Ft As DataGridView = DataGridByBand(band)
+        Dim dg As DataGridView = DataGridByBand(band)
 
         Dim pSet As New PageSettings
         Dim tableRect As New Rectangle
@@ -859,7 +859,7 @@ Partial Module pdfExport
         End If
 
         ' 727 is the 777 width less 50, as with MarginBounds.Width - 50 in PrintAllTables.
-        Ft.Width = 727
+        dg.Width = 727
 
         Dim sf As New StringFormat(StringFormatFlags.LineLimit)
         sf.LineAlignment = StringAlignment.Center
@@ -875,14 +875,14 @@ Partial Module pdfExport
             Dim i As Integer
             Dim _cellsize As SizeF
 
-            Row = Ft.Rows(rowTarg)
+            Row = dg.Rows(rowTarg)
             leftMargin = tableRect.X
             top = tableRect.Y
 
-            Ft.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-            For i = 0 To Ft.ColumnCount - 1
-                With Ft.Columns(i)
-                    _cellsize = RetMaxStringSize(Ft, i)
+            dg.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
+            For i = 0 To dg.ColumnCount - 1
+                With dg.Columns(i)
+                    _cellsize = RetMaxStringSize(dg, i)
                     .Width = CType(_cellsize.Width * 5.95, Integer)
 
                 End With
@@ -897,7 +897,7 @@ Partial Module pdfExport
                     value.Graphics.FillRectangle(Brushes.LightBlue, r)
                     value.Graphics.DrawRectangle(Pens.Black, r)
 
-                    Select Case Ft.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
+                    Select Case dg.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
                         Case DataGridViewContentAlignment.BottomRight, DataGridViewContentAlignment.MiddleRight
                             sf.Alignment = StringAlignment.Far
                             r.Offset(-1, 0)
@@ -907,7 +907,7 @@ Partial Module pdfExport
                             sf.Alignment = StringAlignment.Near
                             r.Offset(2, 0)
                     End Select
-                    value.Graphics.DrawString(Ft.Columns(cell.ColumnIndex).HeaderText, Ft.Font, Brushes.Black, r, sf)
+                    value.Graphics.DrawString(dg.Columns(cell.ColumnIndex).HeaderText, dg.Font, Brushes.Black, r, sf)
 
                     leftMargin += r.Width
 
@@ -923,12 +923,12 @@ Partial Module pdfExport
 
         Dim iRow As Integer
 
-        For iRow = iTableRowIndex To Ft.RowCount - 1
-            If Ft.Rows(iRow).IsNewRow Then Exit For
+        For iRow = iTableRowIndex To dg.RowCount - 1
+            If dg.Rows(iRow).IsNewRow Then Exit For
 
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
-            Row = Ft.Rows(iRow)
+            Row = dg.Rows(iRow)
             leftMargin = tableRect.X
             Dim cell As DataGridViewCell
 
@@ -939,7 +939,7 @@ Partial Module pdfExport
                     r = New Rectangle(leftMargin, top, cell.Size.Width, cell.Size.Height)
                     value.Graphics.DrawRectangle(Pens.Black, r)
 
-                    Select Case Ft.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
+                    Select Case dg.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
                         Case DataGridViewContentAlignment.BottomRight, DataGridViewContentAlignment.MiddleRight
                             sf.Alignment = StringAlignment.Far
                             r.Offset(-1, 0)
@@ -949,7 +949,7 @@ Partial Module pdfExport
                             sf.Alignment = StringAlignment.Near
                             r.Offset(2, 0)
                     End Select
-                    value.Graphics.DrawString(cell.FormattedValue.ToString(), Ft.Font, Brushes.Black, r, sf)
+                    value.Graphics.DrawString(cell.FormattedValue.ToString(), dg.Font, Brushes.Black, r, sf)
 
                     leftMargin += r.Width
 
