@@ -43,7 +43,7 @@ Partial Module pdfExport
     ''' </summary>
     Private LastYPos As Integer = 0
 
-    Private ptrTable As Integer = 1
+    Private ptrTable As Integer = Graph._B700
     Private bStartPrintFullTables As Boolean = False
 
     Private extraTextOnHeader As String = ""
@@ -54,7 +54,7 @@ Partial Module pdfExport
 
         ' Bit 16 of SoftwareStatus picks the details saved with the scan over those loaded from
         ' file.
-        If (Config.SoftwareStatus And 16) = 16 Then
+        If (Config.SoftwareStatus And BitMode.Bit5) = BitMode.Bit5 Then
             sInstaller = InfosDataCfg.ExtraInfosUFromScan
             sFinalCustomer = InfosDataCfg.ExtraInfosFCFromScan
         Else
@@ -126,7 +126,7 @@ Partial Module pdfExport
             pPage = 1
             pPageIndex = 0
             LastYPos = 0
-            ptrTable = 1
+            ptrTable = Graph._B700
             bStartPrintFullTables = False
             ' Decoding runs only after the dialog is accepted, so a cancelled export never reads
             ' the stored details.
@@ -147,8 +147,6 @@ Partial Module pdfExport
     End Sub
 
     Private Sub PrintDocPDF_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim ev As System.Drawing.Printing.PrintPageEventArgs = e
-        Dim g As Graphics = ev.Graphics
 
         Select Case pPage
             Case 1
@@ -353,7 +351,7 @@ Partial Module pdfExport
                     ' Band 1 is printed only once, from the top of the first table page, and later
                     ' passes continue from band 2.
                     LastYPos = PrintAllTables(e, 1, 0)
-                    ptrTable = 1
+                    ptrTable = Graph._B700
                     bStartPrintFullTables = True
                     ' Band 1 goes on past this page: stepped back, ptrTable leads the next page's
                     ' loop to band 1 again, which resumes at iTableRowIndex.
@@ -389,7 +387,7 @@ Partial Module pdfExport
                     End If
 
 
-                Loop While ptrTable <> 6
+                Loop While ptrTable <> Graph._B2600
 
                 PrintFooterInfo(DocName, e)
                 ' The run ends here only when pPageIndex has reached the last entry of Listpages.
@@ -572,9 +570,9 @@ Partial Module pdfExport
         Dim MyPrintFont As New Font("Arial", 8)
         ' The box sits above the 25-unit top margin and fits one line of 8-point text. LineLimit
         ' with EllipsisWord cuts longer text with an ellipsis instead of a partial line.
-        Dim FooterBox As New Rectangle(25, 0, 777, 18)
-        Dim PrefixFile As String
-        PrefixFile = "" + rsstrings.GetString("csvCustomer") & " " & FinalCustomerData.FinalCustomerName & " - " & FinalCustomerData.FinalCustomerAddress & " - " & FinalCustomerData.FinalCustomerMore
+        Dim HeaderBox As New Rectangle(25, 0, 777, 18)
+        Dim headerText As String
+        headerText = rsstrings.GetString("csvCustomer") & " " & FinalCustomerData.FinalCustomerName & " - " & FinalCustomerData.FinalCustomerAddress & " - " & FinalCustomerData.FinalCustomerMore
 
 
         Dim sfHeader As New StringFormat
@@ -583,39 +581,39 @@ Partial Module pdfExport
         sfHeader.Alignment = StringAlignment.Near
         sfHeader.FormatFlags = StringFormatFlags.LineLimit
 
-        value.Graphics.DrawString(PrefixFile, MyPrintFont, Brushes.Black, FooterBox, sfHeader)
+        value.Graphics.DrawString(headerText, MyPrintFont, Brushes.Black, HeaderBox, sfHeader)
 
     End Sub
 
     Private Sub PrintFooterInfo(ByVal pdfName As String, ByVal value As Object)
-        Dim PrefixFile As String = ""
+        Dim footerText As String = ""
         Dim MyPrintFont As New Font("Arial", 8)
-        Dim sfHeader As New StringFormat
-        sfHeader.Trimming = StringTrimming.EllipsisWord
+        Dim sfFooter As New StringFormat
+        sfFooter.Trimming = StringTrimming.EllipsisWord
         ' The box starts at the AreaSize height of 1119, and its 45 units hold three lines:
         ' installer, file name, and program and version.
         Dim FooterBox As New Rectangle(25, 1119, 777, 45)
 
         Dim versionInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetEntryAssembly.Location)
 
-        PrefixFile = "" + rsstrings.GetString("csvUser") & " " & InstallerData.UserName & " - " & InstallerData.UserAddress & " - " & InstallerData.UserPhone & " - " & InstallerData.UserEmail & " - " & InstallerData.UserWWW
-        PrefixFile = PrefixFile & vbCrLf
+        footerText = rsstrings.GetString("csvUser") & " " & InstallerData.UserName & " - " & InstallerData.UserAddress & " - " & InstallerData.UserPhone & " - " & InstallerData.UserEmail & " - " & InstallerData.UserWWW
+        footerText = footerText & vbCrLf
 
         Dim CompanyName As String = versionInfo.CompanyName
         Dim FileDescription As String = versionInfo.LegalCopyright
         Dim ProductVersion As String = versionInfo.FileVersion
 
-        PrefixFile = PrefixFile & String.Format(rsstrings.GetString("cPrefixFile"), pdfName) & vbCrLf
-        PrefixFile = PrefixFile & My.Application.Info.AssemblyName.ToString() & " - " & My.Application.Info.Copyright.ToString() & " - " & rsstrings.GetString("cVersion") & " " & My.Application.Info.Version.ToString()
+        footerText = footerText & String.Format(rsstrings.GetString("cPrefixFile"), pdfName) & vbCrLf
+        footerText = footerText & My.Application.Info.AssemblyName.ToString() & " - " & My.Application.Info.Copyright.ToString() & " - " & rsstrings.GetString("cVersion") & " " & My.Application.Info.Version.ToString()
 
-        sfHeader.Alignment = StringAlignment.Near
-        sfHeader.LineAlignment = StringAlignment.Near
-        sfHeader.FormatFlags = StringFormatFlags.LineLimit
+        sfFooter.Alignment = StringAlignment.Near
+        sfFooter.LineAlignment = StringAlignment.Near
+        sfFooter.FormatFlags = StringFormatFlags.LineLimit
 
         ' On the first page the graphics are still rotated, so resetting keeps the footer upright.
         value.Graphics.ResetTransform()
 
-        value.Graphics.DrawString(PrefixFile, New Font("Arial", 8), Brushes.Black, FooterBox, sfHeader)
+        value.Graphics.DrawString(footerText, New Font("Arial", 8), Brushes.Black, FooterBox, sfFooter)
     End Sub
 
     ''' <summary>
@@ -626,28 +624,28 @@ Partial Module pdfExport
     Private Function PrintAllTables(ByVal value As Object, ByVal band As Integer, ByVal position As Integer) As Integer
         Dim RetYPos As Integer = 0
         Dim rowTarg As Integer = 0
-        Dim bFistPageTable As Boolean = True
-        Dim Ft As DataGridView = DataGridByBand(band)
+        Dim bFirstPageTable As Boolean = True
+        Dim dg As DataGridView = DataGridByBand(band)
 
-        Dim tsize700Rect As New Rectangle
-        Dim tTitleRect700 As New Rectangle
-        tTitleRect700 = New Rectangle(25, 25 + position, value.MarginBounds.width, 30)
+        Dim tableRect As New Rectangle
+        Dim titleRect As New Rectangle
+        titleRect = New Rectangle(25, 25 + position, value.MarginBounds.width, 30)
 
-        tsize700Rect = New Rectangle(25, 25 + position + 40, value.MarginBounds.width, value.MarginBounds.height - (25 + (position + 40)))
+        tableRect = New Rectangle(25, 25 + position + 40, value.MarginBounds.width, value.MarginBounds.height - (25 + (position + 40)))
 
         ' A table whose body would start within 100 units of the bottom is not begun, and it goes
         ' whole to the next page.
-        If tsize700Rect.Y > (value.MarginBounds.Bottom - 100) Then
+        If tableRect.Y > (value.MarginBounds.Bottom - 100) Then
             value.HasMorePages = True
 
             iTableRowIndex = 0
-            bFistPageTable = True
+            bFirstPageTable = True
             RetYPos = 0
             Return RetYPos
         End If
 
         Dim sfHeader As New StringFormat
-        Dim font700X As New Font("Arial", 12, FontStyle.Bold)
+        Dim titleFont As New Font("Arial", 12, FontStyle.Bold)
 
 
         Dim sTitleText As String = ""
@@ -673,11 +671,11 @@ Partial Module pdfExport
 
         End If
 
-        value.Graphics.DrawString(sTitleText, font700X, Brushes.Black, tTitleRect700, sfHeader)
+        value.Graphics.DrawString(sTitleText, titleFont, Brushes.Black, titleRect, sfHeader)
 
         ' These assignments change the grid object itself, and the widths and auto-size mode stay
         ' set after printing.
-        Ft.Width = value.MarginBounds.Width - 50
+        dg.Width = value.MarginBounds.Width - 50
 
         Dim sf As New StringFormat(StringFormatFlags.LineLimit)
         sf.LineAlignment = StringAlignment.Center
@@ -687,9 +685,9 @@ Partial Module pdfExport
         Dim r As Rectangle
 
         Dim cellheight As Integer = 0
-        ' bFistPageTable is a local set True above, so the header row is drawn on every call,
+        ' bFirstPageTable is a local set True above, so the header row is drawn on every call,
         ' continuation pages included.
-        If bFistPageTable Then
+        If bFirstPageTable Then
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
             Dim i As Integer
@@ -697,14 +695,14 @@ Partial Module pdfExport
 
             ' Header cells come from row 0 for size and visibility, so a grid with no rows throws
             ' here.
-            Row = Ft.Rows(rowTarg)
-            leftMargin = tsize700Rect.X
-            top = tsize700Rect.Y
+            Row = dg.Rows(rowTarg)
+            leftMargin = tableRect.X
+            top = tableRect.Y
 
-            Ft.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-            For i = 0 To Ft.ColumnCount - 1
-                With Ft.Columns(i)
-                    _cellsize = RetMaxStringSize(Ft, i)
+            dg.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
+            For i = 0 To dg.ColumnCount - 1
+                With dg.Columns(i)
+                    _cellsize = RetMaxStringSize(dg, i)
                     ' A measured width of 40 gives 240 here, while PrintTable's factor of 5.95
                     ' gives 238.
                     .Width = CType(_cellsize.Width * 6, Integer)
@@ -720,7 +718,7 @@ Partial Module pdfExport
                     value.Graphics.FillRectangle(Brushes.LightBlue, r)
                     value.Graphics.DrawRectangle(Pens.Black, r)
 
-                    Select Case Ft.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
+                    Select Case dg.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
                         Case DataGridViewContentAlignment.BottomRight, DataGridViewContentAlignment.MiddleRight
                             sf.Alignment = StringAlignment.Far
                             ' Offset moves only the text box. The border is already drawn and
@@ -732,7 +730,7 @@ Partial Module pdfExport
                             sf.Alignment = StringAlignment.Near
                             r.Offset(2, 0)
                     End Select
-                    value.Graphics.DrawString(Ft.Columns(cell.ColumnIndex).HeaderText, Ft.Font, Brushes.Black, r, sf)
+                    value.Graphics.DrawString(dg.Columns(cell.ColumnIndex).HeaderText, dg.Font, Brushes.Black, r, sf)
 
                     leftMargin += r.Width
 
@@ -746,17 +744,17 @@ Partial Module pdfExport
         End If
 
 
-        bFistPageTable = False
+        bFirstPageTable = False
 
         Dim iRow As Integer
 
-        For iRow = iTableRowIndex To Ft.RowCount - 1
-            If Ft.Rows(iRow).IsNewRow Then Exit For
+        For iRow = iTableRowIndex To dg.RowCount - 1
+            If dg.Rows(iRow).IsNewRow Then Exit For
 
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
-            Row = Ft.Rows(iRow)
-            leftMargin = tsize700Rect.X
+            Row = dg.Rows(iRow)
+            leftMargin = tableRect.X
             Dim cell As DataGridViewCell
 
 
@@ -766,7 +764,7 @@ Partial Module pdfExport
                     r = New Rectangle(leftMargin, top, cell.Size.Width, cell.Size.Height)
                     value.Graphics.DrawRectangle(Pens.Black, r)
 
-                    Select Case Ft.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
+                    Select Case dg.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
                         Case DataGridViewContentAlignment.BottomRight, DataGridViewContentAlignment.MiddleRight
                             sf.Alignment = StringAlignment.Far
                             r.Offset(-1, 0)
@@ -776,7 +774,7 @@ Partial Module pdfExport
                             sf.Alignment = StringAlignment.Near
                             r.Offset(2, 0)
                     End Select
-                    value.Graphics.DrawString(cell.FormattedValue.ToString(), Ft.Font, Brushes.Black, r, sf)
+                    value.Graphics.DrawString(cell.FormattedValue.ToString(), dg.Font, Brushes.Black, r, sf)
 
                     leftMargin += r.Width
 
@@ -794,7 +792,7 @@ Partial Module pdfExport
             If (top + cellheight) > value.MarginBounds.Bottom - 50 Then
                 value.HasMorePages = True
                 iTableRowIndex = rowTarg
-                bFistPageTable = True
+                bFirstPageTable = True
                 RetYPos = 0
                 Return RetYPos
             End If
@@ -816,23 +814,23 @@ Partial Module pdfExport
     Private Function PrintTable(ByVal value As Object, ByVal mode As Integer, ByVal band As Integer, Optional ByVal forceFullPage As Boolean = False) As Object
         Dim RetYPos As Integer = 0
         Dim rowTarg As Integer = 0
-        Dim bFistPageTable As Boolean = True
-        Dim Ft As DataGridView = DataGridByBand(band)
+        Dim bFirstPageTable As Boolean = True
+        Dim dg As DataGridView = DataGridByBand(band)
 
         Dim pSet As New PageSettings
-        Dim tsize700Rect As New Rectangle
+        Dim tableRect As New Rectangle
 
         If mode = 1 And forceFullPage = False Then
-            tsize700Rect = New Rectangle(25, 448, 777, 726)
+            tableRect = New Rectangle(25, 448, 777, 726)
         Else
-            Dim tTitleRect700 As Rectangle
-            tTitleRect700 = New Rectangle(25, 25, 777, 30)
+            Dim titleRect As Rectangle
+            titleRect = New Rectangle(25, 25, 777, 30)
 
             ' The body ends at 65 + 1079 = 1144, the bottom of AreaSize.
-            tsize700Rect = New Rectangle(25, 65, 777, 1079)
+            tableRect = New Rectangle(25, 65, 777, 1079)
 
             Dim sfHeader As New StringFormat
-            Dim font700X As New Font("Arial", 12, FontStyle.Bold)
+            Dim titleFont As New Font("Arial", 12, FontStyle.Bold)
 
 
             Dim sTitleText As String = ""
@@ -856,12 +854,12 @@ Partial Module pdfExport
 
             End If
 
-            value.Graphics.DrawString(sTitleText, font700X, Brushes.Black, tTitleRect700, sfHeader)
+            value.Graphics.DrawString(sTitleText, titleFont, Brushes.Black, titleRect, sfHeader)
 
         End If
 
         ' 727 is the 777 width less 50, as with MarginBounds.Width - 50 in PrintAllTables.
-        Ft.Width = 727
+        dg.Width = 727
 
         Dim sf As New StringFormat(StringFormatFlags.LineLimit)
         sf.LineAlignment = StringAlignment.Center
@@ -871,20 +869,20 @@ Partial Module pdfExport
         Dim r As Rectangle
 
         Dim cellheight As Integer = 0
-        If bFistPageTable Then
+        If bFirstPageTable Then
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
             Dim i As Integer
             Dim _cellsize As SizeF
 
-            Row = Ft.Rows(rowTarg)
-            leftMargin = tsize700Rect.X
-            top = tsize700Rect.Y
+            Row = dg.Rows(rowTarg)
+            leftMargin = tableRect.X
+            top = tableRect.Y
 
-            Ft.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-            For i = 0 To Ft.ColumnCount - 1
-                With Ft.Columns(i)
-                    _cellsize = RetMaxStringSize(Ft, i)
+            dg.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
+            For i = 0 To dg.ColumnCount - 1
+                With dg.Columns(i)
+                    _cellsize = RetMaxStringSize(dg, i)
                     .Width = CType(_cellsize.Width * 5.95, Integer)
 
                 End With
@@ -899,7 +897,7 @@ Partial Module pdfExport
                     value.Graphics.FillRectangle(Brushes.LightBlue, r)
                     value.Graphics.DrawRectangle(Pens.Black, r)
 
-                    Select Case Ft.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
+                    Select Case dg.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
                         Case DataGridViewContentAlignment.BottomRight, DataGridViewContentAlignment.MiddleRight
                             sf.Alignment = StringAlignment.Far
                             r.Offset(-1, 0)
@@ -909,7 +907,7 @@ Partial Module pdfExport
                             sf.Alignment = StringAlignment.Near
                             r.Offset(2, 0)
                     End Select
-                    value.Graphics.DrawString(Ft.Columns(cell.ColumnIndex).HeaderText, Ft.Font, Brushes.Black, r, sf)
+                    value.Graphics.DrawString(dg.Columns(cell.ColumnIndex).HeaderText, dg.Font, Brushes.Black, r, sf)
 
                     leftMargin += r.Width
 
@@ -921,17 +919,17 @@ Partial Module pdfExport
         End If
 
 
-        bFistPageTable = False
+        bFirstPageTable = False
 
         Dim iRow As Integer
 
-        For iRow = iTableRowIndex To Ft.RowCount - 1
-            If Ft.Rows(iRow).IsNewRow Then Exit For
+        For iRow = iTableRowIndex To dg.RowCount - 1
+            If dg.Rows(iRow).IsNewRow Then Exit For
 
             Dim Row As DataGridViewRow
             Dim leftMargin As Integer
-            Row = Ft.Rows(iRow)
-            leftMargin = tsize700Rect.X
+            Row = dg.Rows(iRow)
+            leftMargin = tableRect.X
             Dim cell As DataGridViewCell
 
 
@@ -941,7 +939,7 @@ Partial Module pdfExport
                     r = New Rectangle(leftMargin, top, cell.Size.Width, cell.Size.Height)
                     value.Graphics.DrawRectangle(Pens.Black, r)
 
-                    Select Case Ft.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
+                    Select Case dg.Columns(cell.ColumnIndex).DefaultCellStyle.Alignment
                         Case DataGridViewContentAlignment.BottomRight, DataGridViewContentAlignment.MiddleRight
                             sf.Alignment = StringAlignment.Far
                             r.Offset(-1, 0)
@@ -951,7 +949,7 @@ Partial Module pdfExport
                             sf.Alignment = StringAlignment.Near
                             r.Offset(2, 0)
                     End Select
-                    value.Graphics.DrawString(cell.FormattedValue.ToString(), Ft.Font, Brushes.Black, r, sf)
+                    value.Graphics.DrawString(cell.FormattedValue.ToString(), dg.Font, Brushes.Black, r, sf)
 
                     leftMargin += r.Width
 
@@ -967,7 +965,7 @@ Partial Module pdfExport
             If (top + cellheight) > value.MarginBounds.Bottom - 50 Then
                 value.HasMorePages = True
                 iTableRowIndex = rowTarg
-                bFistPageTable = True
+                bFirstPageTable = True
                 RetYPos = 0
 
                 Return RetYPos
