@@ -97,7 +97,7 @@ Partial Public Class fMain
 
     End Sub
 
-    Private Sub ckMarker1Enable_CheckedChanged(sender As Object, e As EventArgs) Handles chkMK1.CheckedChanged
+    Private Sub chkMK1_CheckedChanged(sender As Object, e As EventArgs) Handles chkMK1.CheckedChanged
 
         If chkMK1.CheckState = CheckState.Checked Then
             numUpDownMK1.Enabled = True
@@ -562,7 +562,7 @@ Partial Public Class fMain
 
     End Sub
 
-    Private Sub numUpDownMarker_ValueChanged(sender As Object, e As System.EventArgs) Handles numUpDownMK1.ValueChanged
+    Private Sub numUpDownMK1_ValueChanged(sender As Object, e As System.EventArgs) Handles numUpDownMK1.ValueChanged
 
         If chkMK1.Checked = True Then
             ' Changes are stored only while the marker is checked; with the box unchecked the new
