@@ -576,14 +576,14 @@ Partial Public Class fMain
 
         UpdateCommands(Config.SoftwareStatus)
 
-        Dim sep As String() = System.Environment.GetCommandLineArgs()
+        Dim args As String() = System.Environment.GetCommandLineArgs()
 
         Try
 
 
-            ' sep(0) is the executable path; with no argument sep(1) throws and the empty Catch
+            ' args(0) is the executable path; with no argument args(1) throws and the empty Catch
             ' ignores it.
-            If sep(1) <> "" Then OpenFileData(sep(1))
+            If args(1) <> "" Then OpenFileData(args(1))
 
         Catch ex As Exception
 

@@ -770,7 +770,7 @@ Partial Public Class fMain
 
         Else
 
-            Dim farrPerform As List(Of String)
+            Dim surveyLines As List(Of String)
 
             ' When cmStatus is True nothing is loaded and Has data stays off as set by GoScan.
             If fObj.cmStatus = False Then
@@ -794,23 +794,23 @@ Partial Public Class fMain
                 InfosDataCfg.ExtraInfosUFromScan = CStr(clRegKey.ReadKey("cKeyU", "PD58PD58PD58PD58PD58PD58PD58PD58PD58"))
                 InfosDataCfg.ExtraInfosFCFromScan = CStr(clRegKey.ReadKey("cKeyF", "PD58PD58PD58PD58PD58PD58PD58PD58PD58"))
 
-                farrPerform = fObj.lList
+                surveyLines = fObj.lList
 
                 ' Cleared before merging so rows from the previous scan cannot mix with the new
                 ' ones.
                 dsProject.Tables("DataGraphic").Clear() 'svuota i valori
-                dsProject.Tables("DataGraphic").Merge(ExtractDataFromSurvey(farrPerform))  'riprende i nuovi valori
+                dsProject.Tables("DataGraphic").Merge(ExtractDataFromSurvey(surveyLines))  'riprende i nuovi valori
 
                 For Each row In dsProject.Tables("DataGraphic").Rows
                     ' Column 10 is derived from columns 0 and 9; a result of 0 means no frequency
                     ' could be found and is reported below, one message box per such row.
                     row(10) = ChannelToFrequency(row(0), row(9))                        'make new channel frequency to take to the next step
                     '=============================================
-                    Dim trow As DataRow() = dtServices.Select("id='" & row(2) & "'")
+                    Dim serviceRows As DataRow() = dtServices.Select("id='" & row(2) & "'")
 
-                    If trow.Count > 0 Then
-                        row(8) = trow.First()(0)
-                        row(5) = trow.First()(2)
+                    If serviceRows.Count > 0 Then
+                        row(8) = serviceRows.First()(0)
+                        row(5) = serviceRows.First()(2)
                     Else
                         row(8) = "<none>"
                         row(5) = 0
