@@ -371,7 +371,7 @@ Partial Public Class fMain
                 Next
                 '-------------------------------------------------
 
-                If Config.opeTestMode = 0 Then
+                If Config.opeTestMode = cModule_OperativeMode Then
 
                     ATResponse.Clear()
                     spModule.ReadTimeout = 1000
@@ -650,7 +650,7 @@ Partial Public Class fMain
 
                 If Config.GraphZoomed <> 0 Then RestoreFullGraphics(True)
                 ClearAllGraphs()
-                Config.MoreStrongerSignal = -120.0
+                Config.MoreStrongerSignal = cMinimumSignal
                 ' True means the caller may end the process.
                 Return True
 
@@ -662,7 +662,7 @@ Partial Public Class fMain
 
                 If Config.GraphZoomed <> 0 Then RestoreFullGraphics(True)
                 ClearAllGraphs()
-                Config.MoreStrongerSignal = -120.0
+                Config.MoreStrongerSignal = cMinimumSignal
 
 
                 Return True

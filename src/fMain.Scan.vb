@@ -86,9 +86,9 @@ Partial Public Class fMain
 
         upd.CheckSoftwareUpdate(mode)
 
-        ' 1296000 is 15 × 86400, so the next automatic check falls 15 days later when EpochNow
+        ' cRecheckUpdate is 15 × 86400, so the next automatic check falls 15 days later when EpochNow
         ' counts seconds. It is written to the registry after both manual and automatic checks.
-        Config.ScheduleUpdTimer = CULng(EpochNow() + 1296000L)
+        Config.ScheduleUpdTimer = CULng(EpochNow() + cRecheckUpdate)
 
         clRegKey.UpdateKey("schedule check update", Config.ScheduleUpdTimer)
 
@@ -162,9 +162,9 @@ Partial Public Class fMain
             Dim f As New fAskSaveScan
             userchoose = DialogResult.Cancel
 
-            ' Tests the flag with value 4 directly; when it is clear the buffer is not offered for
+            ' Tests Bit3 (Has data); when it is clear the buffer is not offered for
             ' saving and is not cleared here.
-            If (Config.SoftwareStatus And 4) = 4 Then
+            If (Config.SoftwareStatus And BitMode.Bit3) = BitMode.Bit3 Then
                 '============================================================
 
                 userchoose = f.ShowDialog()
@@ -186,7 +186,7 @@ Partial Public Class fMain
 
                     ' Resets the strongest-signal tracker to the lowest level used on the charts
                     ' before new data arrives.
-                    Config.MoreStrongerSignal = -120
+                    Config.MoreStrongerSignal = cMinimumSignal
 
                 ElseIf userchoose = DialogResult.Cancel Then
                     Exit Sub
@@ -197,7 +197,7 @@ Partial Public Class fMain
 
                     ClearAllGraphs()
 
-                    Config.MoreStrongerSignal = -120
+                    Config.MoreStrongerSignal = cMinimumSignal
                 End If
             End If
 

@@ -187,7 +187,7 @@ Partial Class fMain
         Config.GraphZoomed = 0
         InitProjectData()
 
-        Config.opeTestMode = 0
+        Config.opeTestMode = cModule_OperativeMode
 
         'Inizializzo la variabile
         Config.isfWaitingLoaded = False
