@@ -831,10 +831,9 @@ Partial Public Class fMain
 
 
         Dim Rvalue As Boolean = False
-        Dim mySdialog = sfDialog
-        mySdialog.FileName = CreateFileName()
-        mySdialog.Filter = rsstrings.GetString("cKeyFile")
-        mySdialog.InitialDirectory = Config.pathdata
+        sfDialog.FileName = CreateFileName()
+        sfDialog.Filter = rsstrings.GetString("cKeyFile")
+        sfDialog.InitialDirectory = Config.pathdata
 
         If sfDialog.ShowDialog = DialogResult.OK Then
 
