@@ -18,7 +18,6 @@ Partial Public Class fMain
 
         Dim TelitPort As String = rsstrings.GetString("cNoTelitModule")
         Dim tmpResponse As New List(Of String)
-        Dim tmp As String
         Dim tmpData As String
 
 
@@ -307,7 +306,6 @@ Partial Public Class fMain
             MsgBox(rsstrings.GetString("cNoTelitModule"))
             End
         Else
-            Dim card As New List(Of String)
             SettingVirtualComPort(Config.srPort)
             OpenVirtualComPort(Config.srPort)
         End If
