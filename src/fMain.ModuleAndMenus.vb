@@ -18,7 +18,6 @@ Partial Public Class fMain
 
         Dim TelitPort As String = rsstrings.GetString("cNoTelitModule")
         Dim tmpResponse As New List(Of String)
-        Dim tmp As String
         Dim tmpData As String
 
 
@@ -307,7 +306,6 @@ Partial Public Class fMain
             MsgBox(rsstrings.GetString("cNoTelitModule"))
             End
         Else
-            Dim card As New List(Of String)
             SettingVirtualComPort(Config.srPort)
             OpenVirtualComPort(Config.srPort)
         End If
@@ -371,7 +369,7 @@ Partial Public Class fMain
                 Next
                 '-------------------------------------------------
 
-                If Config.opeTestMode = 0 Then
+                If Config.opeTestMode = cModule_OperativeMode Then
 
                     ATResponse.Clear()
                     spModule.ReadTimeout = 1000
@@ -576,14 +574,14 @@ Partial Public Class fMain
 
         UpdateCommands(Config.SoftwareStatus)
 
-        Dim sep As String() = System.Environment.GetCommandLineArgs()
+        Dim args As String() = System.Environment.GetCommandLineArgs()
 
         Try
 
 
-            ' sep(0) is the executable path; with no argument sep(1) throws and the empty Catch
+            ' args(0) is the executable path; with no argument args(1) throws and the empty Catch
             ' ignores it.
-            If sep(1) <> "" Then OpenFileData(sep(1))
+            If args(1) <> "" Then OpenFileData(args(1))
 
         Catch ex As Exception
 
@@ -650,7 +648,7 @@ Partial Public Class fMain
 
                 If Config.GraphZoomed <> 0 Then RestoreFullGraphics(True)
                 ClearAllGraphs()
-                Config.MoreStrongerSignal = -120.0
+                Config.MoreStrongerSignal = cMinimumSignal
                 ' True means the caller may end the process.
                 Return True
 
@@ -662,7 +660,7 @@ Partial Public Class fMain
 
                 If Config.GraphZoomed <> 0 Then RestoreFullGraphics(True)
                 ClearAllGraphs()
-                Config.MoreStrongerSignal = -120.0
+                Config.MoreStrongerSignal = cMinimumSignal
 
 
                 Return True
@@ -831,10 +829,9 @@ Partial Public Class fMain
 
 
         Dim Rvalue As Boolean = False
-        Dim mySdialog = sfDialog
-        mySdialog.FileName = CreateFileName()
-        mySdialog.Filter = rsstrings.GetString("cKeyFile")
-        mySdialog.InitialDirectory = Config.pathdata
+        sfDialog.FileName = CreateFileName()
+        sfDialog.Filter = rsstrings.GetString("cKeyFile")
+        sfDialog.InitialDirectory = Config.pathdata
 
         If sfDialog.ShowDialog = DialogResult.OK Then
 

@@ -86,9 +86,9 @@ Partial Public Class fMain
 
         upd.CheckSoftwareUpdate(mode)
 
-        ' 1296000 is 15 × 86400, so the next automatic check falls 15 days later when EpochNow
+        ' cRecheckUpdate is 15 × 86400, so the next automatic check falls 15 days later when EpochNow
         ' counts seconds. It is written to the registry after both manual and automatic checks.
-        Config.ScheduleUpdTimer = CULng(EpochNow() + 1296000L)
+        Config.ScheduleUpdTimer = CULng(EpochNow() + cRecheckUpdate)
 
         clRegKey.UpdateKey("schedule check update", Config.ScheduleUpdTimer)
 
@@ -97,7 +97,7 @@ Partial Public Class fMain
 
     End Sub
 
-    Private Sub ckMarker1Enable_CheckedChanged(sender As Object, e As EventArgs) Handles chkMK1.CheckedChanged
+    Private Sub chkMK1_CheckedChanged(sender As Object, e As EventArgs) Handles chkMK1.CheckedChanged
 
         If chkMK1.CheckState = CheckState.Checked Then
             numUpDownMK1.Enabled = True
@@ -162,9 +162,9 @@ Partial Public Class fMain
             Dim f As New fAskSaveScan
             userchoose = DialogResult.Cancel
 
-            ' Tests the flag with value 4 directly; when it is clear the buffer is not offered for
+            ' Tests Bit3 (Has data); when it is clear the buffer is not offered for
             ' saving and is not cleared here.
-            If (Config.SoftwareStatus And 4) = 4 Then
+            If (Config.SoftwareStatus And BitMode.Bit3) = BitMode.Bit3 Then
                 '============================================================
 
                 userchoose = f.ShowDialog()
@@ -186,7 +186,7 @@ Partial Public Class fMain
 
                     ' Resets the strongest-signal tracker to the lowest level used on the charts
                     ' before new data arrives.
-                    Config.MoreStrongerSignal = -120
+                    Config.MoreStrongerSignal = cMinimumSignal
 
                 ElseIf userchoose = DialogResult.Cancel Then
                     Exit Sub
@@ -197,7 +197,7 @@ Partial Public Class fMain
 
                     ClearAllGraphs()
 
-                    Config.MoreStrongerSignal = -120
+                    Config.MoreStrongerSignal = cMinimumSignal
                 End If
             End If
 
@@ -562,7 +562,7 @@ Partial Public Class fMain
 
     End Sub
 
-    Private Sub numUpDownMarker_ValueChanged(sender As Object, e As System.EventArgs) Handles numUpDownMK1.ValueChanged
+    Private Sub numUpDownMK1_ValueChanged(sender As Object, e As System.EventArgs) Handles numUpDownMK1.ValueChanged
 
         If chkMK1.Checked = True Then
             ' Changes are stored only while the marker is checked; with the box unchecked the new
@@ -770,7 +770,7 @@ Partial Public Class fMain
 
         Else
 
-            Dim farrPerform As List(Of String)
+            Dim surveyLines As List(Of String)
 
             ' When cmStatus is True nothing is loaded and Has data stays off as set by GoScan.
             If fObj.cmStatus = False Then
@@ -794,23 +794,23 @@ Partial Public Class fMain
                 InfosDataCfg.ExtraInfosUFromScan = CStr(clRegKey.ReadKey("cKeyU", "PD58PD58PD58PD58PD58PD58PD58PD58PD58"))
                 InfosDataCfg.ExtraInfosFCFromScan = CStr(clRegKey.ReadKey("cKeyF", "PD58PD58PD58PD58PD58PD58PD58PD58PD58"))
 
-                farrPerform = fObj.lList
+                surveyLines = fObj.lList
 
                 ' Cleared before merging so rows from the previous scan cannot mix with the new
                 ' ones.
                 dsProject.Tables("DataGraphic").Clear() 'svuota i valori
-                dsProject.Tables("DataGraphic").Merge(ExtractDataFromSurvey(farrPerform))  'riprende i nuovi valori
+                dsProject.Tables("DataGraphic").Merge(ExtractDataFromSurvey(surveyLines))  'riprende i nuovi valori
 
                 For Each row In dsProject.Tables("DataGraphic").Rows
                     ' Column 10 is derived from columns 0 and 9; a result of 0 means no frequency
                     ' could be found and is reported below, one message box per such row.
                     row(10) = ChannelToFrequency(row(0), row(9))                        'make new channel frequency to take to the next step
                     '=============================================
-                    Dim trow As DataRow() = dtServices.Select("id='" & row(2) & "'")
+                    Dim serviceRows As DataRow() = dtServices.Select("id='" & row(2) & "'")
 
-                    If trow.Count > 0 Then
-                        row(8) = trow.First()(0)
-                        row(5) = trow.First()(2)
+                    If serviceRows.Count > 0 Then
+                        row(8) = serviceRows.First()(0)
+                        row(5) = serviceRows.First()(2)
                     Else
                         row(8) = "<none>"
                         row(5) = 0
