@@ -66,7 +66,7 @@ Public Class fConfig
 
 #End Region
 
-    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         If bShallBeCancelled = False Then
             Dim dtnLocal As DataTable
             declarations.Config = localcfg
@@ -235,7 +235,7 @@ Public Class fConfig
         Return compacted
     End Function
 
-    Private Sub mConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub fConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' In init mode the flag locks the user on the first tab (see tabContainer_Deselecting) and
         ' makes the first OK click act as "Next". It is cleared only by that first click.
         If Initstatus = True Then bShallBeCancelled = True

@@ -77,7 +77,7 @@ Public Class fScan
         Me.Close()
     End Sub
 
-    Private Sub btnMakeScan_Click(sender As Object, e As EventArgs) Handles btnMakeScanFreq.Click
+    Private Sub btnMakeScanFreq_Click(sender As Object, e As EventArgs) Handles btnMakeScanFreq.Click
         ' 32 means frequency only and 34 means whole band. The caller reads the code from Result.
         selection = 32
         Me.DialogResult = DialogResult.OK
