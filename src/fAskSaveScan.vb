@@ -15,7 +15,7 @@ Public Class fAskSaveScan
         End Set
     End Property
 
-    Private Sub mConfigSetLanguage()
+    Private Sub mFormSetLanguage()
 
         ' The form and label names double as resource keys, so renaming either in the designer
         ' needs a matching resource string.
@@ -43,7 +43,7 @@ Public Class fAskSaveScan
     End Sub
 
     Private Sub fAskSaveScan_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        mConfigSetLanguage()
+        mFormSetLanguage()
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click

@@ -29,7 +29,7 @@ Public Class fNewCellOperator
             colorSelected = value
         End Set
     End Property
-    Private Sub mProjectDataLanguage()
+    Private Sub mFormSetLanguage()
         Me.Text = rsstrings.GetString(Me.Name)
         lNewServiceFound.Text = rsstrings.GetString("cNewService")
         lOperator.Text = rsstrings.GetString("lvOperator")
@@ -45,7 +45,7 @@ Public Class fNewCellOperator
 
     End Sub
     Private Sub fNewCellOperator_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        mProjectDataLanguage()
+        mFormSetLanguage()
         ' Load copies the code into the read-only box once, so a later change to mmcmnc is not
         ' shown.
         txMMCMNC.Text = value.ToString
