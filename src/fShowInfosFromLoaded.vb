@@ -9,37 +9,37 @@ Public Class fShowInfosFromLoaded
   Private Sub Decode64()
     ' Fields are read by position and must keep this order. Invalid Base64 throws FormatException,
     ' and fewer than nine "|"-separated fields throws ArgumentOutOfRangeException.
-    Dim FinalCValue As Byte() = Convert.FromBase64String(InfosDataCfg.ExtraInfosUFromFile)
-    Dim ResultFC As String = Encoding.UTF8.GetString(FinalCValue)
-    Dim sFinalC As List(Of String) = ResultFC.Split("|"c).ToList
+    Dim InstData As Byte() = Convert.FromBase64String(InfosDataCfg.ExtraInfosUFromFile)
+    Dim ResultU As String = Encoding.UTF8.GetString(InstData)
+    Dim sInstaller As List(Of String) = ResultU.Split("|"c).ToList
     With InstallerData
-      .UserAddress = sFinalC(0)    ' Address of installer
-      .UserCity = sFinalC(1)    ' City of installer
-      .UserCompany = sFinalC(2)    ' Company of installer
-      .UserEmail = sFinalC(3)    ' Email of installer
-      .UserName = sFinalC(4)    ' Name of installer
-      .UserPhone = sFinalC(5)    ' Phone of installer
-      .UserSurname = sFinalC(6)    ' Surname of installer
-      .UserZIP = sFinalC(7)    ' ZIP of installer
-      .UserWWW = sFinalC(8)    ' WWW of installer
+      .UserAddress = sInstaller(0)    ' Address of installer
+      .UserCity = sInstaller(1)    ' City of installer
+      .UserCompany = sInstaller(2)    ' Company of installer
+      .UserEmail = sInstaller(3)    ' Email of installer
+      .UserName = sInstaller(4)    ' Name of installer
+      .UserPhone = sInstaller(5)    ' Phone of installer
+      .UserSurname = sInstaller(6)    ' Surname of installer
+      .UserZIP = sInstaller(7)    ' ZIP of installer
+      .UserWWW = sInstaller(8)    ' WWW of installer
     End With
 
     ' This second string fills FinalCustomerData, whose order differs from the installer's: "More"
     ' sits fourth and Name fifth.
-    Dim InstData As Byte() = Convert.FromBase64String(InfosDataCfg.ExtraInfosFCFromFile)
-    Dim ResultU As String = Encoding.UTF8.GetString(InstData)
-    Dim sInstaller As List(Of String) = ResultU.Split("|"c).ToList
+    Dim FinalCValue As Byte() = Convert.FromBase64String(InfosDataCfg.ExtraInfosFCFromFile)
+    Dim ResultFC As String = Encoding.UTF8.GetString(FinalCValue)
+    Dim sFinalC As List(Of String) = ResultFC.Split("|"c).ToList
 
     With FinalCustomerData
-      .FinalCustomerAddress = sInstaller(0)
-      .FinalCustomerCity = sInstaller(1)
-      .FinalCustomerCompany = sInstaller(2)
-      .FinalCustomerEmail = sInstaller(3)
-      .FinalCustomerMore = sInstaller(4)
-      .FinalCustomerName = sInstaller(5)
-      .FinalCustomerPhone = sInstaller(6)
-      .FinalCustomerSurname = sInstaller(7)
-      .FinalCustomerZIP = sInstaller(8)
+      .FinalCustomerAddress = sFinalC(0)
+      .FinalCustomerCity = sFinalC(1)
+      .FinalCustomerCompany = sFinalC(2)
+      .FinalCustomerEmail = sFinalC(3)
+      .FinalCustomerMore = sFinalC(4)
+      .FinalCustomerName = sFinalC(5)
+      .FinalCustomerPhone = sFinalC(6)
+      .FinalCustomerSurname = sFinalC(7)
+      .FinalCustomerZIP = sFinalC(8)
     End With
   End Sub
 
