@@ -123,9 +123,9 @@ Public Class fShowInfosFromLoaded
   Private Function CompactString(MyString As String, Width As Integer, Font As System.Drawing.Font, FormatFlags As TextFormatFlags) As String
     ' ModifyString rewrites the measured string in place, so a copy is measured and the caller's
     ' string stays unchanged.
-    Dim _Striga As String = String.Copy(MyString)
-    TextRenderer.MeasureText(_Striga, Font, New System.Drawing.Size(Width, 0), FormatFlags Or TextFormatFlags.ModifyString)
-    Return _Striga
+    Dim compacted As String = String.Copy(MyString)
+    TextRenderer.MeasureText(compacted, Font, New System.Drawing.Size(Width, 0), FormatFlags Or TextFormatFlags.ModifyString)
+    Return compacted
   End Function
 
 End Class
