@@ -79,13 +79,13 @@ Public Class fScan
 
     Private Sub btnMakeScanFreq_Click(sender As Object, e As EventArgs) Handles btnMakeScanFreq.Click
         ' 32 means frequency only and 34 means whole band. The caller reads the code from Result.
-        selection = 32
+        selection = dialogResultEx.SingleFreq
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 
     Private Sub btnMakeScanBand_Click(sender As Object, e As EventArgs) Handles btnMakeScanBand.Click
-        selection = 34
+        selection = dialogResultEx.FullBand
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
