@@ -2,7 +2,7 @@
 ''' Set mmcmnc before showing; after an OK result, read ServiceOperator and color.
 ''' </summary>
 Public Class fNewCellOperator
-    Private value As Integer
+    Private mmcmncValue As Integer
     Private colorSelected As Drawing.Color = Color.White
     Property ServiceOperator() As String
         Get
@@ -15,10 +15,10 @@ Public Class fNewCellOperator
     Private OperatorName As String = ""
     Property mmcmnc() As Integer
         Get
-            mmcmnc = value
+            mmcmnc = mmcmncValue
         End Get
-        Set(ByVal Value2 As Integer)
-            value = Value2
+        Set(ByVal value As Integer)
+            mmcmncValue = value
         End Set
     End Property
     Property color() As System.Drawing.Color
@@ -48,7 +48,7 @@ Public Class fNewCellOperator
         mFormSetLanguage()
         ' Load copies the code into the read-only box once, so a later change to mmcmnc is not
         ' shown.
-        txMMCMNC.Text = value.ToString
+        txMMCMNC.Text = mmcmncValue.ToString
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
