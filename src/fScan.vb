@@ -1,16 +1,16 @@
 Imports System.Resources
 
 Public Class fScan
-    Private value As DataRow
+    Private barRow As DataRow
     Private selection As Integer
     Private SetAlsoBandMode As Boolean = False
 
     Public Property row As DataRow
         Get
-            Return value
+            Return barRow
         End Get
         Set(ByVal value As DataRow)
-            Me.value = value
+            Me.barRow = value
         End Set
     End Property
 
@@ -53,9 +53,9 @@ Public Class fScan
             ' Column 8 is the name and column 10 the frequency. A missing row, a missing column or
             ' a frequency CDbl cannot convert ends up in the Catch. Any label not yet set keeps
             ' its designer text.
-            lScanMessage.Text = String.Format(rsStrings.GetString("cfScan_lScanMessage"), value.Item(8), value.Item(10))
-            lDescriptionScanBand.Text = String.Format(rsStrings.GetString("cfScan_AllBand"), ReturnBandFromFrequency(CDbl(value.Item(10))))
-            lDescriptionScanFrequency.Text = String.Format(rsStrings.GetString("cfScan_OnlyOneFrequency"), value.Item(10))
+            lScanMessage.Text = String.Format(rsStrings.GetString("cfScan_lScanMessage"), barRow.Item(8), barRow.Item(10))
+            lDescriptionScanBand.Text = String.Format(rsStrings.GetString("cfScan_AllBand"), ReturnBandFromFrequency(CDbl(barRow.Item(10))))
+            lDescriptionScanFrequency.Text = String.Format(rsStrings.GetString("cfScan_OnlyOneFrequency"), barRow.Item(10))
         Catch ex As Exception
             lScanMessage.Text = "No data"
         End Try
