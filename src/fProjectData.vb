@@ -27,19 +27,19 @@ Public Class fProjectData
         ' malformed input or fewer parts throws here or below.
         Dim _Byte = System.Convert.FromBase64String(dtCrypted)
 
-        Dim _Coded As String = System.Text.Encoding.UTF8.GetString(_Byte)
+        Dim decodedText As String = System.Text.Encoding.UTF8.GetString(_Byte)
 
-        Dim adt As List(Of String) = _Coded.Split("|"c).ToList
+        Dim fields As List(Of String) = decodedText.Split("|"c).ToList
 
-        txAddress.Text = adt(0)
-        txCity.Text = adt(1)
-        txCompany.Text = adt(2)
-        txEmail.Text = adt(3)
-        txMore.Text = adt(4)
-        txName.Text = adt(5)
-        txPhone.Text = adt(6)
+        txAddress.Text = fields(0)
+        txCity.Text = fields(1)
+        txCompany.Text = fields(2)
+        txEmail.Text = fields(3)
+        txMore.Text = fields(4)
+        txName.Text = fields(5)
+        txPhone.Text = fields(6)
         ' Index 7 is the empty slot Code64 writes, so ZIP is at 8.
-        txZIP.Text = adt(8)
+        txZIP.Text = fields(8)
 
     End Sub
 #Region "Language"
