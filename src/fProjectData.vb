@@ -1,14 +1,14 @@
 Imports System.Text
 
 Public Class fProjectData
-    Private dtCrypted As String
+    Private encodedData As String
 
     Property data64 As String
         Get
-            Return dtCrypted
+            Return encodedData
         End Get
         Set(value As String)
-            dtCrypted = value
+            encodedData = value
         End Set
     End Property
 
@@ -25,7 +25,7 @@ Public Class fProjectData
     Private Sub Decode64()
         ' Runs on Load, so data64 must already hold Base64 text with at least 9 parts; Nothing,
         ' malformed input or fewer parts throws here or below.
-        Dim _Byte = System.Convert.FromBase64String(dtCrypted)
+        Dim _Byte = System.Convert.FromBase64String(encodedData)
 
         Dim decodedText As String = System.Text.Encoding.UTF8.GetString(_Byte)
 
@@ -80,7 +80,7 @@ Public Class fProjectData
         ' The bit is set only on OK.
         Config.SoftwareStatus = CByte(SetBitOn(Config.SoftwareStatus, BitMode.Bit1))
 
-        dtCrypted = Code64()
+        encodedData = Code64()
 
         Me.DialogResult = DialogResult.OK
         Me.Close()
