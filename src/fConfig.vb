@@ -44,23 +44,23 @@ Public Class fConfig
         ' The default is used when the registry key does not exist yet.
         Dim DecodedTextChunks As Byte() = Convert.FromBase64String(CStr(clRegKey.ReadKey("cKeyU", "fHx8fHx8fHx8fA==")))
 
-        Dim ptxlist As List(Of String)
+        Dim fields As List(Of String)
         Dim decodedText As String = System.Text.Encoding.UTF8.GetString(DecodedTextChunks)
 
         ' Fields are read by position and must follow the order written by Code64. A stored value
         ' with fewer than ten fields makes Item throw, and a "|" inside any field shifts all later
         ' fields.
-        ptxlist = decodedText.Split("|"c).ToList()
-        Me.txAddress.Text = ptxlist.Item(0)
-        Me.txCity.Text = ptxlist.Item(1)
-        Me.txCompany.Text = ptxlist.Item(2)
-        Me.txEmail.Text = ptxlist.Item(3)
-        Me.txName.Text = ptxlist.Item(4)
-        Me.txPhone.Text = ptxlist.Item(5)
-        Me.txSurname.Text = ptxlist.Item(6)
-        Me.txZIP.Text = ptxlist.Item(7)
-        Me.txWWW.Text = ptxlist.Item(8)
-        fUserLogo = ptxlist.Item(9)
+        fields = decodedText.Split("|"c).ToList()
+        Me.txAddress.Text = fields.Item(0)
+        Me.txCity.Text = fields.Item(1)
+        Me.txCompany.Text = fields.Item(2)
+        Me.txEmail.Text = fields.Item(3)
+        Me.txName.Text = fields.Item(4)
+        Me.txPhone.Text = fields.Item(5)
+        Me.txSurname.Text = fields.Item(6)
+        Me.txZIP.Text = fields.Item(7)
+        Me.txWWW.Text = fields.Item(8)
+        fUserLogo = fields.Item(9)
 
     End Sub
 
