@@ -27,16 +27,16 @@ Public Class fConfig
 #Region "Encoding64"
 
     Private Sub Code64()
-        Dim strTocrypt As String
+        Dim strToEncode As String
 
         ' Fields are joined with "|" in a fixed order that Decode64 depends on. None of the fields
         ' may contain "|". Base64 of the UTF-8 bytes keeps the stored value printable. It is a
         ' reversible encoding only.
-        strTocrypt = Me.txAddress.Text & "|" & Me.txCity.Text & "|" & Me.txCompany.Text & "|" & Me.txEmail.Text & "|" &
+        strToEncode = Me.txAddress.Text & "|" & Me.txCity.Text & "|" & Me.txCompany.Text & "|" & Me.txEmail.Text & "|" &
                      Me.txName.Text & "|" & Me.txPhone.Text & "|" & Me.txSurname.Text & "|" & Me.txZIP.Text & "|" & Me.txWWW.Text & "|" &
                      fUserLogo
 
-        Dim encodedText As Byte() = System.Text.Encoding.UTF8.GetBytes(strTocrypt)
+        Dim encodedText As Byte() = System.Text.Encoding.UTF8.GetBytes(strToEncode)
         clRegKey.UpdateKey("cKeyU", Convert.ToBase64String(encodedText))
     End Sub
 
