@@ -298,7 +298,6 @@ Public Class fConfig
         With dgOperators
             .RowHeadersVisible = False
 
-            Dim vi As String = rsstrings.GetString("cService")
             .Columns(0).HeaderCell.Value = rsstrings.GetString("cService")
             .Columns(2).HeaderCell.Value = rsstrings.GetString("cCustomColor")
             .Columns(3).HeaderCell.Value = rsstrings.GetString("cMccMnc")
