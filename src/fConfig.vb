@@ -465,7 +465,7 @@ Public Class fConfig
         If e.ColumnIndex = 2 And Not e.RowIndex = -1 Then
             If Not e.Value Is DBNull.Value Then
                 ' Zero means no custom colour, so the default cell background is kept.
-                If e.Value <> 0 Then
+                If e.Value <> cNoColor Then
                     e.CellStyle.BackColor = Color.FromArgb(CInt(e.Value))
                 End If
             End If
