@@ -221,7 +221,7 @@ Module declarations
     ''' </summary>
     Public Enum pages
         Header = 1
-        AllGraphicsInSiglePage
+        AllGraphicsInSinglePage
         FullPageGraphic700MHz
         FullPageGraphic800MHz
         FullPageGraphic900MHz
