@@ -27,16 +27,16 @@ Public Class fConfig
 #Region "Encoding64"
 
     Private Sub Code64()
-        Dim strTocrypt As String
+        Dim strToEncode As String
 
         ' Fields are joined with "|" in a fixed order that Decode64 depends on. None of the fields
         ' may contain "|". Base64 of the UTF-8 bytes keeps the stored value printable. It is a
         ' reversible encoding only.
-        strTocrypt = Me.txAddress.Text & "|" & Me.txCity.Text & "|" & Me.txCompany.Text & "|" & Me.txEmail.Text & "|" &
+        strToEncode = Me.txAddress.Text & "|" & Me.txCity.Text & "|" & Me.txCompany.Text & "|" & Me.txEmail.Text & "|" &
                      Me.txName.Text & "|" & Me.txPhone.Text & "|" & Me.txSurname.Text & "|" & Me.txZIP.Text & "|" & Me.txWWW.Text & "|" &
                      fUserLogo
 
-        Dim encodedText As Byte() = System.Text.Encoding.UTF8.GetBytes(strTocrypt)
+        Dim encodedText As Byte() = System.Text.Encoding.UTF8.GetBytes(strToEncode)
         clRegKey.UpdateKey("cKeyU", Convert.ToBase64String(encodedText))
     End Sub
 
@@ -44,29 +44,29 @@ Public Class fConfig
         ' The default is used when the registry key does not exist yet.
         Dim DecodedTextChunks As Byte() = Convert.FromBase64String(CStr(clRegKey.ReadKey("cKeyU", "fHx8fHx8fHx8fA==")))
 
-        Dim ptxlist As List(Of String)
+        Dim fields As List(Of String)
         Dim decodedText As String = System.Text.Encoding.UTF8.GetString(DecodedTextChunks)
 
         ' Fields are read by position and must follow the order written by Code64. A stored value
         ' with fewer than ten fields makes Item throw, and a "|" inside any field shifts all later
         ' fields.
-        ptxlist = decodedText.Split("|"c).ToList()
-        Me.txAddress.Text = ptxlist.Item(0)
-        Me.txCity.Text = ptxlist.Item(1)
-        Me.txCompany.Text = ptxlist.Item(2)
-        Me.txEmail.Text = ptxlist.Item(3)
-        Me.txName.Text = ptxlist.Item(4)
-        Me.txPhone.Text = ptxlist.Item(5)
-        Me.txSurname.Text = ptxlist.Item(6)
-        Me.txZIP.Text = ptxlist.Item(7)
-        Me.txWWW.Text = ptxlist.Item(8)
-        fUserLogo = ptxlist.Item(9)
+        fields = decodedText.Split("|"c).ToList()
+        Me.txAddress.Text = fields.Item(0)
+        Me.txCity.Text = fields.Item(1)
+        Me.txCompany.Text = fields.Item(2)
+        Me.txEmail.Text = fields.Item(3)
+        Me.txName.Text = fields.Item(4)
+        Me.txPhone.Text = fields.Item(5)
+        Me.txSurname.Text = fields.Item(6)
+        Me.txZIP.Text = fields.Item(7)
+        Me.txWWW.Text = fields.Item(8)
+        fUserLogo = fields.Item(9)
 
     End Sub
 
 #End Region
 
-    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         If bShallBeCancelled = False Then
             Dim dtnLocal As DataTable
             declarations.Config = localcfg
@@ -235,7 +235,7 @@ Public Class fConfig
         Return compacted
     End Function
 
-    Private Sub mConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub fConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' In init mode the flag locks the user on the first tab (see tabContainer_Deselecting) and
         ' makes the first OK click act as "Next". It is cleared only by that first click.
         If Initstatus = True Then bShallBeCancelled = True
@@ -298,7 +298,6 @@ Public Class fConfig
         With dgOperators
             .RowHeadersVisible = False
 
-            Dim vi As String = rsstrings.GetString("cService")
             .Columns(0).HeaderCell.Value = rsstrings.GetString("cService")
             .Columns(2).HeaderCell.Value = rsstrings.GetString("cCustomColor")
             .Columns(3).HeaderCell.Value = rsstrings.GetString("cMccMnc")
@@ -466,7 +465,7 @@ Public Class fConfig
         If e.ColumnIndex = 2 And Not e.RowIndex = -1 Then
             If Not e.Value Is DBNull.Value Then
                 ' Zero means no custom colour, so the default cell background is kept.
-                If e.Value <> 0 Then
+                If e.Value <> cNoColor Then
                     e.CellStyle.BackColor = Color.FromArgb(CInt(e.Value))
                 End If
             End If
