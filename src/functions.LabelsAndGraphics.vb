@@ -219,31 +219,31 @@ Partial Public Class functions
     ''' <remarks>Create Graphics Based on databases from Scann Network</remarks>
     Public Shared Sub MakeGraphics()
         Dim hasDataGraphic As Boolean = False
-        Dim saveIDTable As DataTable = dsProject.Tables("DataGraphic")
-        Dim save850 As DataTable = dsProject.Tables("DataGraphic")
+        Dim save700 As DataTable = dsProject.Tables("DataGraphic")
+        Dim save800 As DataTable = dsProject.Tables("DataGraphic")
         Dim save900 As DataTable = dsProject.Tables("DataGraphic")
         Dim save1800 As DataTable = dsProject.Tables("DataGraphic")
-        Dim save1900 As DataTable = dsProject.Tables("DataGraphic")
         Dim save2100 As DataTable = dsProject.Tables("DataGraphic")
+        Dim save2600 As DataTable = dsProject.Tables("DataGraphic")
 
         ' Resets the strongest-signal level before the bars are drawn for this pass.
         Config.MoreStrongerSignal = -120
 
         ' Copy followed by Clear keeps the DataGraphic columns with no rows, so each band table
         ' accepts the same 14 values as a source row.
-        saveIDTable = dsProject.Tables("DataGraphic").Copy()
-        save850 = dsProject.Tables("DataGraphic").Copy()
+        save700 = dsProject.Tables("DataGraphic").Copy()
+        save800 = dsProject.Tables("DataGraphic").Copy()
         save900 = dsProject.Tables("DataGraphic").Copy()
         save1800 = dsProject.Tables("DataGraphic").Copy()
-        save1900 = dsProject.Tables("DataGraphic").Copy()
         save2100 = dsProject.Tables("DataGraphic").Copy()
+        save2600 = dsProject.Tables("DataGraphic").Copy()
 
-        saveIDTable.Clear()
-        save850.Clear()
+        save700.Clear()
+        save800.Clear()
         save900.Clear()
         save1800.Clear()
-        save1900.Clear()
         save2100.Clear()
+        save2600.Clear()
 
         Dim rowsCount = dsProject.Tables("DataGraphic").Rows.Count
 
@@ -282,12 +282,12 @@ Partial Public Class functions
                 Case table(0)(0) To table(0)(1)
                     ' Copies columns 0 to 13. Any further DataGraphic columns are left at their
                     ' defaults.
-                    saveIDTable.Rows.Add({row.Item(0), row.Item(1), row.Item(2), row.Item(3) _
+                    save700.Rows.Add({row.Item(0), row.Item(1), row.Item(2), row.Item(3) _
                                           , row.Item(4), row.Item(5), row.Item(6), row.Item(7) _
                                           , row.Item(8), row.Item(9), row.Item(10), row.Item(11) _
                                           , row.Item(12), row.Item(13)})
                 Case table(1)(0) To table(1)(1)
-                    save850.Rows.Add({row.Item(0), row.Item(1), row.Item(2), row.Item(3) _
+                    save800.Rows.Add({row.Item(0), row.Item(1), row.Item(2), row.Item(3) _
                                           , row.Item(4), row.Item(5), row.Item(6), row.Item(7) _
                                           , row.Item(8), row.Item(9), row.Item(10), row.Item(11) _
                                           , row.Item(12), row.Item(13)})
@@ -302,12 +302,12 @@ Partial Public Class functions
                                           , row.Item(8), row.Item(9), row.Item(10), row.Item(11) _
                                           , row.Item(12), row.Item(13)})
                 Case table(4)(0) To table(4)(1)
-                    save1900.Rows.Add({row.Item(0), row.Item(1), row.Item(2), row.Item(3) _
+                    save2100.Rows.Add({row.Item(0), row.Item(1), row.Item(2), row.Item(3) _
                                           , row.Item(4), row.Item(5), row.Item(6), row.Item(7) _
                                           , row.Item(8), row.Item(9), row.Item(10), row.Item(11) _
                                           , row.Item(12), row.Item(13)})
                 Case table(5)(0) To table(5)(1)
-                    save2100.Rows.Add({row.Item(0), row.Item(1), row.Item(2), row.Item(3) _
+                    save2600.Rows.Add({row.Item(0), row.Item(1), row.Item(2), row.Item(3) _
                                           , row.Item(4), row.Item(5), row.Item(6), row.Item(7) _
                                           , row.Item(8), row.Item(9), row.Item(10), row.Item(11) _
                                           , row.Item(12), row.Item(13)})
@@ -316,14 +316,14 @@ Partial Public Class functions
 
         ' The first argument of AddBar selects the band, 1 to 6 in the same order as the ranges in
         ' graph.
-        If saveIDTable.Rows.Count > 0 Then
-            AddBar(1, saveIDTable)
+        If save700.Rows.Count > 0 Then
+            AddBar(1, save700)
             hasDataGraphic = True
         End If
 
 
-        If save850.Rows.Count > 0 Then
-            AddBar(2, save850)
+        If save800.Rows.Count > 0 Then
+            AddBar(2, save800)
             hasDataGraphic = True
         End If
 
@@ -338,13 +338,13 @@ Partial Public Class functions
             hasDataGraphic = True
         End If
 
-        If save1900.Rows.Count > 0 Then
-            AddBar(5, save1900)
+        If save2100.Rows.Count > 0 Then
+            AddBar(5, save2100)
             hasDataGraphic = True
         End If
 
-        If save2100.Rows.Count > 0 Then
-            AddBar(6, save2100)
+        If save2600.Rows.Count > 0 Then
+            AddBar(6, save2600)
             hasDataGraphic = True
         End If
 
