@@ -16,7 +16,7 @@ Partial Public Class functions
         Dim RowData = From dr As DataRow In dsSoftwareParams.Tables("graph").Rows _
                 Select dr.ItemArray()
 
-        Dim x As Object()() = RowData.ToArray()
+        Dim graphRows As Object()() = RowData.ToArray()
 
         fMain.chart700.ChartAreas(0).AxisY.MajorGrid.Interval = 5
         fMain.chart700.ChartAreas(0).AxisX.MajorGrid.Interval = 5
@@ -24,7 +24,7 @@ Partial Public Class functions
 
         Dim mytext As New System.Windows.Forms.DataVisualization.Charting.Title
         ' Column 2 of the row holds the title text.
-        mytext.Text = x(0)(2)
+        mytext.Text = graphRows(0)(2)
         mytext.Font = New Font("Arial", 8, FontStyle.Bold)
         fMain.chart700.Titles.Add(mytext)
         ' Titles(0) is styled, which assumes the title just added is the first. Each call adds
@@ -106,7 +106,7 @@ Partial Public Class functions
         Dim RowData = From dr As DataRow In dsSoftwareParams.Tables("graph").Rows _
                Select dr.ItemArray()
 
-        Dim x As Object()() = RowData.ToArray()
+        Dim graphRows As Object()() = RowData.ToArray()
 
         fMain.chart800.ChartAreas(0).AxisY.MajorGrid.Interval = 5
         fMain.chart800.ChartAreas(0).AxisX.MajorGrid.Interval = 5
@@ -114,7 +114,7 @@ Partial Public Class functions
 
         Dim mytext As New System.Windows.Forms.DataVisualization.Charting.Title
         ' Row 1, column 2 holds this band's title, so the table needs at least two rows.
-        mytext.Text = x(1)(2)
+        mytext.Text = graphRows(1)(2)
         mytext.Font = New Font("arial", 8, FontStyle.Bold)
         fMain.chart800.Titles.Add(mytext)
         ' Same caveat as the 700 chart: Titles(0) is styled, and each call adds another title.

@@ -9,9 +9,9 @@ Partial Public Class functions
     ''' call adds another title, and the colour lines below touch only the first one.
     ''' </summary>
     Shared Sub Init_900_Band()
-        ' Turns every row of "graph" into an object array. Arrow(2)(2) is the third column of the
+        ' Turns every row of "graph" into an object array. graphRows(2)(2) is the third column of the
         ' third row, so the table needs at least 3 rows and 3 columns or this throws.
-        Dim Arrow As Object()() = dsSoftwareParams.Tables("graph").Rows.Cast(Of DataRow)().Select(Function(dr) dr.ItemArray).ToArray()
+        Dim graphRows As Object()() = dsSoftwareParams.Tables("graph").Rows.Cast(Of DataRow)().Select(Function(dr) dr.ItemArray).ToArray()
 
 
         ' The X value matters only if the X major grid is turned back on, since it is disabled
@@ -21,7 +21,7 @@ Partial Public Class functions
 
         ' The value is passed as Object, so the Titles.Add overload is picked at run time from the
         ' cell's type.
-        fMain.chart900.Titles.Add(Arrow(2)(2))
+        fMain.chart900.Titles.Add(graphRows(2)(2))
         fMain.chart900.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
         fMain.chart900.Titles(0).BackColor = Config.FrameColor
 
@@ -79,14 +79,14 @@ Partial Public Class functions
     ''' band need repeating in the other two.
     ''' </summary>
     Shared Sub Init_1800_Band()
-        Dim Arrow As Object()() = dsSoftwareParams.Tables("graph").Rows.Cast(Of DataRow)().Select(Function(dr) dr.ItemArray).ToArray()
+        Dim graphRows As Object()() = dsSoftwareParams.Tables("graph").Rows.Cast(Of DataRow)().Select(Function(dr) dr.ItemArray).ToArray()
 
 
         fMain.chart1800.ChartAreas(0).AxisY.MajorGrid.Interval = 5
         fMain.chart1800.ChartAreas(0).AxisX.MajorGrid.Interval = 5
 
         ' Needs at least 4 rows in "graph".
-        fMain.chart1800.Titles.Add(Arrow(3)(2))
+        fMain.chart1800.Titles.Add(graphRows(3)(2))
         fMain.chart1800.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
         fMain.chart1800.Titles(0).BackColor = Config.FrameColor
 
@@ -134,14 +134,14 @@ Partial Public Class functions
     ''' </summary>
     Shared Sub Init_2100_Band()
 
-        Dim Arrow As Object()() = dsSoftwareParams.Tables("graph").Rows.Cast(Of DataRow)().Select(Function(dr) dr.ItemArray).ToArray()
+        Dim graphRows As Object()() = dsSoftwareParams.Tables("graph").Rows.Cast(Of DataRow)().Select(Function(dr) dr.ItemArray).ToArray()
 
 
         fMain.chart2100.ChartAreas(0).AxisY.MajorGrid.Interval = 5
         fMain.chart2100.ChartAreas(0).AxisX.MajorGrid.Interval = 5
 
         ' Needs at least 5 rows in "graph".
-        fMain.chart2100.Titles.Add(Arrow(4)(2))
+        fMain.chart2100.Titles.Add(graphRows(4)(2))
         fMain.chart2100.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
         fMain.chart2100.Titles(0).BackColor = Config.FrameColor
 

@@ -49,7 +49,7 @@ Partial Public Class functions
         ' as the upper bound. Rows 0 to 5 must follow the order 700, 800, 900, 1800, 2100, 2600. A
         ' frequency that fails the earlier ranges reaches the next index, so fewer than six rows
         ' raises an index error.
-        Dim aMarkerList As Object()() = (From dr2 As DataRow In dsSoftwareParams.Tables("graph").Rows
+        Dim graphRows As Object()() = (From dr2 As DataRow In dsSoftwareParams.Tables("graph").Rows
                                        Select dr2.ItemArray).ToArray()
 
         For Each dr As Object In dsProject.Tables("DataGraphic").Rows
@@ -60,7 +60,7 @@ Partial Public Class functions
             ' Both bounds are inclusive, and the bands are tested in order 0 to 5. A frequency
             ' inside two overlapping ranges lands only in the first one, and a frequency outside
             ' all six ranges is dropped without a bar.
-            If dFreq >= aMarkerList(0)(0) AndAlso dFreq <= aMarkerList(0)(1) Then
+            If dFreq >= graphRows(0)(0) AndAlso dFreq <= graphRows(0)(1) Then
 
                 Dim bInserted As Boolean = True
 
@@ -117,7 +117,7 @@ Partial Public Class functions
                     rDataScan700.Rows.Add(dr(0), dr(1), dr(2), dr(3), dr(4), dr(5), dr(6), dr(7), dr(8), dr(9), dr(10), dr(11), dr(12), dr(13))
                 End If
 
-            ElseIf dFreq >= aMarkerList(1)(0) AndAlso dFreq <= aMarkerList(1)(1) Then
+            ElseIf dFreq >= graphRows(1)(0) AndAlso dFreq <= graphRows(1)(1) Then
 
                 Dim bInserted As Boolean = True
 
@@ -159,7 +159,7 @@ Partial Public Class functions
                     rDataScan800.Rows.Add(dr(0), dr(1), dr(2), dr(3), dr(4), dr(5), dr(6), dr(7), dr(8), dr(9), dr(10), dr(11), dr(12), dr(13))
                 End If
 
-            ElseIf dFreq >= aMarkerList(2)(0) AndAlso dFreq <= aMarkerList(2)(1) Then
+            ElseIf dFreq >= graphRows(2)(0) AndAlso dFreq <= graphRows(2)(1) Then
 
                 Dim bInserted As Boolean = True
 
@@ -201,7 +201,7 @@ Partial Public Class functions
                     rDataScan900.Rows.Add(dr(0), dr(1), dr(2), dr(3), dr(4), dr(5), dr(6), dr(7), dr(8), dr(9), dr(10), dr(11), dr(12), dr(13))
                 End If
 
-            ElseIf dFreq >= aMarkerList(3)(0) AndAlso dFreq <= aMarkerList(3)(1) Then
+            ElseIf dFreq >= graphRows(3)(0) AndAlso dFreq <= graphRows(3)(1) Then
 
                 Dim bInserted As Boolean = True
 
@@ -243,7 +243,7 @@ Partial Public Class functions
                     rDataScan1800.Rows.Add(dr(0), dr(1), dr(2), dr(3), dr(4), dr(5), dr(6), dr(7), dr(8), dr(9), dr(10), dr(11), dr(12), dr(13))
                 End If
 
-            ElseIf dFreq >= aMarkerList(4)(0) AndAlso dFreq <= aMarkerList(4)(1) Then
+            ElseIf dFreq >= graphRows(4)(0) AndAlso dFreq <= graphRows(4)(1) Then
 
                 Dim bInserted As Boolean = True
 
@@ -285,7 +285,7 @@ Partial Public Class functions
                     rDataScan2100.Rows.Add(dr(0), dr(1), dr(2), dr(3), dr(4), dr(5), dr(6), dr(7), dr(8), dr(9), dr(10), dr(11), dr(12), dr(13))
                 End If
 
-            ElseIf dFreq >= aMarkerList(5)(0) AndAlso dFreq <= aMarkerList(5)(1) Then
+            ElseIf dFreq >= graphRows(5)(0) AndAlso dFreq <= graphRows(5)(1) Then
 
                 Dim bInserted As Boolean = True
 
