@@ -354,22 +354,22 @@ Partial Public Class functions
 
 
             For Each r As Object In dtSorted.Rows
-                Dim ChanNumber As Object = r(10)
+                Dim frequency As Object = r(10)
                 ' Bands are tested in order 0 to 5 against the inclusive lower and upper bounds in
                 ' columns 0 and 1 of each "graph" row, and the first match wins. A row whose column 10
                 ' value falls outside every range is left out of the report. The comparisons are late
                 ' bound on Object values.
-                If CType(ChanNumber >= xDataRange(0)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(0)(1), Boolean) = True Then  '700Mhz
+                If CType(frequency >= xDataRange(0)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(0)(1), Boolean) = True Then  '700Mhz
                     AllData(0).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(1)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(1)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(1)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(1)(1), Boolean) = True Then
                     AllData(1).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(2)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(2)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(2)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(2)(1), Boolean) = True Then
                     AllData(2).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(3)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(3)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(3)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(3)(1), Boolean) = True Then
                     AllData(3).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(4)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(4)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(4)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(4)(1), Boolean) = True Then
                     AllData(4).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(5)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(5)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(5)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(5)(1), Boolean) = True Then
 
                     AllData(5).Add(r)
                 End If
