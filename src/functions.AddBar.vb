@@ -46,15 +46,15 @@ Partial Public Class functions
 
             Dim Channel = dr("Channel")
             Dim ServiceName As String = dr("ServiceName").ToString
-            Dim CupsName As String = ""
-            ' An unknown ServiceType leaves CupsName empty, so the label shows only the level.
+            Dim modeName As String = ""
+            ' An unknown ServiceType leaves modeName empty, so the label shows only the level.
             Select Case dr("ServiceType").ToString
                 Case "ARFCN:"
-                    CupsName = "GSM"
+                    modeName = "GSM"
                 Case "EARFCN:"
-                    CupsName = "LTE"
+                    modeName = "LTE"
                 Case "UARFCN:"
-                    CupsName = "UMTS"
+                    modeName = "UMTS"
             End Select
             Dim RxLevel = dr("rxlevel")
             Dim Color = dr("Coulor")
@@ -120,13 +120,13 @@ Partial Public Class functions
                 p.Font = New Drawing.Font("arial", 8, FontStyle.Bold)
                 p.LabelBackColor = Drawing.Color.Transparent
                 If declarations.Config.BarVertical Then
-                    p.Label = String.Format("{0}\n{1}", CupsName, RxLevel)
+                    p.Label = String.Format("{0}\n{1}", modeName, RxLevel)
                     p.LabelForeColor = Drawing.Color.Black
                     p.Color = Drawing.Color.FromArgb(Color)
                     p.BackSecondaryColor = Drawing.Color.White
                     p.BackGradientStyle = DataVisualization.Charting.GradientStyle.TopBottom
                 Else
-                    p.Label = String.Format("{0} : {1}", CupsName, RxLevel)
+                    p.Label = String.Format("{0} : {1}", modeName, RxLevel)
                     p.LabelForeColor = Drawing.Color.Black
                     p.BackSecondaryColor = Drawing.Color.FromArgb(Color)
                     p.BackGradientStyle = DataVisualization.Charting.GradientStyle.LeftRight
