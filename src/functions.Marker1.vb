@@ -51,7 +51,7 @@ Partial Public Class functions
     Public Shared Sub EnableMarker1(ByVal value As Double)
         ' NaN leaves the cross-axis anchor unset. With IsInfinitive the line spans the whole chart
         ' area, so only the value coordinate places it.
-        Dim XV As Double = Double.NaN
+        Dim unsetAnchor As Double = Double.NaN
         Dim objAnnotationObject As DataVisualization.Charting.LineAnnotation = New DataVisualization.Charting.LineAnnotation()
         Dim objAnnotationObject2 As DataVisualization.Charting.LineAnnotation = New DataVisualization.Charting.LineAnnotation()
         Dim objAnnotationObject3 As DataVisualization.Charting.LineAnnotation = New DataVisualization.Charting.LineAnnotation()
@@ -189,10 +189,10 @@ Partial Public Class functions
             objAnnotationObject.LineColor = Config.Marker1_colour
             objAnnotationObject.IsInfinitive = True
             If (Config.BarVertical) Then
-                objAnnotationObject.AnchorX = XV
+                objAnnotationObject.AnchorX = unsetAnchor
                 objAnnotationObject.AnchorY = value
             Else
-                objAnnotationObject.AnchorY = XV
+                objAnnotationObject.AnchorY = unsetAnchor
                 objAnnotationObject.AnchorX = value
             End If
         End If
@@ -211,10 +211,10 @@ Partial Public Class functions
             objAnnotationObject2.LineColor = Config.Marker1_colour
             objAnnotationObject2.IsInfinitive = True
             If (Config.BarVertical) Then
-                objAnnotationObject2.AnchorX = XV
+                objAnnotationObject2.AnchorX = unsetAnchor
                 objAnnotationObject2.AnchorY = value
             Else
-                objAnnotationObject2.AnchorY = XV
+                objAnnotationObject2.AnchorY = unsetAnchor
                 objAnnotationObject2.AnchorX = value
             End If
         End If
@@ -233,10 +233,10 @@ Partial Public Class functions
             objAnnotationObject3.LineColor = Config.Marker1_colour
             objAnnotationObject3.IsInfinitive = True
             If (Config.BarVertical) Then
-                objAnnotationObject3.AnchorX = XV
+                objAnnotationObject3.AnchorX = unsetAnchor
                 objAnnotationObject3.AnchorY = value
             Else
-                objAnnotationObject3.AnchorY = XV
+                objAnnotationObject3.AnchorY = unsetAnchor
                 objAnnotationObject3.AnchorX = value
             End If
         End If
@@ -256,10 +256,10 @@ Partial Public Class functions
             objAnnotationObject4.LineColor = Config.Marker1_colour
             objAnnotationObject4.IsInfinitive = True
             If (Config.BarVertical) Then
-                objAnnotationObject4.AnchorX = XV
+                objAnnotationObject4.AnchorX = unsetAnchor
                 objAnnotationObject4.AnchorY = value
             Else
-                objAnnotationObject4.AnchorY = XV
+                objAnnotationObject4.AnchorY = unsetAnchor
                 objAnnotationObject4.AnchorX = value
             End If
         End If
@@ -278,10 +278,10 @@ Partial Public Class functions
             objAnnotationObject5.LineColor = Config.Marker1_colour
             objAnnotationObject5.IsInfinitive = True
             If (Config.BarVertical) Then
-                objAnnotationObject5.AnchorX = XV
+                objAnnotationObject5.AnchorX = unsetAnchor
                 objAnnotationObject5.AnchorY = value
             Else
-                objAnnotationObject5.AnchorY = XV
+                objAnnotationObject5.AnchorY = unsetAnchor
                 objAnnotationObject5.AnchorX = value
             End If
         End If
@@ -300,10 +300,10 @@ Partial Public Class functions
             objAnnotationObject6.LineColor = Config.Marker1_colour
             objAnnotationObject6.IsInfinitive = True
             If (Config.BarVertical) Then
-                objAnnotationObject6.AnchorX = XV
+                objAnnotationObject6.AnchorX = unsetAnchor
                 objAnnotationObject6.AnchorY = value
             Else
-                objAnnotationObject6.AnchorY = XV
+                objAnnotationObject6.AnchorY = unsetAnchor
                 objAnnotationObject6.AnchorX = value
             End If
         End If

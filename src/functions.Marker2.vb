@@ -10,7 +10,7 @@ Partial Public Class functions
     Public Shared Sub EnableMarker2(value As Double)
         ' NaN on the unused axis leaves that anchor free. With IsInfinitive the line then spans
         ' the whole plot, so only value positions it.
-        Dim d22 As Double = Double.NaN
+        Dim unsetAnchor As Double = Double.NaN
         Dim anotG7 As New LineAnnotation
         Dim anotG8 As New LineAnnotation
         Dim anotG9 As New LineAnnotation
@@ -132,10 +132,10 @@ Partial Public Class functions
             ' In vertical-bar mode the marker is horizontal, so value goes on Y. Otherwise it is a
             ' vertical line at X = value.
             If Config.BarVertical Then
-                anotG7.AnchorX = d22
+                anotG7.AnchorX = unsetAnchor
                 anotG7.AnchorY = value
             Else
-                anotG7.AnchorY = d22
+                anotG7.AnchorY = unsetAnchor
                 anotG7.AnchorX = value
             End If
 
@@ -155,10 +155,10 @@ Partial Public Class functions
             anotG8.LineColor = Config.Marker2_colour
             anotG8.IsInfinitive = True
             If Config.BarVertical Then
-                anotG8.AnchorX = d22
+                anotG8.AnchorX = unsetAnchor
                 anotG8.AnchorY = value
             Else
-                anotG8.AnchorY = d22
+                anotG8.AnchorY = unsetAnchor
                 anotG8.AnchorX = value
             End If
         End If
@@ -177,10 +177,10 @@ Partial Public Class functions
             anotG9.LineColor = Config.Marker2_colour
             anotG9.IsInfinitive = True
             If Config.BarVertical Then
-                anotG9.AnchorX = d22
+                anotG9.AnchorX = unsetAnchor
                 anotG9.AnchorY = value
             Else
-                anotG9.AnchorY = d22
+                anotG9.AnchorY = unsetAnchor
                 anotG9.AnchorX = value
             End If
         End If
@@ -199,10 +199,10 @@ Partial Public Class functions
             anotG18.LineColor = Config.Marker2_colour
             anotG18.IsInfinitive = True
             If Config.BarVertical Then
-                anotG18.AnchorX = d22
+                anotG18.AnchorX = unsetAnchor
                 anotG18.AnchorY = value
             Else
-                anotG18.AnchorY = d22
+                anotG18.AnchorY = unsetAnchor
                 anotG18.AnchorX = value
             End If
         End If
@@ -221,10 +221,10 @@ Partial Public Class functions
             anotG21.LineColor = Config.Marker2_colour
             anotG21.IsInfinitive = True
             If Config.BarVertical Then
-                anotG21.AnchorX = d22
+                anotG21.AnchorX = unsetAnchor
                 anotG21.AnchorY = value
             Else
-                anotG21.AnchorY = d22
+                anotG21.AnchorY = unsetAnchor
                 anotG21.AnchorX = value
             End If
         End If
@@ -243,10 +243,10 @@ Partial Public Class functions
             anotG26.LineColor = Config.Marker2_colour
             anotG26.IsInfinitive = True
             If Config.BarVertical Then
-                anotG26.AnchorX = d22
+                anotG26.AnchorX = unsetAnchor
                 anotG26.AnchorY = value
             Else
-                anotG26.AnchorY = d22
+                anotG26.AnchorY = unsetAnchor
                 anotG26.AnchorX = value
             End If
         End If
