@@ -161,7 +161,7 @@ Partial Public Class functions
     Public Shared Function CreateFileName() As String
 
         Dim ris As String = ""
-        If (Config.SoftwareStatus And 16) = 16 Then
+        If (Config.SoftwareStatus And BitMode.Bit5) = BitMode.Bit5 Then
             ' Today has a midnight time, so a name built from it ends in _000000.
             If Config.DateOfScan.ToString = "" Then Config.DateOfScan = Today
             ris = $"T_Mobile_Finder_Report_{Config.DateOfScan.ToString("yyyyMMdd")}_{Config.DateOfScan.ToString("HHmmss")}"
@@ -294,7 +294,7 @@ Partial Public Class functions
 
             ' When bit value 16 is set, the details come from the scan fields; otherwise they come
             ' from the file fields. CreateFileName makes the same choice for the date.
-            If (Config.SoftwareStatus And 16) = 16 Then
+            If (Config.SoftwareStatus And BitMode.Bit5) = BitMode.Bit5 Then
                 b64_user = InfosDataCfg.ExtraInfosUFromScan
                 b64_customer = InfosDataCfg.ExtraInfosFCFromScan
             Else
