@@ -22,7 +22,6 @@ Partial Public Class functions
             rowTemp = dtTempAddBar.Select("", "Band ASC")
         End If
 
-        Dim c As Integer = 0
         Dim Serie As New DataVisualization.Charting.Series
 
         Select Case grPanel
@@ -66,7 +65,6 @@ Partial Public Class functions
             If declarations.Config.MoreStrongerSignal < RxLevel Then : declarations.Config.MoreStrongerSignal = RxLevel : End If
 
             If ServiceName <> "" Then
-                c += 1
                 If declarations.Config.BarVertical Then
                     Serie.ChartType = DataVisualization.Charting.SeriesChartType.Column
                 Else
@@ -88,7 +86,6 @@ Partial Public Class functions
                     Serie.Points(Serie.Points.Count - 1).BackHatchStyle = DataVisualization.Charting.ChartHatchStyle.DiagonalCross
                 End If
 
-                Dim tags As String = String.Join(",", dr.ItemArray)
                 ' The tag holds the row from the sorted copy, not from the caller's table, so code
                 ' that reads the tag sees the copy.
                 Serie.Points(Serie.Points.Count - 1).Tag = dr

@@ -91,7 +91,6 @@ Partial Public Class functions
     ''' </summary>
     Public Shared Sub AddRefAxis()
         Dim mytextAxis As New System.Windows.Forms.DataVisualization.Charting.TextAnnotation
-        Dim mytextAxis1 As New System.Windows.Forms.DataVisualization.Charting.TextAnnotation
         mytextAxis.Text = "dBm"
         mytextAxis.AnchorX = fMain.chart700.ChartAreas(0).AxisX.Maximum
         mytextAxis.AnchorY = fMain.chart700.ChartAreas(0).AxisY.Minimum

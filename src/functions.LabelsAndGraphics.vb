@@ -245,7 +245,6 @@ Partial Public Class functions
         save2100.Clear()
         save2600.Clear()
 
-        Dim rowsCount = dsProject.Tables("DataGraphic").Rows.Count
 
         For Each row In dsProject.Tables("DataGraphic").Rows
             ' After OK, AssignedNewServiceToDB renames all rows sharing this code, so later rows
