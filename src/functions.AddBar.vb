@@ -22,7 +22,6 @@ Partial Public Class functions
             rowTemp = dtTempAddBar.Select("", "Band ASC")
         End If
 
-        Dim c As Integer = 0
         Dim Serie As New DataVisualization.Charting.Series
 
         Select Case grPanel
@@ -46,15 +45,15 @@ Partial Public Class functions
 
             Dim Channel = dr("Channel")
             Dim ServiceName As String = dr("ServiceName").ToString
-            Dim CupsName As String = ""
-            ' An unknown ServiceType leaves CupsName empty, so the label shows only the level.
+            Dim modeName As String = ""
+            ' An unknown ServiceType leaves modeName empty, so the label shows only the level.
             Select Case dr("ServiceType").ToString
                 Case "ARFCN:"
-                    CupsName = "GSM"
+                    modeName = "GSM"
                 Case "EARFCN:"
-                    CupsName = "LTE"
+                    modeName = "LTE"
                 Case "UARFCN:"
-                    CupsName = "UMTS"
+                    modeName = "UMTS"
             End Select
             Dim RxLevel = dr("rxlevel")
             Dim Color = dr("Coulor")
@@ -66,7 +65,6 @@ Partial Public Class functions
             If declarations.Config.MoreStrongerSignal < RxLevel Then : declarations.Config.MoreStrongerSignal = RxLevel : End If
 
             If ServiceName <> "" Then
-                c += 1
                 If declarations.Config.BarVertical Then
                     Serie.ChartType = DataVisualization.Charting.SeriesChartType.Column
                 Else
@@ -88,7 +86,6 @@ Partial Public Class functions
                     Serie.Points(Serie.Points.Count - 1).BackHatchStyle = DataVisualization.Charting.ChartHatchStyle.DiagonalCross
                 End If
 
-                Dim tags As String = String.Join(",", dr.ItemArray)
                 ' The tag holds the row from the sorted copy, not from the caller's table, so code
                 ' that reads the tag sees the copy.
                 Serie.Points(Serie.Points.Count - 1).Tag = dr
@@ -120,13 +117,13 @@ Partial Public Class functions
                 p.Font = New Drawing.Font("arial", 8, FontStyle.Bold)
                 p.LabelBackColor = Drawing.Color.Transparent
                 If declarations.Config.BarVertical Then
-                    p.Label = String.Format("{0}\n{1}", CupsName, RxLevel)
+                    p.Label = String.Format("{0}\n{1}", modeName, RxLevel)
                     p.LabelForeColor = Drawing.Color.Black
                     p.Color = Drawing.Color.FromArgb(Color)
                     p.BackSecondaryColor = Drawing.Color.White
                     p.BackGradientStyle = DataVisualization.Charting.GradientStyle.TopBottom
                 Else
-                    p.Label = String.Format("{0} : {1}", CupsName, RxLevel)
+                    p.Label = String.Format("{0} : {1}", modeName, RxLevel)
                     p.LabelForeColor = Drawing.Color.Black
                     p.BackSecondaryColor = Drawing.Color.FromArgb(Color)
                     p.BackGradientStyle = DataVisualization.Charting.GradientStyle.LeftRight

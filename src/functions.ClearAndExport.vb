@@ -161,7 +161,7 @@ Partial Public Class functions
     Public Shared Function CreateFileName() As String
 
         Dim ris As String = ""
-        If (Config.SoftwareStatus And 16) = 16 Then
+        If (Config.SoftwareStatus And BitMode.Bit5) = BitMode.Bit5 Then
             ' Today has a midnight time, so a name built from it ends in _000000.
             If Config.DateOfScan.ToString = "" Then Config.DateOfScan = Today
             ris = $"T_Mobile_Finder_Report_{Config.DateOfScan.ToString("yyyyMMdd")}_{Config.DateOfScan.ToString("HHmmss")}"
@@ -294,7 +294,7 @@ Partial Public Class functions
 
             ' When bit value 16 is set, the details come from the scan fields; otherwise they come
             ' from the file fields. CreateFileName makes the same choice for the date.
-            If (Config.SoftwareStatus And 16) = 16 Then
+            If (Config.SoftwareStatus And BitMode.Bit5) = BitMode.Bit5 Then
                 b64_user = InfosDataCfg.ExtraInfosUFromScan
                 b64_customer = InfosDataCfg.ExtraInfosFCFromScan
             Else
@@ -354,22 +354,22 @@ Partial Public Class functions
 
 
             For Each r As Object In dtSorted.Rows
-                Dim ChanNumber As Object = r(10)
+                Dim frequency As Object = r(10)
                 ' Bands are tested in order 0 to 5 against the inclusive lower and upper bounds in
                 ' columns 0 and 1 of each "graph" row, and the first match wins. A row whose column 10
                 ' value falls outside every range is left out of the report. The comparisons are late
                 ' bound on Object values.
-                If CType(ChanNumber >= xDataRange(0)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(0)(1), Boolean) = True Then  '700Mhz
+                If CType(frequency >= xDataRange(0)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(0)(1), Boolean) = True Then  '700Mhz
                     AllData(0).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(1)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(1)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(1)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(1)(1), Boolean) = True Then
                     AllData(1).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(2)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(2)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(2)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(2)(1), Boolean) = True Then
                     AllData(2).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(3)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(3)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(3)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(3)(1), Boolean) = True Then
                     AllData(3).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(4)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(4)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(4)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(4)(1), Boolean) = True Then
                     AllData(4).Add(r)
-                ElseIf CType(ChanNumber >= xDataRange(5)(0), Boolean) = True AndAlso CType(ChanNumber <= xDataRange(5)(1), Boolean) = True Then
+                ElseIf CType(frequency >= xDataRange(5)(0), Boolean) = True AndAlso CType(frequency <= xDataRange(5)(1), Boolean) = True Then
 
                     AllData(5).Add(r)
                 End If
