@@ -13,7 +13,7 @@ Partial Public Class fCustomPrint
     ''' 2600.
     ''' </summary>
     Dim Listpages As New List(Of Integer)
-    Dim dtCrypted As String
+    Dim encodedData As String
     Private FinalCustomerData As declarations.FinalCustomerData
     Private InstallerData As declarations.AncillaryData
     ''' <summary>
@@ -37,10 +37,10 @@ Partial Public Class fCustomPrint
 
     Public Property data64() As String
         Get
-            Return dtCrypted
+            Return encodedData
         End Get
         Set(ByVal value As String)
-            dtCrypted = value
+            encodedData = value
         End Set
     End Property
     Public Property ForceFile() As Boolean
@@ -448,7 +448,7 @@ Partial Public Class fCustomPrint
     ''' Most resource keys are the control names themselves, so renaming a control means renaming
     ''' its string key too.
     ''' </summary>
-    Private Sub mProjectDataLanguage()
+    Private Sub mFormSetLanguage()
 
         grpPrinter.Text = rsstrings.GetString(grpPrinter.Name)
         lPrinterName.Text = rsstrings.GetString(lPrinterName.Name)
@@ -490,7 +490,7 @@ Partial Public Class fCustomPrint
     ''' </summary>
     Private Sub fCustomPrint_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        mProjectDataLanguage()
+        mFormSetLanguage()
         Decode64()
         ' The list is cleared first, so calling this again does not add duplicate printers.
         AddPrinterInComboList()
