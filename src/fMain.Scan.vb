@@ -276,15 +276,15 @@ Partial Public Class fMain
                 ' Only results 32 and 34 open a graph window, each for the same clicked row; any
                 ' other result closes with no further action.
                 Select Case fScan.Result
-                    Case 32
+                    Case dialogResultEx.SingleFreq
                         Dim frm As New fScanGraphics
                         frm.row = chart800.Series("data").Points(ptIndex).Tag
-                        frm.type = 32
+                        frm.type = dialogResultEx.SingleFreq
                         frm.ShowDialog()
-                    Case 34
+                    Case dialogResultEx.FullBand
                         Dim frm As New fScanGraphics
                         frm.row = chart800.Series("data").Points(ptIndex).Tag
-                        frm.type = 34
+                        frm.type = dialogResultEx.FullBand
                         frm.ShowDialog()
                 End Select
 
@@ -418,15 +418,15 @@ Partial Public Class fMain
 
             If fScan.DialogResult = DialogResult.OK Then
                 Select Case fScan.Result
-                    Case 32
+                    Case dialogResultEx.SingleFreq
                         Dim frm As New fScanGraphics
                         frm.row = chart900.Series("data").Points(ptIndex).Tag
-                        frm.type = 32
+                        frm.type = dialogResultEx.SingleFreq
                         frm.ShowDialog()
-                    Case 34
+                    Case dialogResultEx.FullBand
                         Dim frm As New fScanGraphics
                         frm.row = chart900.Series("data").Points(ptIndex).Tag
-                        frm.type = 34
+                        frm.type = dialogResultEx.FullBand
                         frm.ShowDialog()
                 End Select
 
@@ -510,15 +510,15 @@ Partial Public Class fMain
 
             If fScan.DialogResult = DialogResult.OK Then
                 Select Case fScan.Result
-                    Case 32
+                    Case dialogResultEx.SingleFreq
                         Dim frm As New fScanGraphics
                         frm.row = chart1800.Series("data").Points(ptIndex).Tag
-                        frm.type = 32
+                        frm.type = dialogResultEx.SingleFreq
                         frm.ShowDialog()
-                    Case 34
+                    Case dialogResultEx.FullBand
                         Dim frm As New fScanGraphics
                         frm.row = chart1800.Series("data").Points(ptIndex).Tag
-                        frm.type = 34
+                        frm.type = dialogResultEx.FullBand
                         frm.ShowDialog()
                 End Select
 
