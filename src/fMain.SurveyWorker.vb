@@ -438,15 +438,15 @@ ErrorSerial:
                 ' Only results 32 and 34 open a graphic, and the value is passed through as its
                 ' type. Any other result closes without further action.
                 Select Case fScan.Result
-                    Case 32
+                    Case dialogResultEx.SingleFreq
                         Dim fSG As New fScanGraphics
                         fSG.row = chart2100.Series("data").Points.Item(dataPointIndex).Tag
-                        fSG.type = 32
+                        fSG.type = dialogResultEx.SingleFreq
                         fSG.ShowDialog()
-                    Case 34
+                    Case dialogResultEx.FullBand
                         Dim fSG As New fScanGraphics
                         fSG.row = chart2100.Series("data").Points.Item(dataPointIndex).Tag
-                        fSG.type = 34
+                        fSG.type = dialogResultEx.FullBand
                         fSG.ShowDialog()
                 End Select
             End If
@@ -569,15 +569,15 @@ ErrorSerial:
             fScan.ShowDialog()
             If fScan.DialogResult = DialogResult.OK Then
                 Select Case fScan.Result
-                    Case 32
+                    Case dialogResultEx.SingleFreq
                         Dim fSG As New fScanGraphics
                         fSG.row = chart700.Series("data").Points.Item(dataPointIndex).Tag
-                        fSG.type = 32
+                        fSG.type = dialogResultEx.SingleFreq
                         fSG.ShowDialog()
-                    Case 34
+                    Case dialogResultEx.FullBand
                         Dim fSG As New fScanGraphics
                         fSG.row = chart700.Series("data").Points.Item(dataPointIndex).Tag
-                        fSG.type = 34
+                        fSG.type = dialogResultEx.FullBand
                         fSG.ShowDialog()
                 End Select
             End If
@@ -645,15 +645,15 @@ ErrorSerial:
 
             If fScan.DialogResult = DialogResult.OK Then
                 Select Case fScan.Result
-                    Case 32
+                    Case dialogResultEx.SingleFreq
                         Dim fSG As New fScanGraphics
                         fSG.row = chart2600.Series("data").Points.Item(dataPointIndex).Tag
-                        fSG.type = 32
+                        fSG.type = dialogResultEx.SingleFreq
                         fSG.ShowDialog()
-                    Case 34
+                    Case dialogResultEx.FullBand
                         Dim fSG As New fScanGraphics
                         fSG.row = chart2600.Series("data").Points.Item(dataPointIndex).Tag
-                        fSG.type = 34
+                        fSG.type = dialogResultEx.FullBand
                         fSG.ShowDialog()
                 End Select
             End If
