@@ -88,7 +88,7 @@ Partial Public Class fMain
         Dim Reply As DialogResult
         Dim intdialog As DialogResult = DialogResult.OK
         ' The confirmation is asked only when bit value 4 of SoftwareStatus is set.
-        If (Config.SoftwareStatus And 4) = 4 Then
+        If (Config.SoftwareStatus And BitMode.Bit3) = BitMode.Bit3 Then
             If MsgBox(rsstrings.GetString("cClearDataForNewProject"), MsgBoxStyle.YesNo, rsstrings.GetString("cUserMessage")) = MsgBoxResult.No Then
                 Return Reply
             End If

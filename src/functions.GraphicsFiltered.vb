@@ -12,7 +12,7 @@ Partial Public Class functions
     Public Shared Sub MakeGraphicsFiltered()
         Dim bInsertedBar As Boolean = False
         ' This is reset to -120 on every rebuild, before any band is drawn.
-        Config.MoreStrongerSignal = -120
+        Config.MoreStrongerSignal = cMinimumSignal
 
         clear_Scan_Band()
         clear_700_Band()

@@ -227,7 +227,7 @@ Partial Public Class functions
         Dim save2600 As DataTable = dsProject.Tables("DataGraphic")
 
         ' Resets the strongest-signal level before the bars are drawn for this pass.
-        Config.MoreStrongerSignal = -120
+        Config.MoreStrongerSignal = cMinimumSignal
 
         ' Copy followed by Clear keeps the DataGraphic columns with no rows, so each band table
         ' accepts the same 14 values as a source row.

@@ -282,12 +282,12 @@ Partial Public Class functions
         fMain.tssChangeHeader.Enabled = True
 
 
-        If (sStatus And 2) = 2 Then
+        If (sStatus And BitMode.Bit2) = BitMode.Bit2 Then
 
             fMain.miScan.Enabled = True
             fMain.tssExchangeData.Enabled = True
 
-            If (sStatus And 8) = 8 Then
+            If (sStatus And BitMode.Bit4) = BitMode.Bit4 Then
 
                 fMain.miScan.Enabled = False
                 fMain.miFileOpen.Enabled = False
@@ -310,7 +310,7 @@ Partial Public Class functions
 
         End If
 
-        If (sStatus And 4) = 4 And (sStatus And 16) = 16 Then
+        If (sStatus And BitMode.Bit3) = BitMode.Bit3 And (sStatus And BitMode.Bit5) = BitMode.Bit5 Then
 
             fMain.miFileSave.Enabled = True
             fMain.miExportData.Enabled = True
@@ -323,7 +323,7 @@ Partial Public Class functions
 
         End If
 
-        If (sStatus And 4) = 4 And (sStatus And 16) = 0 Then
+        If (sStatus And BitMode.Bit3) = BitMode.Bit3 And (sStatus And BitMode.Bit5) = 0 Then
 
             fMain.miExportData.Enabled = True
             fMain.miPrint.Enabled = True
@@ -426,7 +426,7 @@ Partial Public Class functions
 
             ' Reset before the graphs are rebuilt so the previous file's strongest signal does not
             ' carry over.
-            Config.MoreStrongerSignal = -120
+            Config.MoreStrongerSignal = cMinimumSignal
 
             MakeGraphics()
             MakeUpdateTreeView()
