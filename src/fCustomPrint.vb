@@ -764,7 +764,7 @@ Partial Public Class fCustomPrint
                     For Each drow As sRec In myDistinctList
                         LegendRect.Y += 25
 
-                        Using fillcolour As Brush = New SolidBrush(Color.FromArgb(drow.ServiceColor)), writecolour As Brush = New SolidBrush(HightContrastColor(Color.FromArgb(drow.ServiceColor))), entryFont As New Font("Arial", 8)
+                        Using fillcolour As Brush = New SolidBrush(Color.FromArgb(drow.ServiceColor)), writecolour As Brush = New SolidBrush(HighContrastColor(Color.FromArgb(drow.ServiceColor))), entryFont As New Font("Arial", 8)
                             e.Graphics.FillRectangle(fillcolour, LegendRect)
                             e.Graphics.DrawString(drow.ServiceName, entryFont, writecolour, LegendRect, stringFormat)
                         End Using
@@ -777,7 +777,7 @@ Partial Public Class fCustomPrint
 
                         Dim fillcolour As Brush = New SolidBrush(Config.Marker1_colour)
 
-                        Dim writecolour As Brush = New SolidBrush(HightContrastColor(Config.Marker1_colour))
+                        Dim writecolour As Brush = New SolidBrush(HighContrastColor(Config.Marker1_colour))
                         e.Graphics.FillRectangle(fillcolour, LegendRect)
                         ' Marker values are stored offset by 120, so a stored 30 prints as -90
                         ' dBm.
@@ -789,7 +789,7 @@ Partial Public Class fCustomPrint
 
                         Dim fillcolour As Brush = New SolidBrush(Config.Marker2_colour)
 
-                        Dim writecolour As Brush = New SolidBrush(HightContrastColor(Config.Marker2_colour))
+                        Dim writecolour As Brush = New SolidBrush(HighContrastColor(Config.Marker2_colour))
                         e.Graphics.FillRectangle(fillcolour, LegendRect)
                         e.Graphics.DrawString(String.Format("Marker 2: {0} dBm", Config.Mrk2Value.value - 120), New Font("Arial", 8), writecolour, LegendRect, stringFormat)
 

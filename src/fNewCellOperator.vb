@@ -77,7 +77,7 @@ Public Class fNewCellOperator
         ' A cancelled dialog keeps the previous colour and button look.
         If myColorDialog.ShowDialog() = DialogResult.OK Then
             colorSelected = myColorDialog.Color
-            btnColor.ForeColor = HightContrastColor(colorSelected)
+            btnColor.ForeColor = HighContrastColor(colorSelected)
             btnColor.BackColor = colorSelected
         End If
     End Sub

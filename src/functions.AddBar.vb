@@ -163,7 +163,7 @@ Partial Public Class functions
                 fMain.chart700.Titles.Add(t)
                 ' The title text is given a colour that contrasts with the frame colour used as
                 ' its background.
-                fMain.chart700.Titles(0).ForeColor = functions.HightContrastColor(declarations.Config.FrameColor)
+                fMain.chart700.Titles(0).ForeColor = functions.HighContrastColor(declarations.Config.FrameColor)
                 fMain.chart700.Titles(0).BackColor = declarations.Config.FrameColor
 
                 fMain.chart700.ChartAreas(0).AxisY.MajorGrid.LineColor = Color.LightGray
@@ -189,7 +189,7 @@ Partial Public Class functions
                 t.Text = items2(1)(2)
                 t.Font = New Drawing.Font("arial", 8, FontStyle.Bold)
                 fMain.chart800.Titles.Add(t)
-                fMain.chart800.Titles(0).ForeColor = functions.HightContrastColor(declarations.Config.FrameColor)
+                fMain.chart800.Titles(0).ForeColor = functions.HighContrastColor(declarations.Config.FrameColor)
                 fMain.chart800.Titles(0).BackColor = declarations.Config.FrameColor
 
                 fMain.chart800.ChartAreas(0).AxisY.MajorGrid.LineColor = Color.LightGray
@@ -212,7 +212,7 @@ Partial Public Class functions
                 t.Text = items2(2)(2)
                 t.Font = New Drawing.Font("arial", 8, FontStyle.Bold)
                 fMain.chart900.Titles.Add(t)
-                fMain.chart900.Titles(0).ForeColor = functions.HightContrastColor(declarations.Config.FrameColor)
+                fMain.chart900.Titles(0).ForeColor = functions.HighContrastColor(declarations.Config.FrameColor)
                 fMain.chart900.Titles(0).BackColor = declarations.Config.FrameColor
 
                 fMain.chart900.ChartAreas(0).AxisY.MajorGrid.LineColor = Color.LightGray
@@ -236,7 +236,7 @@ Partial Public Class functions
                 t.Text = items2(3)(2)
                 t.Font = New Drawing.Font("arial", 8, FontStyle.Bold)
                 fMain.chart1800.Titles.Add(t)
-                fMain.chart1800.Titles(0).ForeColor = functions.HightContrastColor(declarations.Config.FrameColor)
+                fMain.chart1800.Titles(0).ForeColor = functions.HighContrastColor(declarations.Config.FrameColor)
                 fMain.chart1800.Titles(0).BackColor = declarations.Config.FrameColor
 
                 fMain.chart1800.ChartAreas(0).AxisY.MajorGrid.LineColor = Color.LightGray
@@ -261,7 +261,7 @@ Partial Public Class functions
                 t.Text = items2(4)(2)
                 t.Font = New Drawing.Font("arial", 8, FontStyle.Bold)
                 fMain.chart2100.Titles.Add(t)
-                fMain.chart2100.Titles(0).ForeColor = functions.HightContrastColor(declarations.Config.FrameColor)
+                fMain.chart2100.Titles(0).ForeColor = functions.HighContrastColor(declarations.Config.FrameColor)
                 fMain.chart2100.Titles(0).BackColor = declarations.Config.FrameColor
 
                 fMain.chart2100.ChartAreas(0).AxisY.MajorGrid.LineColor = Color.LightGray
@@ -285,7 +285,7 @@ Partial Public Class functions
                 t.Text = items2(5)(2)
                 t.Font = New Drawing.Font("arial", 8, FontStyle.Bold)
                 fMain.chart2600.Titles.Add(t)
-                fMain.chart2600.Titles(0).ForeColor = functions.HightContrastColor(declarations.Config.FrameColor)
+                fMain.chart2600.Titles(0).ForeColor = functions.HighContrastColor(declarations.Config.FrameColor)
                 fMain.chart2600.Titles(0).BackColor = declarations.Config.FrameColor
 
 

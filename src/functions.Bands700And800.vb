@@ -29,7 +29,7 @@ Partial Public Class functions
         fMain.chart700.Titles.Add(mytext)
         ' Titles(0) is styled, which assumes the title just added is the first. Each call adds
         ' another title.
-        fMain.chart700.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
+        fMain.chart700.Titles(0).ForeColor = HighContrastColor(Config.FrameColor)
         fMain.chart700.Titles(0).BackColor = Config.FrameColor
 
         fMain.chart700.ChartAreas(0).AxisX.MajorGrid.Enabled = False  'disable Vertical Gridlines
@@ -37,14 +37,14 @@ Partial Public Class functions
 
         ' Grid, labels and axis lines take the contrast of the plot background so they stay
         ' visible on it.
-        fMain.chart700.ChartAreas(0).AxisY.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart700.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart700.ChartAreas(0).AxisY.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart700.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
-        fMain.chart700.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart700.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart700.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart700.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
 
-        fMain.chart700.ChartAreas(0).AxisX.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart700.ChartAreas(0).AxisY.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart700.ChartAreas(0).AxisX.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart700.ChartAreas(0).AxisY.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
 
         fMain.chart700.BackColor = Config.BkgGraphicsColour
@@ -53,7 +53,7 @@ Partial Public Class functions
 
         fMain.chart700.ChartAreas(0).AxisY.IsReversed = False
 
-        fMain.chart700.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart700.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fMain.chart700.BorderSkin.SkinStyle = DataVisualization.Charting.BorderSkinStyle.None
         fMain.chart700.BorderSkin.BackColor = Config.FrameColor
@@ -66,8 +66,8 @@ Partial Public Class functions
         fMain.chart700.ChartAreas(0).AxisX.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
         fMain.chart700.ChartAreas(0).AxisY.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
 
-        fMain.chart700.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart700.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart700.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart700.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fMain.chart700.ChartAreas(0).AxisX.MinorTickMark.Enabled = True
         ' An interval of 1 puts a label on every X step.
@@ -117,27 +117,27 @@ Partial Public Class functions
         mytext.Font = New Font("arial", 8, FontStyle.Bold)
         fMain.chart800.Titles.Add(mytext)
         ' Same caveat as the 700 chart: Titles(0) is styled, and each call adds another title.
-        fMain.chart800.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
+        fMain.chart800.Titles(0).ForeColor = HighContrastColor(Config.FrameColor)
         fMain.chart800.Titles(0).BackColor = Config.FrameColor
 
         fMain.chart800.ChartAreas(0).AxisX.MajorGrid.Enabled = False  'disable Vertical Gridlines
         fMain.chart800.ChartAreas(0).AxisX.MinorGrid.Enabled = False
 
-        fMain.chart800.ChartAreas(0).AxisY.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart800.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart800.ChartAreas(0).AxisY.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart800.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
-        fMain.chart800.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart800.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart800.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart800.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
 
-        fMain.chart800.ChartAreas(0).AxisX.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart800.ChartAreas(0).AxisY.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart800.ChartAreas(0).AxisX.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart800.ChartAreas(0).AxisY.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fMain.chart800.BackColor = Config.BkgGraphicsColour
         fMain.chart800.ChartAreas(0).BackColor = fMain.chart800.BackColor
 
         fMain.chart800.ChartAreas(0).AxisY.IsReversed = False
 
-        fMain.chart800.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart800.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fMain.chart800.BorderSkin.SkinStyle = DataVisualization.Charting.BorderSkinStyle.None
         fMain.chart800.BorderSkin.BackColor = Config.FrameColor
@@ -149,8 +149,8 @@ Partial Public Class functions
         fMain.chart800.ChartAreas(0).AxisX.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
         fMain.chart800.ChartAreas(0).AxisY.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
 
-        fMain.chart800.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart800.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart800.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart800.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fMain.chart800.ChartAreas(0).AxisX.MinorTickMark.Enabled = True
         fMain.chart800.ChartAreas(0).AxisX.Interval = 1

@@ -22,23 +22,23 @@ Partial Public Class functions
         ' The value is passed as Object, so the Titles.Add overload is picked at run time from the
         ' cell's type.
         fMain.chart900.Titles.Add(graphRows(2)(2))
-        fMain.chart900.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
+        fMain.chart900.Titles(0).ForeColor = HighContrastColor(Config.FrameColor)
         fMain.chart900.Titles(0).BackColor = Config.FrameColor
 
         fMain.chart900.ChartAreas(0).AxisX.MajorGrid.Enabled = False
         fMain.chart900.ChartAreas(0).AxisX.MinorGrid.Enabled = False
 
-        fMain.chart900.ChartAreas(0).AxisY.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart900.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart900.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart900.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart900.ChartAreas(0).AxisX.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart900.ChartAreas(0).AxisY.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart900.ChartAreas(0).AxisY.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart900.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart900.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart900.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart900.ChartAreas(0).AxisX.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart900.ChartAreas(0).AxisY.LineColor = HighContrastColor(Config.BkgGraphicsColour)
         fMain.chart900.BackColor = Config.BkgGraphicsColour
         ' This copies the chart colour set on the line above, so it must stay after that line.
         fMain.chart900.ChartAreas(0).BackColor = fMain.chart900.BackColor
         fMain.chart900.ChartAreas(0).AxisY.IsReversed = False
-        fMain.chart900.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart900.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fMain.chart900.BorderSkin.SkinStyle = BorderSkinStyle.None
         fMain.chart900.BorderSkin.BackColor = Config.FrameColor
@@ -55,8 +55,8 @@ Partial Public Class functions
         fMain.chart900.ChartAreas(0).AxisX.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
         fMain.chart900.ChartAreas(0).AxisY.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
 
-        fMain.chart900.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart900.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart900.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart900.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         fMain.chart900.ChartAreas(0).AxisX.MinorTickMark.Enabled = True
         ' Places a label at every whole X unit. With X auto-fit style None, a wide X range can
         ' crowd the labels.
@@ -87,22 +87,22 @@ Partial Public Class functions
 
         ' Needs at least 4 rows in "graph".
         fMain.chart1800.Titles.Add(graphRows(3)(2))
-        fMain.chart1800.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
+        fMain.chart1800.Titles(0).ForeColor = HighContrastColor(Config.FrameColor)
         fMain.chart1800.Titles(0).BackColor = Config.FrameColor
 
         fMain.chart1800.ChartAreas(0).AxisX.MajorGrid.Enabled = False
         fMain.chart1800.ChartAreas(0).AxisX.MinorGrid.Enabled = False
 
-        fMain.chart1800.ChartAreas(0).AxisY.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart1800.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart1800.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart1800.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart1800.ChartAreas(0).AxisX.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart1800.ChartAreas(0).AxisY.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart1800.ChartAreas(0).AxisY.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart1800.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart1800.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart1800.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart1800.ChartAreas(0).AxisX.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart1800.ChartAreas(0).AxisY.LineColor = HighContrastColor(Config.BkgGraphicsColour)
         fMain.chart1800.BackColor = Config.BkgGraphicsColour
         fMain.chart1800.ChartAreas(0).BackColor = fMain.chart1800.BackColor
         fMain.chart1800.ChartAreas(0).AxisY.IsReversed = False
-        fMain.chart1800.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart1800.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fMain.chart1800.BorderSkin.SkinStyle = BorderSkinStyle.None
         fMain.chart1800.BorderSkin.BackColor = Config.FrameColor
@@ -115,8 +115,8 @@ Partial Public Class functions
         fMain.chart1800.ChartAreas(0).AxisX.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
         fMain.chart1800.ChartAreas(0).AxisY.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
 
-        fMain.chart1800.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart1800.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart1800.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart1800.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         fMain.chart1800.ChartAreas(0).AxisX.MinorTickMark.Enabled = True
         fMain.chart1800.ChartAreas(0).AxisX.Interval = 1
         fMain.chart1800.ChartAreas(0).AxisX.IsLabelAutoFit = True
@@ -142,22 +142,22 @@ Partial Public Class functions
 
         ' Needs at least 5 rows in "graph".
         fMain.chart2100.Titles.Add(graphRows(4)(2))
-        fMain.chart2100.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
+        fMain.chart2100.Titles(0).ForeColor = HighContrastColor(Config.FrameColor)
         fMain.chart2100.Titles(0).BackColor = Config.FrameColor
 
         fMain.chart2100.ChartAreas(0).AxisX.MajorGrid.Enabled = False
         fMain.chart2100.ChartAreas(0).AxisX.MinorGrid.Enabled = False
 
-        fMain.chart2100.ChartAreas(0).AxisY.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2100.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2100.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2100.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2100.ChartAreas(0).AxisX.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2100.ChartAreas(0).AxisY.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2100.ChartAreas(0).AxisY.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2100.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2100.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2100.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2100.ChartAreas(0).AxisX.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2100.ChartAreas(0).AxisY.LineColor = HighContrastColor(Config.BkgGraphicsColour)
         fMain.chart2100.BackColor = Config.BkgGraphicsColour
         fMain.chart2100.ChartAreas(0).BackColor = fMain.chart2100.BackColor
         fMain.chart2100.ChartAreas(0).AxisY.IsReversed = False
-        fMain.chart2100.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2100.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fMain.chart2100.BorderSkin.SkinStyle = BorderSkinStyle.None
         fMain.chart2100.BorderSkin.BackColor = Config.FrameColor
@@ -170,8 +170,8 @@ Partial Public Class functions
         fMain.chart2100.ChartAreas(0).AxisX.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
         fMain.chart2100.ChartAreas(0).AxisY.LabelStyle.Font = New Font("Arial", 7, FontStyle.Regular)
 
-        fMain.chart2100.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2100.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2100.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2100.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         fMain.chart2100.ChartAreas(0).AxisX.MinorTickMark.Enabled = True
         fMain.chart2100.ChartAreas(0).AxisX.Interval = 1
         fMain.chart2100.ChartAreas(0).AxisX.IsLabelAutoFit = True

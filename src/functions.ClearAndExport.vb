@@ -15,18 +15,18 @@ Partial Public Class functions
         ' band. Titles(0) below is only the new title if the chart had none, so clear_2600_Band
         ' must run first.
         fMain.chart2600.Titles.Add(dataValues(5)(2))
-        fMain.chart2600.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
+        fMain.chart2600.Titles(0).ForeColor = HighContrastColor(Config.FrameColor)
         fMain.chart2600.Titles(0).BackColor = Config.FrameColor
 
         fMain.chart2600.ChartAreas(0).AxisX.MajorGrid.Enabled = False
         fMain.chart2600.ChartAreas(0).AxisX.MinorGrid.Enabled = False
-        fMain.chart2600.ChartAreas(0).AxisY.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2600.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2600.ChartAreas(0).AxisY.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2600.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
-        fMain.chart2600.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2600.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2600.ChartAreas(0).AxisX.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2600.ChartAreas(0).AxisY.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2600.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2600.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2600.ChartAreas(0).AxisX.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2600.ChartAreas(0).AxisY.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fMain.chart2600.BackColor = Config.BkgGraphicsColour
         fMain.chart2600.ChartAreas(0).BackColor = fMain.chart2600.BackColor
@@ -45,8 +45,8 @@ Partial Public Class functions
 
 
 
-        fMain.chart2600.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fMain.chart2600.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2600.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fMain.chart2600.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         fMain.chart2600.ChartAreas(0).AxisX.MinorTickMark.Enabled = True
         fMain.chart2600.ChartAreas(0).AxisX.Interval = 1
         fMain.chart2600.ChartAreas(0).AxisX.IsLabelAutoFit = True

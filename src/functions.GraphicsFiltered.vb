@@ -418,7 +418,7 @@ Partial Public Class functions
         ' The negative offset pulls the top title toward the plot area, and the positive offset of
         ' the bottom title below mirrors it.
         titleYAxisG.DockingOffset = -3
-        titleYAxisG.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        titleYAxisG.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         titleYAxisG.Alignment = Drawing.ContentAlignment.TopLeft
 
         fMain.chart2600.Titles.Add(titleYAxisG)
@@ -427,7 +427,7 @@ Partial Public Class functions
         titleXAxisG.Font = New Drawing.Font("Arial", 7.5, Drawing.FontStyle.Italic)
         titleXAxisG.Docking = Docking.Bottom
         titleXAxisG.DockingOffset = 3
-        titleXAxisG.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        titleXAxisG.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         titleXAxisG.Alignment = Drawing.ContentAlignment.MiddleRight
 
         fMain.chart2600.Titles.Add(titleXAxisG)

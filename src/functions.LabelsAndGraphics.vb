@@ -15,7 +15,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Top
         NewTitle.DockingOffset = -3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.TopLeft
 
         ' Each call appends two more titles to the chart, and nothing here removes earlier ones.
@@ -26,7 +26,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Bottom
         NewTitle.DockingOffset = 3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.MiddleRight
 
         fMain.chart2100.Titles.Add(NewTitle)
@@ -46,7 +46,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Top
         NewTitle.DockingOffset = -3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.TopLeft
 
         fMain.chart1800.Titles.Add(NewTitle)
@@ -56,7 +56,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Bottom
         NewTitle.DockingOffset = 3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.MiddleRight
 
         fMain.chart1800.Titles.Add(NewTitle)
@@ -75,7 +75,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Top
         NewTitle.DockingOffset = -3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.TopLeft
 
         fMain.chart900.Titles.Add(NewTitle)
@@ -85,7 +85,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Bottom
         NewTitle.DockingOffset = 3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.MiddleRight
 
         fMain.chart900.Titles.Add(NewTitle)
@@ -118,7 +118,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Top
         NewTitle.DockingOffset = -3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.TopLeft
 
         fMain.chart700.Titles.Add(NewTitle)
@@ -128,7 +128,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Bottom
         NewTitle.DockingOffset = 3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.BottomRight
 
         fMain.chart700.Titles.Add(NewTitle)
@@ -146,7 +146,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Top
         NewTitle.DockingOffset = -3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.TopLeft
 
         fMain.chart800.Titles.Add(NewTitle)
@@ -156,7 +156,7 @@ Partial Public Class functions
         NewTitle.Docking = DataVisualization.Charting.Docking.Bottom
         NewTitle.DockingOffset = 3
 
-        NewTitle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
+        NewTitle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
         NewTitle.Alignment = ContentAlignment.MiddleRight
 
         fMain.chart800.Titles.Add(NewTitle)

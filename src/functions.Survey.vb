@@ -390,24 +390,24 @@ Partial Public Class functions
         fScanGraphics.ChartScan.ChartAreas(0).AxisX.MajorGrid.Interval = 5
         fScanGraphics.ChartScan.ChartAreas(0).AxisX.MajorGrid.Enabled = False
         fScanGraphics.ChartScan.Titles.Add(rsStrings.GetString("cScanBand"))
-        fScanGraphics.ChartScan.Titles(0).ForeColor = HightContrastColor(Config.FrameColor)
+        fScanGraphics.ChartScan.Titles(0).ForeColor = HighContrastColor(Config.FrameColor)
         fScanGraphics.ChartScan.ChartAreas(0).AxisX.MajorGrid.Enabled = False
         fScanGraphics.ChartScan.ChartAreas(0).AxisX.MinorGrid.Enabled = False
 
         ' Grid, label and axis colours are derived from the background colour so they stay
         ' readable against it.
-        fScanGraphics.ChartScan.ChartAreas(0).AxisY.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fScanGraphics.ChartScan.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fScanGraphics.ChartScan.ChartAreas(0).AxisX.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fScanGraphics.ChartScan.ChartAreas(0).AxisY.LabelStyle.ForeColor = HightContrastColor(Config.BkgGraphicsColour)
-        fScanGraphics.ChartScan.ChartAreas(0).AxisX.LineColor = HightContrastColor(Config.BkgGraphicsColour)
-        fScanGraphics.ChartScan.ChartAreas(0).AxisY.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fScanGraphics.ChartScan.ChartAreas(0).AxisY.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fScanGraphics.ChartScan.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fScanGraphics.ChartScan.ChartAreas(0).AxisX.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fScanGraphics.ChartScan.ChartAreas(0).AxisY.LabelStyle.ForeColor = HighContrastColor(Config.BkgGraphicsColour)
+        fScanGraphics.ChartScan.ChartAreas(0).AxisX.LineColor = HighContrastColor(Config.BkgGraphicsColour)
+        fScanGraphics.ChartScan.ChartAreas(0).AxisY.LineColor = HighContrastColor(Config.BkgGraphicsColour)
         fScanGraphics.ChartScan.BackColor = Config.BkgGraphicsColour
         ' The plot area takes the chart's background so the whole chart is one colour.
         fScanGraphics.ChartScan.ChartAreas(0).BackColor = fScanGraphics.ChartScan.BackColor
 
         fScanGraphics.ChartScan.ChartAreas(0).AxisY.IsReversed = False
-        fScanGraphics.ChartScan.ChartAreas(0).AxisX.MajorGrid.LineColor = HightContrastColor(Config.BkgGraphicsColour)
+        fScanGraphics.ChartScan.ChartAreas(0).AxisX.MajorGrid.LineColor = HighContrastColor(Config.BkgGraphicsColour)
 
         fScanGraphics.ChartScan.BorderSkin.SkinStyle = BorderSkinStyle.None
         fScanGraphics.ChartScan.BorderSkin.BackColor = Config.FrameColor

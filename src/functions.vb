@@ -478,7 +478,7 @@ Partial Public Class functions
     ''' (255,0,0) scores 76.2 and gives White, while yellow scores 225.9 and gives Black. A value
     ''' that is neither Color nor Integer leaves varColor at 0 and gives White.
     ''' </summary>
-    Public Shared Function HightContrastColor(value As Object) As Color
+    Public Shared Function HighContrastColor(value As Object) As Color
 
         Dim varColor As Integer
         If TypeOf (value) Is Color Then varColor = value.ToArgb

@@ -257,7 +257,7 @@ Partial Module pdfExport
                 For Each S As sRec In simpleList
                     reclocal.Y = reclocal.Y + 25
 
-                    Using opeBrush As New SolidBrush(Color.FromArgb(S.ServiceColor)), opeTextBrush As New SolidBrush(HightContrastColor(Color.FromArgb(S.ServiceColor))), opeFont As New Font("Arial", 8)
+                    Using opeBrush As New SolidBrush(Color.FromArgb(S.ServiceColor)), opeTextBrush As New SolidBrush(HighContrastColor(Color.FromArgb(S.ServiceColor))), opeFont As New Font("Arial", 8)
                         e.Graphics.FillRectangle(opeBrush, reclocal)
                         e.Graphics.DrawString(S.ServiceName, opeFont, opeTextBrush, reclocal, sfLegend)
                     End Using
@@ -270,7 +270,7 @@ Partial Module pdfExport
                 If Config.Mrk1Value.enabled = True Then
                     reclocal.Y = reclocal.Y + 25
                     Dim myBrushX As New SolidBrush(Config.Marker1_colour)
-                    Dim myBrushcontrastX As New SolidBrush(HightContrastColor(Config.Marker1_colour))
+                    Dim myBrushcontrastX As New SolidBrush(HighContrastColor(Config.Marker1_colour))
 
                     e.Graphics.FillRectangle(myBrushX, reclocal)
                     ' The stored value is shown offset by 120, so a stored 45 prints as -75 dBm.
@@ -280,7 +280,7 @@ Partial Module pdfExport
                 If Config.Mrk2Value.enabled = True Then
                     reclocal.Y = reclocal.Y + 25
                     Dim myBrushY As New SolidBrush(Config.Marker2_colour)
-                    Dim myBrushcontrastY As New SolidBrush(HightContrastColor(Config.Marker2_colour))
+                    Dim myBrushcontrastY As New SolidBrush(HighContrastColor(Config.Marker2_colour))
 
                     e.Graphics.FillRectangle(myBrushY, reclocal)
                     e.Graphics.DrawString(String.Format("Marker 2: {0} dBm", Config.Mrk2Value.value - 120), New Font("Arial", 8), myBrushcontrastY, reclocal, sfLegend)
@@ -1023,7 +1023,7 @@ Partial Module pdfExport
             entry.Y += 25
             If entry.Bottom > legendRect.Bottom Then Exit For
             e.Graphics.FillRectangle(New SolidBrush(item.Value), entry)
-            e.Graphics.DrawString(item.Key, New Font("Arial", 8), New SolidBrush(HightContrastColor(item.Value)), entry, sfLegend)
+            e.Graphics.DrawString(item.Key, New Font("Arial", 8), New SolidBrush(HighContrastColor(item.Value)), entry, sfLegend)
         Next
     End Sub
 
