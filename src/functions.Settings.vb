@@ -6,7 +6,7 @@ Imports System.Management
 
 Partial Public Class functions
 
-    Public Shared Function RetNetword(ByVal value As String) As String
+    Public Shared Function RetNetwork(ByVal value As String) As String
         ' The match ignores case but needs the trailing colon.
         Select Case UCase(value)
             Case "UARFCN:"
@@ -26,7 +26,7 @@ Partial Public Class functions
 
         ' value(0) holds the channel label such as "EARFCN:". value must have at least 13
         ' elements, because indices up to 12 are read.
-        strTypeNew = RetNetword(value(0).ToString)
+        strTypeNew = RetNetwork(value(0).ToString)
         If Config.chkbx_Operator = True Then
             strTTipString = strTTipString & String.Format(rsstrings.GetString("ttInfo_Operator"), value(8).ToString) & vbNewLine
         End If

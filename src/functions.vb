@@ -86,7 +86,7 @@ Partial Public Class functions
 
                 ' These indexes are positions in the DataGraphic layout built by InitProjectData,
                 ' and they must line up in order with the nine grid columns.
-                vDataGrid.Rows.Add(New Object() {row.Item(10), row.Item(9), row.Item(8), RetNetword(row.Item(0)), row.Item(1), row.Item(11), row.Item(3), row.Item(12), row.Item(13)})
+                vDataGrid.Rows.Add(New Object() {row.Item(10), row.Item(9), row.Item(8), RetNetwork(row.Item(0)), row.Item(1), row.Item(11), row.Item(3), row.Item(12), row.Item(13)})
 
             End If
 
