@@ -17,8 +17,8 @@ Partial Public Class fMain
     Private Sub bkgWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bkgWorker.DoWork
 
         Dim RetList As New declarations.ListCom
-        Dim ListComHandles As New List(Of String)
-        Dim AppensList As List(Of String)
+        Dim surveyLines As New List(Of String)
+        Dim replyLines As List(Of String)
         Dim i, j, iState As Integer
         Dim sTemp As String
 
@@ -39,7 +39,7 @@ Partial Public Class fMain
         ' Read DATA
         ' *****************************************
 
-        AppensList = New List(Of String)
+        replyLines = New List(Of String)
 
         Try
             'Open com module
@@ -52,7 +52,7 @@ Partial Public Class fMain
             GoTo ErrorSerial
         End Try
 
-        AppensList.Clear()
+        replyLines.Clear()
 
         ' *******************************************************************
         '              PERFORM SCAN OF ALL THE AVAILABLE BANDS
@@ -74,7 +74,7 @@ Partial Public Class fMain
 
 ' Each pass sends the start and stop values from columns 0 and 1 of row i. With an empty "band"
 ' table, Rows(0) throws and the catch below ends the scan as failed.
-LableBandFullScan:
+NextBand:
                 Config.HowManyBands = dsSoftwareParams.Tables("band").Rows.Count
                 ' This is 1-based: it is i + 1 because i still holds the index of the row about to
                 ' be sent.
@@ -136,14 +136,14 @@ ReadLine:
                     GoTo ReadLine
                 End Try
 
-                ' AppensList is not cleared between bands, so the lines from every band are
+                ' replyLines is not cleared between bands, so the lines from every band are
                 ' collected into one list.
-                AppensList.Add(sTemp.Replace(vbCr, "").Replace(vbLf, ""))
-                WriteLog(5, AppensList.Last)
+                replyLines.Add(sTemp.Replace(vbCr, "").Replace(vbLf, ""))
+                WriteLog(5, replyLines.Last)
 
                 ' Only an exact "OK" or "ERROR" line ends a command. ERROR is handled like OK, so
                 ' the next band is still scanned.
-                If AppensList.Last = "OK" Or AppensList.Last = "ERROR" Then
+                If replyLines.Last = "OK" Or replyLines.Last = "ERROR" Then
                     Exit While
                 End If
 
@@ -151,7 +151,7 @@ ReadLine:
 
             ' In band mode this loops back once for each row of the "band" table. The FullScanMode
             ' command is sent once.
-            If Not Config.FullScanMode AndAlso i <> dsSoftwareParams.Tables("band").Rows.Count Then GoTo LableBandFullScan
+            If Not Config.FullScanMode AndAlso i <> dsSoftwareParams.Tables("band").Rows.Count Then GoTo NextBand
 
         Catch ex As Exception
             ' Any other serial or parsing failure marks the result as failed. It still reaches
@@ -173,26 +173,26 @@ ReadLine:
         sTemp = ""
         iState = 0
         ' The list is never empty here, because the read loop only leaves after adding an OK or
-        ' ERROR line. That is why AppensList(0) can be read before the count is checked.
+        ' ERROR line. That is why replyLines(0) can be read before the count is checked.
         Do
             If iState = 1 Then
-                sTemp &= AppensList(j)
-                ListComHandles.Add(sTemp)
+                sTemp &= replyLines(j)
+                surveyLines.Add(sTemp)
                 iState = 2
             End If
 
-            If AppensList(j).Contains("fcn:") Then
-                sTemp = AppensList(j)
+            If replyLines(j).Contains("fcn:") Then
+                sTemp = replyLines(j)
                 iState = 1
             End If
 
             j += 1
-        Loop While AppensList.Count <> j
+        Loop While replyLines.Count <> j
 
 ' This is reached on normal completion and on serial failures, but never after a cancellation.
 ErrorSerial:
 
-        RetList.lList = ListComHandles
+        RetList.lList = surveyLines
         fObj = RetList
 
     End Sub
