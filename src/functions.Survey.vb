@@ -266,7 +266,7 @@ Partial Public Class functions
             End While
             ' Lines with no MCC/MNC, or where both are zero, are dropped.
             If mcc_mnc <> 0 Then
-                dtSurvey.Rows.Add(service, rxlev, CInt(mcc_mnc), cellid, cellstatus, band, latitude, longitude, satellites, channel, TA, tac, rsrp, rsrq)
+                dtSurvey.Rows.Add(service, rxlev, mcc_mnc, cellid, cellstatus, band, latitude, longitude, satellites, channel, TA, tac, rsrp, rsrq)
             End If
         Next
         Return dtSurvey.Copy
@@ -357,7 +357,7 @@ Partial Public Class functions
 
         Dim cultureInf As CultureInfo = CultureInfo.InvariantCulture
         Try
-            If CBool(Config.language = "auto") Then
+            If Config.language = "auto" Then
                 rsstrings = man.GetResourceSet(CultureInfo.CurrentCulture.Parent, True, False)
                 If (rsstrings Is Nothing) Then
                     rsstrings = man.GetResourceSet(cultureInf, True, False)
