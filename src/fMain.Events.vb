@@ -86,7 +86,6 @@ Partial Public Class fMain
     ''' </summary>
     Private Function AskNew() As DialogResult
         Dim Reply As DialogResult
-        Dim intdialog As DialogResult = DialogResult.OK
         ' The confirmation is asked only when bit value 4 of SoftwareStatus is set.
         If (Config.SoftwareStatus And BitMode.Bit3) = BitMode.Bit3 Then
             If MsgBox(rsstrings.GetString("cClearDataForNewProject"), MsgBoxStyle.YesNo, rsstrings.GetString("cUserMessage")) = MsgBoxResult.No Then
@@ -102,7 +101,7 @@ Partial Public Class fMain
         ClearAllGraphs()
         SetBitOff(Config.SoftwareStatus, BitMode.Bit3)
         UpdateCommands(Config.SoftwareStatus)
-        Return intdialog
+        Return DialogResult.OK
     End Function
 
     Private Sub tssNew_Click(sender As Object, e As EventArgs)
@@ -226,7 +225,7 @@ Partial Public Class fMain
             If newconfig.ShowDialog = DialogResult.OK Then
                 clRegKey.UpdateKey("First installation", False)
                 UpdateRegisty()
-                MsgBox(rsstrings.GetString("cRestartApplication"), 0 + 0, rsstrings.GetString("cUserMessage"))
+                MsgBox(rsstrings.GetString("cRestartApplication"), MsgBoxStyle.OkOnly, rsstrings.GetString("cUserMessage"))
                 Application.Restart()
             End If
         End If
@@ -256,7 +255,7 @@ Partial Public Class fMain
             ' The installed value is always written as 1, whatever it held before.
             clRegKey.UpdateKey("installed", 1)
             If IO.File.Exists(Config.LocalDataPath & "\local.xml") Then My.Computer.FileSystem.DeleteFile(Config.LocalDataPath & "\local.xml")
-            MsgBox(rsstrings.GetString("cRestartApplication"), 0 + 0, rsstrings.GetString("cUserMessage"))
+            MsgBox(rsstrings.GetString("cRestartApplication"), MsgBoxStyle.OkOnly, rsstrings.GetString("cUserMessage"))
             ' A restart is needed so the defaults are loaded in place of the settings held in
             ' memory.
             Application.Restart()
