@@ -62,7 +62,6 @@ Public Class BriribexAutoUpdate
 
             Dim strFwAct As String = strSplitFwVersion(nVfwAct)
             Dim strFwAvail As String = strSplitFwVersion(nVfwAvailable) 'NVfwAvailable
-            rsstrings.GetString("cNewFirmware")
             If MsgBox(String.Format(rsstrings.GetString("cNewFirmware"), strFwAvail, strFwAct), MsgBoxStyle.YesNo, rsstrings.GetString("cUserMessage")) = MsgBoxResult.Yes Then
 
                 Dim TempPath As String
@@ -128,27 +127,27 @@ Public Class BriribexAutoUpdate
                 If reader.NodeType = Xml.XmlNodeType.Element Then
                     Select Case reader.Name
                         Case "Root"
-                            LocalParameter.Serverpath = reader.ReadInnerXml.ToString
+                            LocalParameter.Serverpath = reader.ReadInnerXml
                         Case "AlternativeRoot"
-                            LocalParameter.AlternativeServerPath = reader.ReadInnerXml.ToString
+                            LocalParameter.AlternativeServerPath = reader.ReadInnerXml
                         Case "File"
-                            LocalParameter.FileName = reader.ReadInnerXml.ToString
+                            LocalParameter.FileName = reader.ReadInnerXml
                         Case "Note"
-                            LocalParameter.Note = reader.ReadInnerXml.ToString
+                            LocalParameter.Note = reader.ReadInnerXml
                         Case "Version"
-                            LocalParameter.Version = reader.ReadInnerXml.ToString
+                            LocalParameter.Version = reader.ReadInnerXml
                         Case "SetupVersion"
-                            LocalParameter.SetupVersion = reader.ReadInnerXml.ToString
+                            LocalParameter.SetupVersion = reader.ReadInnerXml
                         Case "Summary"
-                            LocalParameter.Summary = reader.ReadInnerXml.ToString
+                            LocalParameter.Summary = reader.ReadInnerXml
 
                         Case "ModType"
-                            LocalParameter.Modtype = reader.ReadInnerXml.ToString
+                            LocalParameter.Modtype = reader.ReadInnerXml
                         Case "Modfirmware"
-                            LocalParameter.Modfirmware = reader.ReadInnerXml.ToString
+                            LocalParameter.Modfirmware = reader.ReadInnerXml
 
                         Case "Execute"
-                            LocalParameter.Execute = reader.ReadInnerXml.ToString
+                            LocalParameter.Execute = reader.ReadInnerXml
                     End Select
                 End If
             End While
@@ -174,21 +173,21 @@ Public Class BriribexAutoUpdate
                     If xmlServer.NodeType = Xml.XmlNodeType.Element Then
                         Select Case xmlServer.Name
                             Case "Root"
-                                Serverparameter.Serverpath = xmlServer.ReadInnerXml.ToString
+                                Serverparameter.Serverpath = xmlServer.ReadInnerXml
                             Case "AlternativeRoot"
-                                Serverparameter.AlternativeServerPath = xmlServer.ReadInnerXml.ToString
+                                Serverparameter.AlternativeServerPath = xmlServer.ReadInnerXml
                             Case "File"
-                                Serverparameter.FileName = xmlServer.ReadInnerXml.ToString
+                                Serverparameter.FileName = xmlServer.ReadInnerXml
                             Case "Note"
-                                Serverparameter.Note = xmlServer.ReadInnerXml.ToString
+                                Serverparameter.Note = xmlServer.ReadInnerXml
                             Case "Version"
-                                Serverparameter.Version = xmlServer.ReadInnerXml.ToString
+                                Serverparameter.Version = xmlServer.ReadInnerXml
                             Case "SetupVersion"
-                                Serverparameter.SetupVersion = xmlServer.ReadInnerXml.ToString
+                                Serverparameter.SetupVersion = xmlServer.ReadInnerXml
                             Case "Summary"
-                                Serverparameter.Summary = xmlServer.ReadInnerXml.ToString
+                                Serverparameter.Summary = xmlServer.ReadInnerXml
                             Case "Execute"
-                                Serverparameter.Execute = xmlServer.ReadInnerXml.ToString
+                                Serverparameter.Execute = xmlServer.ReadInnerXml
 
                         End Select
                     End If
@@ -282,8 +281,6 @@ Public Class BriribexAutoUpdate
 
     Private Function ConvertVersionToLong(value As String) As Long
         Dim retVal As Long
-        Dim laenge As Long
-        laenge = Len(value)
         Dim versiondata() As String
         versiondata = value.Split(".")
 
