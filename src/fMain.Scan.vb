@@ -702,7 +702,7 @@ Partial Public Class fMain
 
     Private Sub tssZoomNext_Click(sender As System.Object, e As System.EventArgs) Handles tssZoomNext.Click
 
-        Dim Val As Integer = 0
+        Dim cell As Integer = 0
 
         If Config.GraphZoomed = 0 Then
             Exit Sub
@@ -710,16 +710,16 @@ Partial Public Class fMain
 
         ' Wraps from the last cell to the first: 6 goes to 1, 3 goes to 4.
         If Config.GraphZoomed = 6 Then
-            Val = 1
+            cell = 1
         Else
-            Val = Config.GraphZoomed
-            Val = Val + 1
+            cell = Config.GraphZoomed
+            cell = cell + 1
         End If
 
         ' The current chart must go back to its cell before the next one is taken from the grid;
         ' False keeps the grid hidden between the two moves.
         RestoreFullGraphics(False)
-        ExpandGraphic(Val)
+        ExpandGraphic(cell)
         'need to update the availability (enabled/disabled state) of the zoom commands 
         UpdateMenuZoomTools(GraphMode.isZoom)
 
@@ -727,7 +727,7 @@ Partial Public Class fMain
 
     Private Sub tssZoomPrevious_Click(sender As System.Object, e As System.EventArgs) Handles tssZoomPrevious.Click
 
-        Dim Val As Integer = 0
+        Dim cell As Integer = 0
 
         If Config.GraphZoomed = 0 Then
             Exit Sub
@@ -735,14 +735,14 @@ Partial Public Class fMain
 
         ' Wraps from the first cell to the last: 1 goes to 6, 4 goes to 3.
         If Config.GraphZoomed = 1 Then
-            Val = 6
+            cell = 6
         Else
-            Val = Config.GraphZoomed
-            Val = Val - 1
+            cell = Config.GraphZoomed
+            cell = cell - 1
         End If
 
         RestoreFullGraphics(False)
-        ExpandGraphic(Val)
+        ExpandGraphic(cell)
 
         'need to update the availability (enabled/disabled state) of the zoom commands 
         UpdateMenuZoomTools(GraphMode.isZoom)
