@@ -40,13 +40,13 @@ Partial Public Class fMain
         Dim width As Integer = Me.tvListOfOptions.ClientSize.Width
 
         If e.Node.Nodes IsNot Nothing Then
-            For Each child As TreeNode In e.Node.Nodes
-                ' A child whose right edge is 120 with a 60-pixel label gives 180, which replaces
-                ' a current width of 150.
-                Using childFont As New Font("Microsoft Sans Serif", 7.8)
+            Using childFont As New Font("Microsoft Sans Serif", 7.8)
+                For Each child As TreeNode In e.Node.Nodes
+                    ' A child whose right edge is 120 with a 60-pixel label gives 180, which replaces
+                    ' a current width of 150.
                     width = Math.Max(width, child.Bounds.Right + TextRenderer.MeasureText(child.Text, childFont).Width)
-                End Using
-            Next child
+                Next child
+            End Using
         End If
         Me.tvListOfOptions.ClientSize = New Size(width, Me.tvListOfOptions.ClientSize.Height)
         ' The split panel takes the new tree width and is forced open, so the tree stays visible
