@@ -1,6 +1,8 @@
 ''' <summary>
 ''' The split area of fMain: the charts in Panel1, the option tree in Panel2. isClosePanel2 hides
-''' Panel2 or shows it SizePanel2 pixels wide.
+''' Panel2 or shows it SizePanel2 pixels wide. SizePanel2 only grows: the tree's AfterExpand passes
+''' the tree's own width, which is the panel's less the group box and margins around the tree, so
+''' taking a smaller value would narrow the panel on every expand.
 ''' </summary>
 Public Class SpContainerExt
     Inherits SplitContainer
@@ -15,7 +17,7 @@ Public Class SpContainerExt
             Return iSizePanel2
         End Get
         Set(value As Integer)
-            iSizePanel2 = value
+            iSizePanel2 = Math.Max(iSizePanel2, value)
             ArrangePanel2()
         End Set
     End Property

@@ -90,6 +90,17 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Public Sub OpenScan_ThreeTimes_KeepsTheParametersTreeWidth()
+        Dim file = SavedScan()
+        Dim widths As New List(Of Integer)
+        For i = 1 To 3
+            Ui.Click(Function() main.miFileOpen, FileDialogAnswer(file))
+            widths.Add(Ui.Run(Function() main.tvListOfOptions.ClientSize.Width))
+        Next
+        Assert.Equal({widths(0), widths(0), widths(0)}, widths)
+    End Sub
+
+    <Fact>
     Public Sub OpenScan_AsFirstArgument_ShowsFileInfo()
         Ui.Run(Sub()
                    ' Customer (header editor order) and installer (Options order), as the program stores them.
